@@ -910,7 +910,7 @@ Public Interface IL5A_STP
         ''' Linear search by key name. An unknown key returns what Nothing gives for
         ''' ParameterInfomation.
         ''' </summary>
-        Default Property Parameter(ByVal KeyName As String) As IL5A_PAR.ParameterInfomation
+        Property Parameter(ByVal KeyName As String) As IL5A_PAR.ParameterInfomation
             Get
                 Dim p As IL5A_PAR.ParameterInfomation = Nothing
                 For i As Integer = 0 To _paramInfo.Count - 1
