@@ -6,8 +6,10 @@
 ''' 通信要求、サブウィンドウの登録などをホストに依頼する。
 ''' PAR_*/PTN_* はIL5A_LLPと同じ形で、ホストはIL5A_LLPへ転送する。
 ''' Partial: ホストの機能ごとの部分は IL5A_Host.N.vb にある。
+''' IXmlSerializable: ホストは設定(SaveProperty)をXMLで読み書きする。
 ''' </remarks>
 Partial Public Interface IL5A_Host
+    Inherits System.Xml.Serialization.IXmlSerializable
 
 #Region "パラメータ表(IL5A_LLPへ転送)"
     Function ExistPARA_VER(ByVal DLLVersion As String, Optional ByVal dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.None, Optional ByVal includeCustomParameter As Boolean = False) As Boolean
