@@ -248,6 +248,8 @@ Partial Public Interface IL5A_Host
 
     ''' <summary>一連の通信(モードの並び)</summary>
     Structure CommExecType
+        ''' <summary>要求の種類(応答の SourceId_Kbn に返る)</summary>
+        Public Type As Integer
         Public Index As Integer
         Public _CommMode() As CommType
     End Structure
