@@ -20,6 +20,12 @@ Friend Class LocaleCheck
     ''' <remarks></remarks>
     Public Const LCID_enUS As Integer = 1033
 
+    Public Enum sysLCID
+        Chinese = LCID_zhCHS
+        English = LCID_enUS
+        Japanese = LCID_jaJP
+    End Enum
+
     ''' <summary>
     ''' ロケールIDの言語部分を返す
     ''' </summary>

@@ -1,12 +1,9 @@
-Imports jp.co.welbetor.[is].PRFLCNFG.IMDIParent
 
 Partial Public Class CommunicationDialog
     Inherits System.Windows.Forms.Form
 
     '' ExecボタンがDisabledならTrue
 
-    Public Property Host As IMDIParent
-    Public Property DialogType As CommunicationDialogType
 
     '############################################################################################
     '####  クラス定義

@@ -3,7 +3,6 @@ Imports System.IO
 Imports jp.co.welbetor.[is].PRFLCNFG.L5ADeviceSheet
 Imports jp.co.welbetor.[is].PRFLCNFG.L5ADeviceSheet.ImportResult
 Imports jp.co.welbetor.[is].PRFLCNFG.Transact
-Imports jp.co.welbetor.[is].PRFLCNFG.IMDIParent
 Imports System.Runtime.InteropServices
 Imports jp.co.welbetor.[is].PRFLCNFG.Common
 

@@ -45,6 +45,12 @@ End Class
 ''' エラーリスト情報クラス
 ''' </summary>
 ''' <remarks></remarks>
+''' <summary>The area an error is in (ErrListSubItems.Area).</summary>
+Public Enum ErrorArea As Byte
+    READ_AREA = 0
+    WRITE_AREA = 1
+End Enum
+
 Public Class ErrListSubItems
     ''' <summary>
     ''' エリア

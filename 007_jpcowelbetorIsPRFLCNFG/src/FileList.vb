@@ -1,5 +1,5 @@
 Imports System.Runtime.InteropServices
-Imports ModbusMaster
+Imports jp.co.welbetor.[is].PRFLCNFG.ModbusMaster
 ''' <summary>
 ''' FileList works on the list view inside the file dialog. It marks subfolders that hold the
 ''' profile file with a custom icon, and it reports whether any item is selected.

@@ -1,7 +1,7 @@
 Imports System.Text
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports ModbusMaster
+Imports jp.co.welbetor.[is].PRFLCNFG.ModbusMaster
 
 
 ''' <summary>

@@ -495,7 +495,7 @@ Public Class L5ADeviceSheet
             Next
 
             For i As Integer = 0 To 3
-                Dim ConvertData() As Byte = Me._profileinfo(i).GetBytes()
+                Dim ConvertData() As Byte = Me._profileinfo.RdPage(i).GetBytes()
                 ConvertData.CopyTo(Buff, base(i))
 
                 Dim ConvertData2() As Byte = Me._profileinfo.WrPage(i).GetBytes()
@@ -710,15 +710,15 @@ Public Class L5ADeviceSheet
         For iRdPage As Integer = 0 To Me.ProfileInfo.RdPage.Length - 1
 
             'READ AREA
-            Dim ToolRe1 As List(Of CommandDefinitionTable) = Me.ProfileInfo(iRdPage).CommandTable.Where(Function(bitR) bitR.Type = CommandDefinitionTable.CommandDefineTypes.Bit).ToList
+            Dim ToolRe1 As List(Of CommandDefinitionTable) = Me.ProfileInfo.RdPage(iRdPage).CommandTable.Where(Function(bitR) bitR.Type = CommandDefinitionTable.CommandDefineTypes.Bit).ToList
             ' Bit and Word entries are compared as separate lists, so bits are paired with
             ' bits and words with words. The other sheet needs at least as many pages as this
             ' one.
-            Dim CompRe1 As List(Of CommandDefinitionTable) = CompareData.ProfileInfo(iRdPage).CommandTable.Where(Function(bitR) bitR.Type = CommandDefinitionTable.CommandDefineTypes.Bit).ToList
+            Dim CompRe1 As List(Of CommandDefinitionTable) = CompareData.ProfileInfo.RdPage(iRdPage).CommandTable.Where(Function(bitR) bitR.Type = CommandDefinitionTable.CommandDefineTypes.Bit).ToList
             Me.compare_commandtable(ToolRe1, Hash1, CompRe1, Hash2, CompareErr)
 
-            ToolRe1 = Me.ProfileInfo(iRdPage).CommandTable.Where(Function(bitR) bitR.Type = CommandDefinitionTable.CommandDefineTypes.Word).ToList
-            CompRe1 = CompareData.ProfileInfo(iRdPage).CommandTable.Where(Function(bitR) bitR.Type = CommandDefinitionTable.CommandDefineTypes.Word).ToList
+            ToolRe1 = Me.ProfileInfo.RdPage(iRdPage).CommandTable.Where(Function(bitR) bitR.Type = CommandDefinitionTable.CommandDefineTypes.Word).ToList
+            CompRe1 = CompareData.ProfileInfo.RdPage(iRdPage).CommandTable.Where(Function(bitR) bitR.Type = CommandDefinitionTable.CommandDefineTypes.Word).ToList
             Me.compare_commandtable(ToolRe1, Hash1, CompRe1, Hash2, CompareErr)
 
         Next
@@ -1348,9 +1348,9 @@ Public Class L5ADeviceSheet
             Dim startPosR As Integer = (maxBitNum \ 16) - (ListBitR.Count \ 16)
 
             'B列以降設定は省く
-            Dim removeListR As List(Of CommandDefinitionTable) = Me._profileinfo(i).CommandTable.Where(Function(delB) delB.Type = CommandDefinitionTable.CommandDefineTypes.Bit And delB.WordPos >= startPosR).ToList
+            Dim removeListR As List(Of CommandDefinitionTable) = Me._profileinfo.RdPage(i).CommandTable.Where(Function(delB) delB.Type = CommandDefinitionTable.CommandDefineTypes.Bit And delB.WordPos >= startPosR).ToList
             For rmv As Integer = 0 To removeListR.Count - 1
-                Me._profileinfo(i).CommandTable.Remove(removeListR(rmv))
+                Me._profileinfo.RdPage(i).CommandTable.Remove(removeListR(rmv))
             Next
 
             'Write
@@ -1511,7 +1511,7 @@ Public Class L5ADeviceSheet
         ' READWRITE 0 writes to the read page and any other value to the write page.
         If READWRITE = 0 Then
             SetPageData_Loop(DataList, Fixed, Address, Page, READWRITE, All, _
-                             Me._profileinfo(Page).CommandTable)
+                             Me._profileinfo.RdPage(Page).CommandTable)
         Else
             SetPageData_Loop(DataList, Fixed, Address, Page, READWRITE, All, _
                              Me._profileinfo.WrPage(Page).CommandTable)
@@ -1648,7 +1648,7 @@ Public Class L5ADeviceSheet
 
         For i As Integer = 0 To 3
             'Read全走査
-            For Each cmdTbl As CommandDefinitionTable In Me.ProfileInfo(i).CommandTable
+            For Each cmdTbl As CommandDefinitionTable In Me.ProfileInfo.RdPage(i).CommandTable
                 ' The result is passed by reference and only ever set to False, so every page
                 ' is scanned and all errors are collected.
                 Me.AreaCheck1and2_Loop(errList, cmdTbl, result)
@@ -1727,7 +1727,7 @@ Public Class L5ADeviceSheet
         Dim dataDREGPrm As New Module_ProfileForm.ModelDRegInfo
 
         For i As Integer = 0 To 3
-            For Each cmdData As CommandDefinitionTable In Me.ProfileInfo(i).CommandTable
+            For Each cmdData As CommandDefinitionTable In Me.ProfileInfo.RdPage(i).CommandTable
                 ' Entries whose address has no register list, such as 0x40, are skipped.
                 If IsNothing(DReg.Item(cmdData.Address)) = False Then
                     dataDREGPrm = CType(DReg.Item(cmdData.Address), Module_ProfileForm.ModelDRegInfo)
@@ -1998,7 +1998,7 @@ Public Class L5ADeviceSheet
         For i As Integer = 0 To 3
             ' A failed page does not stop the loop. All eight pages are still converted, and
             ' the result only reports that one failed.
-            If Not _profileinfo(i).ConvertCCLink(maxBitNum, maxWordNum) Then
+            If Not _profileinfo.RdPage(i).ConvertCCLink(maxBitNum, maxWordNum) Then
                 result = False
             End If
             If Not _profileinfo.WrPage(i).ConvertCCLink(maxBitNum, maxWordNum) Then
@@ -2029,10 +2029,10 @@ Public Class L5ADeviceSheet
         If CheckData.Area = 0 Then
             ' For type 2, only fixed entries in words 0 to 2 count as the fixed range.
             If CheckData.Type = 2 Then
-                result = Me._profileinfo(CheckData.Page).CommandTable.Where(Function(fixed) fixed.IsFixed = True And fixed.Page = CheckData.Page _
+                result = Me._profileinfo.RdPage(CheckData.Page).CommandTable.Where(Function(fixed) fixed.IsFixed = True And fixed.Page = CheckData.Page _
                                                                      And fixed.Type = CheckData.Type And fixed.WordPos < 3).ToList()
             Else
-                result = Me._profileinfo(CheckData.Page).CommandTable.Where(Function(fixed) fixed.IsFixed = True And fixed.Page = CheckData.Page _
+                result = Me._profileinfo.RdPage(CheckData.Page).CommandTable.Where(Function(fixed) fixed.IsFixed = True And fixed.Page = CheckData.Page _
                                                                     And fixed.Type = CheckData.Type).ToList()
             End If
         Else

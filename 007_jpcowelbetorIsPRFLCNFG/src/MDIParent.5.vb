@@ -203,7 +203,7 @@ Partial Public Class MDIParent
             'プロファイル設定フォーム
             _profileForm = New ProfileForm()
             'プロファイル設定フォームのイベントハンドルーの追加
-            AddHandler _profileForm.ProfileFormResult, AddressOf cy
+            AddHandler _profileForm.ProfileFormResult, AddressOf ProfileResult
             AddHandler _profileForm.ProfileForm_ToolBarSetting, AddressOf ProfileForm_ToolBarSetting
             AddHandler _profileForm.ProfileForm_InitializeToolBar, AddressOf InitializeToolBar
 
@@ -611,7 +611,7 @@ Partial Public Class MDIParent
             _communicationDialog.L5ADeviceSheet = New L5ADeviceSheet()
         End If
 
-        AddHandler _communicationDialog.CommnunicationDialog_CommRequest, AddressOf cz
+        AddHandler _communicationDialog.CommnunicationDialog_CommRequest, AddressOf Communication_Request
         returnvalue = _communicationDialog.ShowDialog()
 
         ' Saved whatever the result, so communication settings changed in the dialog persist.

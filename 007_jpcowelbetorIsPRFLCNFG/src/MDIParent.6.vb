@@ -296,7 +296,7 @@ Partial Public Class MDIParent
 
             ' Only the first register that matches the key is used. A key with no match keeps its
             ' previous Name, Mark and DataSize.
-            dm = regList.Where(Function(p) p.KeyName.Equals(strCurrentKeyName))
+            dm = regList.Where(Function(p) p.DregKeyName.Equals(strCurrentKeyName))
 
             '1つのキーに一つのdregであるという前提において動く
             For Each NamObj As RegisterManager.DRegisterInfo In dm
@@ -577,7 +577,7 @@ Partial Public Class MDIParent
                             Dim _AdrListStart As Integer = AdrListStart
 
                             regdr =
-                                regList.Where(Function(lst) lst.KeyName.Equals(keyname))
+                                regList.Where(Function(lst) lst.DregKeyName.Equals(keyname))
 
                             If regdr.Count <= 0 Then
                                 CommExecType._CommMode(Index2).AdrList(AdrListStart).PNo = -1

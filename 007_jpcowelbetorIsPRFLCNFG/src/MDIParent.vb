@@ -43,7 +43,7 @@ Partial Public Class MDIParent
         '// カレントフォルダを設定(システムフォルダがカレントフォルダとなる場合、問題がおきるため)
         IO.Directory.SetCurrentDirectory(Environment.GetFolderPath(Environment.SpecialFolder.System))
 
-        _property = New Model.PRFProperty()
+        _property = New PRFProperty()
         _property.Load()
 
         ' Language is passed to CultureInfo as a Windows LCID. 0 keeps the default UI culture.
@@ -260,7 +260,7 @@ Partial Public Class MDIParent
         End If
 
         Select Case _l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols
-            Case Connection.ModbusMaster.OpennetworkProtcols.CCLinkV1, Connection.ModbusMaster.OpennetworkProtcols.CCLinkV2
+            Case ModbusMaster.OpennetworkProtcols.CCLinkV1, ModbusMaster.OpennetworkProtcols.CCLinkV2
                 Dim errList As CompareErrorList = New CompareErrorList()
                 ' CC-Link profiles are compared item by item. Differences are written to
                 ' comp_cc.csv in the comparison log folder.
@@ -643,7 +643,7 @@ Partial Public Class MDIParent
         ' Margins are in hundredths of an inch, so only the bottom has 0.4 inch for the footer.
         pd.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 40)
         ' The time is captured once so every page shows the same print date.
-        _printDate = Format(Now, "yyyy/MM/dd  HH:mm:ss")
+        _printDate = Strings.Format(Now, "yyyy/MM/dd  HH:mm:ss")
         direction_flg = 0
         _currentPage = 0
         cancelPrintFlg = False
@@ -655,8 +655,8 @@ Partial Public Class MDIParent
         PrintInitialize = False
         cancelPrintFlg = False
 
-        If _l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = Connection.ModbusMaster.OpennetworkProtcols.CCLinkV1 _
-        Or _l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = Connection.ModbusMaster.OpennetworkProtcols.CCLinkV2 Then
+        If _l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV1 _
+        Or _l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV2 Then
             Print_Init_CCLink()
             ' On the CC-Link path, the print copy is cloned again after Print_Init_CCLink.
             _printDeviceSheet = CType(_l5adevicesheet.Clone(), L5ADeviceSheet)
@@ -741,8 +741,8 @@ Partial Public Class MDIParent
         ' printend_flg selects the section: 0 is read tables, 1 is write tables, 2 is the
         ' connection page and 3 ends the job. This method only moves it from 2 to 3.
         If (printend_flg = 0) Then
-            If (_l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = Connection.ModbusMaster.OpennetworkProtcols.CCLinkV1) _
-            Or (_l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = Connection.ModbusMaster.OpennetworkProtcols.CCLinkV2) Then
+            If (_l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV1) _
+            Or (_l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV2) Then
                 ' CC-Link pages use the command tables and fixed counts prepared in Print_Data.
                 ' Other protocols print ProfileInfo pages directly.
                 GetPrintPage_CCLink(e, ha, wa, _rdCmdTble, My.Resources.PRINT_PROFILE_READ2, hash, _rdfixed)
@@ -750,8 +750,8 @@ Partial Public Class MDIParent
                 GetPrintPage_profileInfo(e, ha, wa, _l5adevicesheet.ProfileInfo.RdPage, My.Resources.PRINT_PROFILE_READ, hash)
             End If
         ElseIf (printend_flg = 1) Then
-            If (_l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = Connection.ModbusMaster.OpennetworkProtcols.CCLinkV1) _
-            Or (_l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = Connection.ModbusMaster.OpennetworkProtcols.CCLinkV2) Then
+            If (_l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV1) _
+            Or (_l5adevicesheet.ConnectionInfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV2) Then
                 GetPrintPage_CCLink(e, ha, wa, _wrCmdTble, My.Resources.PRINT_PROFILE_WRITE2, hash, _wrfixed)
             Else
                 GetPrintPage_profileInfo(e, ha, wa, _l5adevicesheet.ProfileInfo.WrPage, My.Resources.PRINT_PROFILE_WRITE, hash)

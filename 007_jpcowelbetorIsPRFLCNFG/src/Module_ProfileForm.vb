@@ -82,6 +82,10 @@ Friend Module Module_ProfileForm
         ''' <summary>auto complate string for write</summary>
         Public writeAutoCompList As AutoCompleteStringCollection
 
+        ''' <summary>Find predicate: the entry of the same model as this one.</summary>
+        Public Function IsSameModel(ByVal target As ModelDRegInfo) As Boolean
+            Return target.model = Me.model
+        End Function
     End Structure
 
 #End Region

@@ -12,7 +12,7 @@ Partial Public Class ProfileForm
 
     Private Sub dgvCmdArea_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) _
        Handles _
-      dgvWriteArea.EditingControlShowing, DataGridViewCCLinkINBit.EditingControlShowing, _
+      dgvReadArea.EditingControlShowing, dgvWriteArea.EditingControlShowing, DataGridViewCCLinkINBit.EditingControlShowing, _
       DataGridViewCCLinkINWord.EditingControlShowing, DataGridViewCCLinkOUTBit.EditingControlShowing, _
       DataGridViewCCLinkOUTWord.EditingControlShowing
 
@@ -68,7 +68,7 @@ Partial Public Class ProfileForm
 
     Private Sub dgvCmdArea_DragEnter(sender As Object, e As DragEventArgs) _
        Handles _
-            dgvWriteArea.DragEnter, _
+            dgvReadArea.DragEnter, dgvWriteArea.DragEnter, _
             DataGridViewCCLinkINBit.DragEnter, _
             DataGridViewCCLinkINWord.DragEnter, _
             DataGridViewCCLinkOUTBit.DragEnter, _
@@ -80,7 +80,7 @@ Partial Public Class ProfileForm
 
     Private Sub dgvCmdArea_DragOver(sender As Object, e As DragEventArgs) _
        Handles _
-            dgvWriteArea.DragOver, _
+            dgvReadArea.DragOver, dgvWriteArea.DragOver, _
             DataGridViewCCLinkINBit.DragOver, _
             DataGridViewCCLinkINWord.DragOver, _
             DataGridViewCCLinkOUTBit.DragOver, _
@@ -97,7 +97,7 @@ Partial Public Class ProfileForm
     End Sub
     Private Sub dgvCmdArea_DragDrop(sender As Object, e As DragEventArgs) _
          Handles _
-                dgvWriteArea.DragDrop, _
+                dgvReadArea.DragDrop, dgvWriteArea.DragDrop, _
             DataGridViewCCLinkINBit.DragDrop, _
             DataGridViewCCLinkINWord.DragDrop, _
             DataGridViewCCLinkOUTBit.DragDrop, _
@@ -134,7 +134,7 @@ Partial Public Class ProfileForm
     End Sub
     Private Sub dgvCmdArea_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) _
          Handles _
-            dgvWriteArea.ColumnHeaderMouseClick, _
+            dgvReadArea.ColumnHeaderMouseClick, dgvWriteArea.ColumnHeaderMouseClick, _
             DataGridViewCCLinkINBit.ColumnHeaderMouseClick, _
             DataGridViewCCLinkINWord.ColumnHeaderMouseClick, _
             DataGridViewCCLinkOUTBit.ColumnHeaderMouseClick, _
@@ -150,16 +150,16 @@ Partial Public Class ProfileForm
     End Sub
 
 #Region "Read-Drop" 'Define Function Implemtation 
-    Private Sub UndoToolStripItem_Click(sender As Object, e As EventArgs)
+    Private Sub UndoToolStripItem_Click(sender As Object, e As EventArgs) Handles UndoToolStripMenuItem.Click, UndoToolStripButton.Click
         exeUndoRedo(True)
 
     End Sub
 
-    Private Sub RedoToolStripItem_Click(sender As Object, e As EventArgs)
+    Private Sub RedoToolStripItem_Click(sender As Object, e As EventArgs) Handles RedoToolStripMenuItem.Click, RedoToolStripButton.Click
         exeUndoRedo(False)
     End Sub
 
-    Private Sub CutToolStripItem_Click(sender As Object, e As EventArgs)
+    Private Sub CutToolStripItem_Click(sender As Object, e As EventArgs) Handles CutToolStripMenuItem.Click, CutToolStripButton.Click
 
         ' Cut is a copy followed by a delete, so the clipboard is filled before any row is
         ' cleared.
@@ -170,14 +170,14 @@ Partial Public Class ProfileForm
 
     End Sub
 
-    Private Sub CopyToolStripItem_Click(sender As Object, e As EventArgs)
+    Private Sub CopyToolStripItem_Click(sender As Object, e As EventArgs) Handles CopyToolStripMenuItem.Click, CopyToolStripButton.Click
 
         copyData()
 
         updateEnableEditMenu(getFocusGrid)
     End Sub
 
-    Private Sub PasteToolStripItem_Click(sender As Object, e As EventArgs)
+    Private Sub PasteToolStripItem_Click(sender As Object, e As EventArgs) Handles PasteToolStripMenuItem.Click, PasteToolStripButton.Click
         Dim pasteGrid As DataGridView = getFocusGrid()
         Dim intReadWrite As Integer = getTargetAreaType(pasteGrid)
 
@@ -251,12 +251,12 @@ Partial Public Class ProfileForm
 
     End Sub
 
-    Private Sub DeleteToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DeleteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteToolStripMenuItem.Click, DeleteToolStripButton.Click
 
         deleteData(True, False)
     End Sub
 
-    Private Sub InsertRowToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub InsertRowToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InsertRowToolStripMenuItem.Click
         Dim targetGrid As DataGridView = getFocusGrid()
 
         If IsNothing(targetGrid) Then
@@ -307,7 +307,7 @@ Partial Public Class ProfileForm
 
     End Sub
 
-    Private Sub DeleteRowToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DeleteRowToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteRowToolStripMenuItem.Click
 
         Dim targetGrid As DataGridView = getFocusGrid()
         If IsNothing(targetGrid) Then
@@ -339,15 +339,15 @@ Partial Public Class ProfileForm
         setGridData(selectedPageNo, GridUpdateType.DeleteRow)
     End Sub
 
-    Private Sub ConnectTreeToolStripMenuItem_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub ConnectTreeToolStripMenuItem_CheckStateChanged(sender As Object, e As EventArgs) Handles ConnectTreeToolStripMenuItem.CheckStateChanged
         SetSplitRatio()
     End Sub
 
-    Private Sub RegisterTreeToolStripMenuItem_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub RegisterTreeToolStripMenuItem_CheckStateChanged(sender As Object, e As EventArgs) Handles RegisterTreeToolStripMenuItem.CheckStateChanged
         SetSplitRatio()
     End Sub
 
-    Private Sub KoteiDatadetailsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub KoteiDatadetailsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles KoteiDatadetailsToolStripMenuItem.Click
         If GridDataCommit() = False Then
             ' The check has already flipped by the time Click runs. Flipping it back keeps the
             ' menu in step with _prfstatus when the pending edit can't be committed.
@@ -362,7 +362,7 @@ Partial Public Class ProfileForm
         setGridData(selectedPageNo, GridUpdateType.FixedParaChange)
     End Sub
 
-    Private Sub AreaCheckToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AreaCheckToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AreaCheckToolStripMenuItem.Click
 
         If GridDataCommit() = False Then
             Exit Sub
@@ -382,7 +382,7 @@ Partial Public Class ProfileForm
     End Sub
 
 
-    Private Sub SortToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SortToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SortToolStripMenuItem.Click
         If GridDataCommit() = False Then
             Exit Sub
         End If
@@ -404,11 +404,11 @@ Partial Public Class ProfileForm
         sortDlg = Nothing
 
     End Sub
-    Private Sub DataMenu_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub DataMenu_DropDownOpening(sender As Object, e As EventArgs) Handles DataMenu.DropDownOpening
         WordSizeSettingToolStripMenuItem.Enabled = Not _isCCLink
         SortToolStripMenuItem.Enabled = Not _isCCLink
     End Sub
-    Private Sub WordSizeSettingToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub WordSizeSettingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WordSizeSettingToolStripMenuItem.Click
         If GridDataCommit() = False Then
             Exit Sub
         End If
@@ -437,14 +437,14 @@ Partial Public Class ProfileForm
         wsDlg = Nothing
     End Sub
 
-    Private Sub TimUpdate_Tick(sender As Object, e As EventArgs)
+    Private Sub TimUpdate_Tick(sender As Object, e As EventArgs) Handles TimUpdate.Tick
         ' The timer is stopped first so each start gives exactly one refresh.
         TimUpdate.Stop()
         TimUpdate.Enabled = False
         setGridData(selectedPageNo, GridUpdateType.ParaTypeChange)
     End Sub
 
-    Private Sub TabPgCtl_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub TabPgCtl_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabPgCtl.SelectedIndexChanged
         ' The tab control stays hidden while the grid container moves to the new tab and is
         ' refilled.
         TabPgCtl.Visible = False
@@ -492,7 +492,7 @@ Partial Public Class ProfileForm
         sc.SplitterDistance = sc.Width \ 2
     End Sub
 
-    Private Sub SplitContainer1_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub SplitContainer1_DoubleClick(sender As Object, e As EventArgs) Handles SplitContainer1.DoubleClick
         SplitContainer1.SplitterDistance = 225
     End Sub
 

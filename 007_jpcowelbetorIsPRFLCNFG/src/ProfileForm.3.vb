@@ -721,6 +721,7 @@ Partial Public Class ProfileForm
 
         '選択された接続データの情報より、表示するD-Regの情報を取得する。
         Dim selectedRegInfo As ModelDRegInfo
+        selectedRegInfo.model = connectData.Model
         selectedRegInfo = Me.allRegInfo.Find(AddressOf selectedRegInfo.IsSameModel)
 
         ' The tree is already cleared here, so a model without a node leaves it empty, with Model

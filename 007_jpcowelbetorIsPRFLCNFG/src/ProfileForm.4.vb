@@ -338,7 +338,8 @@ Partial Public Class ProfileForm
     Private Sub addUndo(ByVal addData As UndoRedoInfomation)
         If IsNothing(UndoData) Then
             UndoData = New List(Of UndoRedoInfomation)
-        ElseIf IsNothing(RedoData) Then
+        End If
+        If IsNothing(RedoData) Then
             RedoData = New List(Of UndoRedoInfomation)
         End If
 

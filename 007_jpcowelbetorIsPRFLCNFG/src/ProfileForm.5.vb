@@ -60,6 +60,9 @@ Partial Public Class ProfileForm
         dRegSign
         dRegNo
         bitNo
+        ' Shift-bit and reverse-bit columns: the grids have none, so no cell matches them.
+        shiftBitNo
+        isReverse
     End Enum
 
     Public Enum EditControlType

@@ -15,6 +15,11 @@ Public Class ProfileSettings
         Dim ColName As String
         Dim ColWidth As Integer
         Dim DisplayIndex As Integer
+        Public ReadOnly Property ColIndex As Integer
+            Get
+                Return DisplayIndex
+            End Get
+        End Property
     End Structure
     Private _gridReadColInfo As List(Of GridColumnsInfo)
     Public Property GridReadColInfo() As List(Of GridColumnsInfo)

@@ -85,7 +85,7 @@ Public Class StatusStripMonitor
     End Function
 
     Private Sub UpdateStatus()
-        Dim resources As ComponentModel.ComponentResourceManager = New ComponentModel.ComponentResourceManager(GetType(StatusStripMonitor))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(StatusStripMonitor))
         ' A value outside the enum falls to Case Else and leaves the label's text and icon
         ' unchanged.
         Select Case _status

@@ -40,6 +40,13 @@ Namespace My.Resources
             End Set
         End Property
 
+        ' The GSD file template; PRFLCNFG data, hash, date and area list are put in its @...@ places.
+        Friend ReadOnly Property GALROTRO45F2() As String
+            Get
+                Return ResourceManager.GetString("GALROTRO45F2", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property Bar() As String
             Get
                 Return ResourceManager.GetString("Bar", resourceCulture)

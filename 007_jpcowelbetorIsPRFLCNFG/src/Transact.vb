@@ -1,0 +1,45 @@
+''' <summary>
+''' Commands and steps of the open-network board transactions that CommunicationDialog sends.
+''' </summary>
+Public Module Transact
+    Public Enum OpenNetworkBoard
+        None = 0
+        STARTNETWORK
+        STARTMODBUS
+        INITPROFILE
+        RELOAD
+        GETINF1
+        GETINF2
+        MODBUS
+        CHECKSUM
+        WRITE
+        CHIPERASE
+    End Enum
+
+    Public Enum OpenNetworkBoardSeq
+        None = 0
+        DataSet
+        AllSet
+        Trigger
+        Read
+    End Enum
+
+    ''' <summary>Who asked for a communication: the reply is routed back by this id.</summary>
+    Public Enum Source_ID
+        Commn_Dia = 0
+    End Enum
+
+    ''' <summary>Model information of the connected controller (series, grade, size, type).</summary>
+    Public Structure INF
+        Public Series As Integer
+        Public Grade As Integer
+        Public Size As Integer
+        Public Type As Integer
+    End Structure
+
+    Public Enum compare_result
+        Abort = 0
+        CompareComplete
+        CompareFailure
+    End Enum
+End Module
