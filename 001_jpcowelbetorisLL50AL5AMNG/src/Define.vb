@@ -183,7 +183,9 @@ Public Interface IL5A_MNT
         ''' Only Normal is explicit: ItiHirei = 1 and KanetuReikyaku = 2 follow implicitly, so
         ''' reordering the members changes their numbers.
         ''' </summary>
-        Enum ControlType : Normal = 0 : ItiHirei : KanetuReikyaku : End Enum
+        Enum ControlType : Normal = 0 : ItiHirei : KanetuReikyaku : IhiHirei = ItiHirei : HC = KanetuReikyaku : TIME_PROP = KanetuReikyaku : End Enum
+        ''' <summary>ループ(ScaleMax などの添字)</summary>
+        Enum TE_CTL : CTL_L1 = 0 : CTL_L2 = 1 : End Enum
         Public Model As String
         Public RunStop As Integer
         Public CAM As Integer

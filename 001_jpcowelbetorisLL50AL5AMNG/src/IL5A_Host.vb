@@ -78,7 +78,7 @@ Partial Public Interface IL5A_Host
     ''' <summary>通信要求を作る(CommExecTypeの Index 番目のモードから)</summary>
     Function GetCommunicationRequestCommand(ByVal CommExecType As IL5A_Host.CommExecType, ByVal SourceID As IL5A_Host.CommSourceIDType) As IL5A_Host.uCommRequest
     ''' <summary>CommExecTypeの各レジスタのキー名からD レジスタ番号などを設定する</summary>
-    Sub SetCommunicationAddress(ByRef CommExecType As IL5A_Host.CommExecType, Optional ByVal IsCommunicationDialog As Boolean = False)
+    Sub SetCommunicationAddress(ByRef CommExecType As IL5A_Host.CommExecType, Optional ByVal IsCommunicationDialog As Boolean = False, Optional ByVal DLLVersion As String = "", Optional ByVal dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.None, Optional ByVal dRegList As List(Of IL5A_Host.DRegisterInfo) = Nothing)
     ''' <summary>受信データ(2バイト/レジスタ、ビッグエンディアン)をCommListのnData/fData/Dataに展開する</summary>
     Sub ExchangeRecvData(ByRef CommList() As IL5A_Host.CommList, ByVal byteData() As Byte)
     ''' <summary>通信中か</summary>
@@ -120,27 +120,28 @@ Partial Public Interface IL5A_Host
 
     ''' <summary>通信の種類(要求テーブルの添字)</summary>
     Enum CommunicationTypes
-        COM = 0
-        COMRead
-        S_R
-        S_RRead
-        AutoMan
-        RemoteLocal
-        RemoteLocalRead
-        AutoTuningCommand
-        AutoTuningRead
-        Rstl1
-        CommandParameter
-        CommandParameterRead
-        CommandParameterWrite
-        ChangeTrendCycleCommand
-        CommDRMRegister
-        DataSettingListInput
-        DP_ParamSettingWindowOpen
-        TuningWindowOpen
-        TuningWindowClose
-        TuningWindowDataSetRead
-        TuningWindowDataSetWrite
+        ' 値は応答の SourceId_Kbn に返り、モニタ(006)は要求テーブルの添字 + 5 として受け取る
+        TuningWindowOpen = 5
+        ChangeTrendCycleCommand = 6
+        TuningWindowClose = 7
+        CommandParameter = 8
+        CommDRMRegister = 9
+        TuningWindowDataSetRead = 10
+        TuningWindowDataSetWrite = 11
+        S_R = 12
+        COM = 13
+        Rstl1 = 14
+        RemoteLocal = 15
+        AutoTuningCommand = 16
+        CommandParameterWrite = 17
+        S_RRead = 18
+        COMRead = 19
+        AutoMan = 20
+        RemoteLocalRead = 21
+        AutoTuningRead = 22
+        CommandParameterRead = 23
+        DP_ParamSettingWindowOpen = 25
+        DataSettingListInput = 26
     End Enum
 
     ''' <summary>通信結果コード(正常は1000)</summary>
@@ -235,6 +236,8 @@ Partial Public Interface IL5A_Host
         Public DataType As TE_PARA_TYPE
         Public DP As Integer
         Public IsFloat As Boolean
+        ''' <summary>小数点位置の種類(DP はこれから求める)</summary>
+        Public TE_PARA_DP As TE_PARA_DP
         Public nData As Integer
         Public fData As Single
         Public Data As String
@@ -382,6 +385,10 @@ Partial Public Interface IL5A_Host
         ''' <summary>不明(指定なしと同じ扱い)</summary>
         Unknown = None
         [NOTHING] = None
+        ''' <summary>モニタ(006)が使う系列名</summary>
+        mdlNetDLLMainUP = UP5x
+        mdlNetDLLMainUP_4G = UP3x
+        mdlNetDLLMainCS = UT5x
     End Enum
 
     ''' <summary>パラメータの小数点位置の種類</summary>
