@@ -100,6 +100,13 @@ Public Interface IL5A_LLP
         Dupulicate          '多重定義されてる
         MethodError         '本体に含まれないメソッドがあるなど
         LimitOver           'パラメータ数上限
+        ' The names the parameter-table plug-in uses, given the values of the members above.
+        NO_ERROR = None
+        LOAD_DLL_FAILED = NotLoad
+        BAD_HASH_VALUE = NotMatchHashCode
+        SameDLL = Dupulicate
+        LOAD_FUNC_FAILED = MethodError
+        NotImport = LimitOver
     End Enum
     ''' <summary>
     ''' パラメータDLLをインポートした時のエラー結果コンテナ

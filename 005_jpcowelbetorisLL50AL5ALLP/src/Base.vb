@@ -244,7 +244,7 @@ Public Class Base
         ' GetIMPDLLDelegate pick a series-specific delegate type and export. Several entries point
         ' at the same export with different byte sizes. For example, @84 is 21 four-byte
         ' arguments, @88 is 22 and @92 is 23.
-        Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UT3J", "_PAR_IsValidityMSCode@84")
+        Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UT3J", "_PAR_IsValidityMSCode@96")
         Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UT3J", GetType(Decrela.IMP_PAR_IsValidityMSCode_UT3J))
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UM3", "_PAR_IsValidityMSCode@84")
         Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UM3", GetType(Decrela.IMP_PAR_IsValidityMSCode_UM3))
@@ -265,7 +265,7 @@ Public Class Base
     ''' </summary>
     ''' <param name="x_dllType">DLLの種類。</param>
     ''' <returns>DLLの種類。</returns>
-    Public Function GetDLLType(Optional ByVal x_dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.None) As IL5A_Host.DLLType
+    Public Function GetDLLType(Optional ByVal x_dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.None) As IL5A_Host.DLLType Implements IL5A_LLP.GetDLLType
         ' Precedence is: an explicit argument, then TmpDLLType, then DefaultDLLType. None is never
         ' returned unless the default is also None.
         Dim usedDllType As IL5A_Host.DLLType = x_dllType
@@ -1803,7 +1803,7 @@ Public Class Base
     ''' <param name="DLLVersion">追加するバージョン</param>
     ''' <returns>成否</returns>        
     ''' <remarks></remarks>
-    Public Function AddSpecialNPTPAR_LIST(ByVal DLLType As IL5A_Host.DLLType, ByVal DLLVersion As String) As Boolean
+    Public Function AddSpecialNPTPAR_LIST(ByVal DLLType As IL5A_Host.DLLType, ByVal DLLVersion As String) As Boolean Implements IL5A_LLP.AddSpecialNPTPAR_LIST
         ' The SP lists are Shared members of Decrela. A version added here is visible to every
         ' Base instance for the rest of the process, and ImportCustomParameterDLL does not remove
         ' it. The method returns False for a duplicate or for an unsupported series, so the caller
@@ -1940,6 +1940,9 @@ Public Class Base
         ' The caller's list is sorted in place, so the order is fixed. That order decides which
         ' ten libraries are kept and which duplicate is reported.
         pathList.Sort()
+        If IsNothing(Me._dllNameSeriesList) OrElse IsNothing(Me._dllNameSeriesList.DLLNameSeries) Then
+            Me._dllNameSeriesList.Initialize()
+        End If
         For Each path In pathList
             Dim fileName As String = System.IO.Path.GetFileName(path).ToLower()
             Dim dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.None

@@ -1,0 +1,508 @@
+/*
+ * Stand-in for a native parameter-table library (stubs/ParameterTable).
+ *
+ * The real per-series, per-version table libraries cannot be had. This small shared library
+ * does their work for one table: it exports the PAR_* / PTN_* functions that part 005's Decrela
+ * calls (argument forms as in Decrela's IMP_* delegate types), holds a handful of parameter
+ * definitions (key names, marks, types, limits, selections, menus, D-register numbers) and
+ * stores what PAR_SetParameter / PTN_SetParameter set (per pattern and segment for the latter).
+ * It is installed as <TableFolder>/UT5xPAR10401.dll (an ELF .so under that name; dlopen does
+ * not mind the extension). Built by partable.targets (imported by tests/LLP.Tests) with cc.
+ *
+ * Strings marked LPWStr in the delegates are UTF-16 (uint16_t); the others are UTF-8 char.
+ * Return value: 0 = success, 1 = failure (unknown number, out of range, ...).
+ */
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+#include <stdint.h>
+
+#ifdef _WIN32
+#define API __declspec(dllexport) int __stdcall
+#else
+#define API __attribute__((visibility("default"))) int
+#endif
+
+typedef uint16_t wchar16;
+
+enum { T_SEL = 0, T_NUM = 1, T_STR = 8 };           /* PAR_GetType values */
+enum { A_PAR = 1, A_PTN = 2, A_SEG = 3 };            /* PAR_GetArea: parameter, pattern, segment */
+enum { RO = 1 };                                     /* flags: read only */
+
+typedef struct {
+    const char *key, *sign, *name, *unit;
+    int type, area, size, dp, dpsrc;  /* dpsrc: 1 = decimal point follows PNO_PV_DP_L1 */
+    double lower, upper;
+    const char *init;
+    int dreg, loop, irelay, flags;
+    const char *sels;                 /* "item|disp;item|disp..." for values lower, lower+1, ... */
+    int sheet, menu, group, level;    /* position on the parameter screens */
+} Param;
+
+static const Param P[] = {
+ {"PNO_SYS_MODEL", "MODEL", "Model", "", T_SEL, A_PAR, 2, 0, 0, 1, 2, "1", 0, 0, 0, RO, "UT55A|UT55A;UT52A|UT52A", 0, 0, 0, 0},
+ {"PNO_PARA_VER", "P.VER", "Parameter table version", "", T_STR, A_PAR, 8, 0, 0, 0, 0, "R1.04.01", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_CTLMD", "CTLMD", "Control mode", "", T_SEL, A_PAR, 2, 0, 0, 1, 4, "1", 5101, 0, 0, 0, "SINGLE|Single-loop control;CAS|Cascade control;CAS2|Cascade control 2;2LP|Dual-loop control", 1, 3, 1, 0},
+ {"PNO_SMP", "SMP", "Control period", "", T_SEL, A_PAR, 2, 0, 0, 0, 2, "0", 5102, 0, 0, 0, "50|50 ms;100|100 ms;200|200 ms", 1, 3, 1, 2},
+ {"PNO_PRG_PTN_MAX", "PTN.MX", "Number of patterns", "", T_NUM, A_PAR, 2, 0, 0, 1, 30, "30", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_PRG_SEG_MAX", "SEG.MX", "Number of segments", "", T_NUM, A_PAR, 2, 0, 0, 1, 99, "99", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_PV_L1", "PV", "Process value (loop 1)", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "0", 2003, 1, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_CSP_L1", "SP", "Target setpoint (loop 1)", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "0", 2004, 1, 0, 0, NULL, 1, 1, 1, 0},
+ {"PNO_OUT_L1", "OUT", "Control output (loop 1)", "%", T_NUM, A_PAR, 2, 1, 0, -50, 1050, "0", 2005, 1, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_SPNO_L1", "SPNO", "Target setpoint number", "", T_NUM, A_PAR, 2, 0, 0, 1, 8, "1", 2301, 1, 0, 0, NULL, 1, 1, 1, 0},
+ {"PNO_PIDNO_L1", "PIDNO", "PID number", "", T_NUM, A_PAR, 2, 0, 0, 1, 8, "1", 2302, 1, 0, 0, NULL, 1, 1, 1, 0},
+ {"PNO_A_M_L1", "A/M", "Automatic/manual (loop 1)", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 2101, 1, 1, 0, "AUTO|Automatic;MAN|Manual", 1, 1, 1, 0},
+ {"PNO_AT_L1", "AT", "Auto-tuning (loop 1)", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 2102, 1, 2, 0, "OFF|Off;ON|On", 1, 1, 1, 0},
+ {"PNO_P_L1_P1", "P", "Proportional band", "%", T_NUM, A_PAR, 2, 1, 0, 1, 9999, "50", 3001, 1, 0, 0, NULL, 1, 1, 2, 0},
+ {"PNO_I_L1_P1", "I", "Integral time", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "240", 3002, 1, 0, 0, NULL, 1, 1, 2, 0},
+ {"PNO_D_L1_P1", "D", "Derivative time", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "60", 3003, 1, 0, 0, NULL, 1, 1, 2, 0},
+ {"PNO_PV_RH_L1", "RH", "PV range upper limit", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "10000", 5201, 1, 0, 0, NULL, 1, 3, 1, 0},
+ {"PNO_PV_RL_L1", "RL", "PV range lower limit", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "0", 5202, 1, 0, 0, NULL, 1, 3, 1, 0},
+ {"PNO_PV_DP_L1", "SDP", "PV decimal point position", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "1", 5203, 1, 0, 0, "0|0;1|0.0;2|0.00;3|0.000;4|0.0000", 1, 3, 1, 2},
+ {"PNO_PV_UNI_L1", "UNIT", "PV unit", "", T_SEL, A_PAR, 2, 0, 0, 0, 2, "1", 5204, 1, 0, 0, "-|No unit;C|degC;F|degF", 1, 3, 1, 0},
+ {"PNO_AL1_SEL_L1", "AL1", "Alarm 1 type", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "1", 4001, 1, 0, 0, "OFF|Off;PH|PV high limit;PL|PV low limit;DH|Deviation high limit;DL|Deviation low limit", 1, 2, 1, 0},
+ {"PNO_A1_L1", "A1", "Alarm 1 setpoint", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "10000", 4002, 1, 3, 0, NULL, 1, 2, 1, 0},
+ {"PNO_PTN_PNAME", "PNAME", "Pattern name", "", T_STR, A_PTN, 20, 0, 0, 0, 0, "", 0, 0, 0, 0, NULL, 2, 1, 1, 0},
+ {"PNO_PTN_SSP1", "SSP", "Starting target setpoint", "", T_NUM, A_PTN, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 1, 1, 0},
+ {"PNO_SEG_TMRT", "TM.RT", "Segment time or ramp rate", "", T_SEL, A_PTN, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "TIME|Segment time;RATE|Ramp rate", 2, 1, 1, 0},
+ {"PNO_SEG_TSP", "TSP", "Final target setpoint", "", T_NUM, A_SEG, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 1, 2, 0},
+ {"PNO_SEG_TIME", "TIME", "Segment time", "s", T_NUM, A_SEG, 2, 0, 0, 0, 59999, "65535", 0, 1, 0, 0, NULL, 2, 1, 2, 0},
+};
+#define NPAR ((int)(sizeof(P) / sizeof(P[0])))
+#define PAT(p) (P[p].area != A_PAR)
+
+typedef struct { const char *name; int sheet, menu; } Menu;
+static const Menu M[] = {
+    {"PNO_MENU_OPE", 1, 1}, {"PNO_MENU_ALARM", 1, 2}, {"PNO_MENU_SETUP", 1, 3}, {"PNO_MENU_PROG", 2, 1},
+};
+#define NMENU ((int)(sizeof(M) / sizeof(M[0])))
+
+typedef struct { int start, end; const char *g1, *g2, *g3; } RegRow;
+static const RegRow R[] = {
+    {2001, 2400, "Process data", "Loop 1", "Operation"},
+    {3001, 3999, "PID", "Loop 1", "PID group 1"},
+    {4001, 4999, "Alarm", "Loop 1", "Alarm setpoints"},
+    {5001, 5999, "Setup", "Input", "Control"},
+};
+#define NROW ((int)(sizeof(R) / sizeof(R[0])))
+
+static const char *RES[] = {"UT55A", "UT52A"};   /* resource type 0: model names */
+
+/* ---- stored values ---- */
+#define VLEN 64
+static char val[NPAR][VLEN];
+typedef struct { int p, ptn, seg; char v[VLEN]; } SegVal;
+#define NSEG 4096
+static SegVal seg[NSEG];
+static int nseg, inited, langid = 9;
+
+static void init_values(void)
+{
+    for (int i = 0; i < NPAR; i++) snprintf(val[i], VLEN, "%s", P[i].init);
+    nseg = 0;
+    inited = 1;
+}
+
+/* parameter index from a 1-based parameter number, -1 if unknown */
+static int idx(int pno)
+{
+    if (!inited) init_values();
+    return (pno >= 1 && pno <= NPAR) ? pno - 1 : -1;
+}
+
+static char *ptn_slot(int p, int ptn, int sg, int create)
+{
+    if (P[p].area == A_PTN) sg = 1;
+    for (int i = 0; i < nseg; i++)
+        if (seg[i].p == p && seg[i].ptn == ptn && seg[i].seg == sg) return seg[i].v;
+    if (!create || nseg >= NSEG) return NULL;
+    seg[nseg].p = p; seg[nseg].ptn = ptn; seg[nseg].seg = sg;
+    snprintf(seg[nseg].v, VLEN, "%s", P[p].init);
+    return seg[nseg++].v;
+}
+
+static const char *get_val(int p, int ptn, int sg)
+{
+    if (!PAT(p)) return val[p];
+    const char *s = ptn_slot(p, ptn, sg, 0);
+    return s ? s : P[p].init;
+}
+
+static void put(char *dst, const char *src) { strcpy(dst, src ? src : ""); }
+
+static void wput(wchar16 *dst, const char *src)
+{
+    while (src && *src) *dst++ = (unsigned char)*src++;
+    *dst = 0;
+}
+
+/* n-th (0-based) selection of a parameter: item and display text */
+static int sel_at(int p, int n, char *item, char *disp)
+{
+    const char *s = P[p].sels;
+    if (!s || n < 0) return 0;
+    for (; n > 0; n--) { s = strchr(s, ';'); if (!s) return 0; s++; }
+    const char *bar = strchr(s, '|'), *end = strchr(s, ';');
+    if (!end) end = s + strlen(s);
+    if (item) { memcpy(item, s, bar - s); item[bar - s] = 0; }
+    if (disp) { memcpy(disp, bar + 1, end - bar - 1); disp[end - bar - 1] = 0; }
+    return 1;
+}
+
+/* all display texts as 'A'@'B'@'C' */
+static void sel_list(int p, char *out)
+{
+    char d[128];
+    out[0] = 0;
+    for (int n = 0; sel_at(p, n, NULL, d); n++) {
+        if (n) strcat(out, "@");
+        strcat(out, "'"); strcat(out, d); strcat(out, "'");
+    }
+}
+
+/* 0 when the data is a valid value of the parameter */
+static int limit_check(int p, const char *data)
+{
+    if (!data) return 1;
+    if (P[p].type == T_STR) return strlen(data) <= (size_t)P[p].size ? 0 : 1;
+    char *end;
+    double v = strtod(data, &end);
+    while (*end == ' ') end++;
+    if (end == data || *end) return 1;
+    if (P[p].type == T_SEL && v != (long)v) return 1;
+    return (v >= P[p].lower && v <= P[p].upper) ? 0 : 1;
+}
+
+static int set_val(int p, const char *data, int ptn, int sg)
+{
+    if (!data) return 1;
+    char *dst = PAT(p) ? ptn_slot(p, ptn, sg, 1) : val[p];
+    if (!dst) return 1;
+    snprintf(dst, VLEN, "%s", data);
+    while (*dst && dst[strlen(dst) - 1] == ' ') dst[strlen(dst) - 1] = 0;
+    return 0;
+}
+
+static int find_by(const char *s, int by_sign)
+{
+    if (!inited) init_values();
+    for (int i = 0; s && i < NPAR; i++)
+        if (strcmp(by_sign ? P[i].sign : P[i].key, s) == 0) return i;
+    return -1;
+}
+
+static int dp_of(int p)
+{
+    int dpp = find_by("PNO_PV_DP_L1", 0);
+    return P[p].dpsrc ? atoi(val[dpp]) : P[p].dp;
+}
+
+static int details(int p, char *sign, wchar16 *name, char *data, char *unit, char *key, char *dcu,
+                   double *up, double *low, int *f_up, int *f_para, int *f_ld, int *f_st, int *f_dbg,
+                   int *f_mnt, int *f_prof, int *canw, char *attr, int ptn, int sg)
+{
+    put(sign, P[p].sign); wput(name, P[p].name); put(data, get_val(p, ptn, sg)); put(unit, P[p].unit);
+    put(key, P[p].key); put(dcu, P[p].sign);
+    *up = P[p].upper; *low = P[p].lower;
+    int w = !(P[p].flags & RO);
+    *f_up = w; *f_para = P[p].sheet != 0; *f_ld = *f_st = P[p].dreg != 0; *f_dbg = *f_mnt = 1;
+    *f_prof = PAT(p); *canw = w && P[p].dreg != 0;
+    sprintf(attr, "0x%02X", P[p].level);
+    return 0;
+}
+
+static int menu_find(int sheet, int menu, int pattern)
+{
+    for (int i = 0; i < NMENU; i++)
+        if (M[i].sheet == sheet && M[i].menu == menu && (strcmp(M[i].name, "PNO_MENU_PROG") == 0) == pattern) return i;
+    return -1;
+}
+
+static int menu_info(int m, char *name, int *num, int *groups, int *first, int *atr)
+{
+    if (m < 0) return 1;
+    *num = 0; *groups = 0; *first = 0; *atr = 0;
+    for (int i = 0; i < NPAR; i++) {
+        if (P[i].sheet != M[m].sheet || P[i].menu != M[m].menu) continue;
+        if (!*num) *first = i + 1;
+        (*num)++;
+        if (P[i].group > *groups) *groups = P[i].group;
+    }
+    if (name) put(name, M[m].name);
+    return 0;
+}
+
+static int menu_by_name(const char *name, int pattern, int *sheet, int *menu, int *num, int *groups, int *first, int *atr)
+{
+    for (int m = 0; name && m < NMENU; m++)
+        if (strcmp(M[m].name, name) == 0 && menu_find(M[m].sheet, M[m].menu, pattern) == m) {
+            *sheet = M[m].sheet; *menu = M[m].menu;
+            return menu_info(m, NULL, num, groups, first, atr);
+        }
+    return 1;
+}
+
+/* screenIndex-th (1-based) parameter shown in a group at the display level */
+static int para_on_screen(int sheet, int menu, int group, int level, int screenIndex, int pattern,
+                          int *pindex, char *name, int *attr)
+{
+    if (!inited) init_values();
+    if (menu_find(sheet, menu, pattern) < 0) return 1;
+    for (int i = 0, n = 0; i < NPAR; i++) {
+        if (P[i].sheet != sheet || P[i].menu != menu || P[i].group != group || P[i].level > level) continue;
+        if (++n == screenIndex) { *pindex = i + 1; put(name, P[i].key); *attr = P[i].level; return 0; }
+    }
+    return 1;
+}
+
+/* ================= PAR_* ================= */
+
+API PAR_SetInitializeDLL(void) { init_values(); return 0; }
+
+API PAR_CheckFileName(void) { return 0; }
+
+API PAR_SetLanguageID(int id, const char *name)
+{
+    (void)name;
+    if (id != 9 && id != 17) return 1;   /* English, Japanese */
+    langid = id;
+    return 0;
+}
+
+API PAR_GetParameterNoByName(const char *key, int *pno) { int p = find_by(key, 0); *pno = p + 1; return p < 0; }
+API PAR_GetParameterNoBySign(const char *sign, int *pno) { int p = find_by(sign, 1); *pno = p + 1; return p < 0; }
+
+API PAR_GetType(int pno, int *t) { int p = idx(pno); if (p < 0) return 1; *t = P[p].type; return 0; }
+API PAR_GetArea(int pno, int *a) { int p = idx(pno); *a = p < 0 ? 0 : P[p].area; return p < 0; }
+API PAR_GetSize(int pno, int *s) { int p = idx(pno); *s = p < 0 ? 0 : P[p].size; return p < 0; }
+API PAR_GetLoop(int pno, int *l) { int p = idx(pno); if (p < 0) return 1; *l = P[p].loop; return 0; }
+API PAR_GetDp(int pno, int *t) { int p = idx(pno); if (p < 0) return 1; *t = P[p].dpsrc; return 0; }
+API PAR_GetDPReal(int pno, int *dp) { int p = idx(pno); if (p < 0) return 1; *dp = dp_of(p); return 0; }
+
+API PAR_GetDRegNo(int pno, int *s, int *e)
+{
+    int p = idx(pno);
+    if (p < 0 || !P[p].dreg) return 1;
+    *s = *e = P[p].dreg;
+    return 0;
+}
+
+API PAR_GetIRelayNo(int pno, int *r)
+{
+    int p = idx(pno);
+    if (p < 0 || !P[p].irelay) return 1;
+    *r = P[p].irelay - 1;
+    return 0;
+}
+
+API PAR_GetParaNoByIRelayNo(int r, int *pno, int *rd, int *wr, int *bit)
+{
+    if (!inited) init_values();
+    *pno = 65535;
+    for (int i = 0; i < NPAR; i++)
+        if (P[i].irelay && P[i].irelay == r) {
+            *pno = i + 1; *rd = 1; *wr = !(P[i].flags & RO); *bit = 0;
+            return 0;
+        }
+    return 1;
+}
+
+API PAR_GetParaNoByDRegNo(int d, int *pno, int *vis, int *rd, int *wr, int *fl)
+{
+    if (!inited) init_values();
+    *pno = 65535;
+    for (int i = 0; i < NPAR; i++)
+        if (P[i].dreg && P[i].dreg == d) {
+            *pno = i + 1; *vis = 1; *rd = 1; *wr = !(P[i].flags & RO); *fl = 0;
+            return 0;
+        }
+    return 1;
+}
+
+API PAR_GetDRegisterMapInfo(int row, int *s, int *e, int *disp, wchar16 *g1, wchar16 *g2, wchar16 *g3, int *fl, int *isd)
+{
+    if (row < 1 || row > NROW) return 1;
+    const RegRow *r = &R[row - 1];
+    *s = r->start; *e = r->end; *disp = 1; *fl = 0; *isd = 1;
+    wput(g1, r->g1); wput(g2, r->g2); wput(g3, r->g3);
+    return 0;
+}
+
+API PAR_GetLimitParaNo(int *s, int *e) { *s = 1; *e = NPAR; return 0; }
+
+API PAR_GetLimitValue(int pno, double *up, double *low)
+{
+    int p = idx(pno);
+    if (p < 0) return 1;
+    *up = P[p].upper; *low = P[p].lower;
+    return 0;
+}
+
+API PAR_GetInitValue(int pno, char *v, int *t)
+{
+    int p = idx(pno);
+    if (p < 0) return 1;
+    put(v, P[p].init); *t = P[p].type;
+    return 0;
+}
+
+API PAR_GetUnitReal(int pno, char *u) { int p = idx(pno); if (p < 0) return 1; put(u, P[p].unit); return 0; }
+
+API PAR_GetParameter(int pno, char *data) { int p = idx(pno); if (p < 0) return 1; put(data, get_val(p, 1, 1)); return 0; }
+API PAR_SetParameter(int pno, const char *data) { int p = idx(pno); return p < 0 ? 1 : set_val(p, data, 1, 1); }
+API PAR_IsNotLimitPara(int pno, const char *data) { int p = idx(pno); return p < 0 ? 1 : limit_check(p, data); }
+
+API PAR_IsNotSkipPara(int pno, int atb, int level)
+{
+    int p = idx(pno);
+    (void)atb;
+    if (p < 0) return 1;
+    return P[p].level > level ? 0 : 1;   /* 0: skipped (not shown at this level) */
+}
+
+API PAR_GetParameterDetails(int pno, char *sign, wchar16 *name, char *data, char *unit, char *key, char *dcu,
+                            double *up, double *low, int *f_up, int *f_para, int *f_ld, int *f_st, int *f_dbg,
+                            int *f_mnt, int *f_prof, int *canw, char *attr)
+{
+    int p = idx(pno);
+    if (p < 0) return 1;
+    return details(p, sign, name, data, unit, key, dcu, up, low, f_up, f_para, f_ld, f_st, f_dbg, f_mnt, f_prof, canw, attr, 1, 1);
+}
+
+API PAR_GetSelectionName(int pno, int sno, char *item, wchar16 *disp)
+{
+    int p = idx(pno);
+    char it[128], list[2048];
+    if (p < 0 || P[p].type != T_SEL || !sel_at(p, sno - (int)P[p].lower, it, NULL)) return 1;
+    put(item, it);
+    sel_list(p, list);
+    if (disp) wput(disp, list);
+    return 0;
+}
+
+API PAR_GetSelectionName_NoLimit(int pno, int sno, char *item, wchar16 *disp) { return PAR_GetSelectionName(pno, sno, item, disp); }
+
+API PAR_GetDispSelection(int pno, wchar16 *disp)
+{
+    int p = idx(pno);
+    char list[2048];
+    if (p < 0 || P[p].type != T_SEL) return 1;
+    sel_list(p, list);
+    wput(disp, list);
+    return 0;
+}
+
+API PAR_GetSelectionFiducial(int pno, int *f)
+{
+    int p = idx(pno);
+    if (p < 0 || P[p].type != T_SEL) return 1;
+    *f = (int)P[p].lower;
+    return 0;
+}
+
+API PAR_GetResorceInfo(int type, int index, wchar16 *v)
+{
+    if (type != 0 || index < 0 || index >= (int)(sizeof(RES) / sizeof(RES[0]))) return 1;
+    wput(v, RES[index]);
+    return 0;
+}
+
+/* decimal point sources: index 0 is PNO_PV_DP_L1 (dp type 1 takes its value from source 1) */
+API PAR_GetDpSourceInfo(int i, int *pno, int *dreg, int *t, int *s1, int *s2, int *s3, int *s4, int *s5,
+                        int *s6, int *s7, int *s8, int *s9, int *s10)
+{
+    int p = find_by("PNO_PV_DP_L1", 0);
+    if (i != 0) return 1;
+    *pno = p + 1; *dreg = P[p].dreg; *t = 1;
+    *s1 = p + 1; *s2 = *s3 = *s4 = *s5 = *s6 = *s7 = *s8 = *s9 = *s10 = 0;
+    return 0;
+}
+
+API PAR_GetDpRealWithSource(int t, int s1, int s2, int s3, int s4, int s5, int s6, int s7, int s8, int s9, int s10, int *dp)
+{
+    (void)s2; (void)s3; (void)s4; (void)s5; (void)s6; (void)s7; (void)s8; (void)s9; (void)s10;
+    if (t == 0) { *dp = 0; return 0; }
+    if (t != 1) return 1;
+    *dp = s1;
+    return 0;
+}
+
+/* MS code check: the model (1 = UT55A, 2 = UT52A) and the special codes 0..9 */
+API PAR_IsValidityMSCode(int mstype, int msmodel, int t1, int t2, int t3, int guide, int fixed, int o1, int o2, int ret,
+                         int rspdi, int lps, int hba, int e1, int e2, int e3, int e4, int pwr, int step, int treat,
+                         const int *toku, int mdl)
+{
+    (void)mstype; (void)t1; (void)t2; (void)t3; (void)guide; (void)fixed; (void)o1; (void)o2; (void)ret; (void)rspdi;
+    (void)lps; (void)hba; (void)e1; (void)e2; (void)e3; (void)e4; (void)pwr; (void)step; (void)treat; (void)mdl;
+    if (msmodel != 1 && msmodel != 2) return 1;
+    for (int i = 0; toku && i < 7; i++)
+        if (toku[i] < 0 || toku[i] > 9) return 1;
+    return 0;
+}
+
+API PAR_GetMenuInfoByIndex(int sheet, int menu, char *name, int *num, int *groups, int *first, int *atr)
+{
+    return menu_info(menu_find(sheet, menu, 0), name, num, groups, first, atr);
+}
+
+API PAR_GetMenuInfoByName(const char *name, int *sheet, int *menu, int *num, int *groups, int *first, int *atr)
+{
+    return menu_by_name(name, 0, sheet, menu, num, groups, first, atr);
+}
+
+API PAR_GetParaInfoByScreen(int sheet, int menu, int group, int level, int screenIndex, int *pindex, char *name, int *attr, int cancel)
+{
+    (void)cancel;
+    return para_on_screen(sheet, menu, group, level, screenIndex, 0, pindex, name, attr);
+}
+
+/* ================= PTN_* (pattern and segment numbers 1..99 come last) ================= */
+
+API PTN_GetParameter(int pno, char *data, int ptn, int sg) { int p = idx(pno); if (p < 0) return 1; put(data, get_val(p, ptn, sg)); return 0; }
+API PTN_SetParameter(int pno, const char *data, int inc, int ptn, int sg) { int p = idx(pno); (void)inc; return p < 0 ? 1 : set_val(p, data, ptn, sg); }
+API PTN_IsNotLimitPara(int pno, const char *data, int ptn, int sg) { (void)ptn; (void)sg; return PAR_IsNotLimitPara(pno, data); }
+API PTN_GetDPReal(int pno, int *dp, int ptn, int sg) { (void)ptn; (void)sg; return PAR_GetDPReal(pno, dp); }
+API PTN_GetUnitReal(int pno, char *u, int ptn, int sg) { (void)ptn; (void)sg; return PAR_GetUnitReal(pno, u); }
+API PTN_GetLimitValue(int pno, double *up, double *low, int ptn, int sg) { (void)ptn; (void)sg; return PAR_GetLimitValue(pno, up, low); }
+
+API PTN_GetSelectionName(int pno, int sno, char *item, wchar16 *disp, int ptn, int sg)
+{
+    (void)ptn; (void)sg;
+    return PAR_GetSelectionName(pno, sno, item, disp);
+}
+
+API PTN_GetParameterDetails(int pno, char *sign, wchar16 *name, char *data, char *unit, char *key, char *dcu,
+                            double *up, double *low, int *f_up, int *f_para, int *f_ld, int *f_st, int *f_dbg,
+                            int *f_mnt, int *f_prof, int *canw, char *attr, int ptn, int sg)
+{
+    int p = idx(pno);
+    if (p < 0) return 1;
+    return details(p, sign, name, data, unit, key, dcu, up, low, f_up, f_para, f_ld, f_st, f_dbg, f_mnt, f_prof, canw, attr, ptn, sg);
+}
+
+API PTN_GetMenuInfoByIndex(int sheet, int menu, char *name, int *num, int *groups, int *first, int *atr)
+{
+    return menu_info(menu_find(sheet, menu, 1), name, num, groups, first, atr);
+}
+
+API PTN_GetMenuInfoByName(const char *name, int *sheet, int *menu, int *num, int *groups, int *first, int *atr)
+{
+    return menu_by_name(name, 1, sheet, menu, num, groups, first, atr);
+}
+
+API PTN_GetParaInfoByScreen(int sheet, int menu, int group, int level, int screenIndex, int *pindex, char *name, int *attr, int cancel)
+{
+    (void)cancel;
+    return para_on_screen(sheet, menu, group, level, screenIndex, 1, pindex, name, attr);
+}
+
+/* Custom-import hash: the stand-in has no key, so it reports its own type and version with an
+ * empty hash, and part 005's import refuses it. */
+API L5AGetHash(const char *data, char *hash, int *type, char *version)
+{
+    (void)data;
+    hash[0] = 0;
+    *type = 0;
+    strcpy(version, "R1.04.01");
+    return 0;
+}
