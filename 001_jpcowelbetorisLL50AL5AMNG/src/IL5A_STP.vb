@@ -83,6 +83,16 @@ Public Interface IL5A_STP
         OnePatternDownload
         AllPatternDownload
         FullDownload
+        ' Names the step editor (part 002) uses.
+        ADD = MakePattern
+        ADD_PATTERN
+        SEGTOTAL = PatternCopy
+        LOAD_PATTERN_OTHER = OnePatternRead
+        EEPROM_LARGE = AllPatternRead
+        DOWNLOAD_PATTERN_OTHER = OnePatternUpload
+        LOAD_PATTERN_ALL_OTHER = AllPatternUpload
+        DOWNLOAD_PATTERN_ALL = OnePatternDownload
+        DOWNLOAD_PATTERN_ALL_OTHER = AllPatternDownload
     End Enum
 
     Enum SegCheckType
@@ -95,6 +105,13 @@ Public Interface IL5A_STP
         OnePatternDownload
         AllPatternDownload
         AllDownload
+        ' Names the step editor (part 002) uses.
+        LOAD_PATTERN = OnePatternRead
+        LOAD_PATTERN_INCLUDE_SEG0 = AllPatternRead
+        UPLOAD_PATTERN = OnePatternUpload
+        LOAD_PATTERN_OTHER = AllPatternUpload
+        DOWNLOAD_PATTERN_ALL = OnePatternDownload
+        DOWNLOAD_PATTERN = AllPatternDownload
     End Enum
 
     Class L5A_DataStep
@@ -807,6 +824,29 @@ Public Interface IL5A_STP
             ComparePatternLL50A
             DelPatternLL50A
             ComparePatternFile_Kobetsu
+            ' Names the pattern select dialog (part 002) uses.
+            TRENDCOMPARE
+            FILESAVE = OnePatternFileSave
+            FILEREAD = OnePatternFileRead
+            ALL_FILESAVE = AllPatternFileSave
+            ALL_FILEREAD = AllPatternFileRead
+            COMPARE = ComparePatternFile
+            CSVFILESAVE = CSVPatternFileSave
+            PAINT_PTN = PrintPattern
+            PAINT = PrintPattern
+            PREVIEW = PrintPreviewPattern
+            ADD = AddPattern
+            PtnSelCheck = AddPattern
+            DEL = DelPattern
+            PtnSelDelete = DelPattern
+            COPY = CopyPattern
+            PtnSelCopy = CopyPattern
+            OneUPLOAD = OneUploadPattern
+            UPLOAD = AllUploadPattern
+            OneDOWNLOAD = OneDownloadPattern
+            DOWNLOAD = AllDownloadPattern
+            ComPareUploadPattern = ComparePatternLL50A
+            DEL_LL50A = DelPatternLL50A
 
         End Enum
 

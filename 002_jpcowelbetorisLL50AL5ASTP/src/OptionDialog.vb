@@ -1,7 +1,6 @@
 Option Explicit On
 Option Strict Off
 
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_STP
 
 ''' <summary>
 ''' Dialog for editing four pattern colours. PatternSettings must be assigned before the form loads,

@@ -1,6 +1,4 @@
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_PAR
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_STP
 Imports System.Text
 
 Partial Public Class StepForm

@@ -1,5 +1,4 @@
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG.CL5A_PAR
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG.CL5A_Host
 

@@ -1,10 +1,7 @@
 Option Explicit On
-Option Strict On
 
 #Region "Imports"
 
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_STP
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_PAR
 
 #End Region
 
