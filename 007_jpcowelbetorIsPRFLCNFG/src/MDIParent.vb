@@ -41,7 +41,9 @@ Partial Public Class MDIParent
         Dim culture As CultureInfo
 
         '// カレントフォルダを設定(システムフォルダがカレントフォルダとなる場合、問題がおきるため)
-        IO.Directory.SetCurrentDirectory(Environment.GetFolderPath(Environment.SpecialFolder.System))
+        ' Where the system has no such folder (Mono) the current folder stays as it is.
+        Dim systemFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.System)
+        If Not String.IsNullOrEmpty(systemFolder) Then IO.Directory.SetCurrentDirectory(systemFolder)
 
         _property = New PRFProperty()
         _property.Load()
@@ -123,7 +125,11 @@ Partial Public Class MDIParent
         Dim ts As ToolStrip = ToolStrip
         ' Revert first so the previous child's items are removed. With no active child, only the
         ' main tool strip remains.
-        ToolStripManager.RevertMerge(ts)
+        Try
+            ToolStripManager.RevertMerge(ts)
+        Catch ex As ArgumentNullException
+            ' Mono throws here when nothing was merged yet; .NET does nothing then.
+        End Try
 
         If IsNothing(Me.ActiveMdiChild) Then
             Exit Sub
