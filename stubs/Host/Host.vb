@@ -40,6 +40,7 @@ Partial Public Class Host
     Public Sub New(ByVal target As String)
         _target = target.Trim().ToUpperInvariant()
         InitializeComponent()
+        InstallParameterTables()
         _llp = LoadPlugin(Of IL5A_LLP)("L5A_LLP")
         If _llp IsNot Nothing Then
             Dim models As New IL5A_Host.ModelDLLReference
@@ -83,6 +84,14 @@ Partial Public Class Host
     End Sub
 
 #Region "Plug-ins"
+    ''' <summary>Copies the parameter tables shipped next to the exe (UT5xPAR10401.dll ...) into the Table folder, as an installer would.</summary>
+    Private Sub InstallParameterTables()
+        For Each table As String In IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*PAR?????.dll")
+            Dim target As String = IO.Path.Combine(_folderInfo.TableFolder, IO.Path.GetFileName(table))
+            If Not IO.File.Exists(target) OrElse IO.File.GetLastWriteTimeUtc(target) < IO.File.GetLastWriteTimeUtc(table) Then IO.File.Copy(table, target, True)
+        Next
+    End Sub
+
     ''' <summary>
     ''' Creates the plug-in class implementing T from jp.co.welbetor.is.LL50A.&lt;part&gt;.dll (or
     ''' jpcowelbetorisLL50A&lt;part without _&gt;.dll) next to this exe; Nothing if it is not there.
@@ -437,7 +446,7 @@ Partial Public Class Host
     End Sub
 
     ''' <summary>
-    ''' Which patterns hold segments (a segment is in use when its PNO_SEG_TIME is not 0);
+    ''' Which patterns hold segments (segment 1's PNO_SEG_TIME is not 65535, the unused mark);
     ''' SegNum gets the number of flags (PNO_PRG_PTN_MAX).
     ''' </summary>
     Public Function GetPTN_USE(ByVal DLLVersion As String, Optional ByRef SegNum As String = "", Optional ByVal PatternCount As Integer = 0) As Boolean() Implements IL5A_Host.GetPTN_USE
@@ -452,7 +461,7 @@ Partial Public Class Host
         If PAR_GetParameterNoByName("PNO_SEG_TIME", timePno, DLLVersion) Then
             For p As Integer = 1 To maxPattern
                 Dim time As String = String.Empty
-                used(p - 1) = PTN_GetParameter(timePno, time, DLLVersion, IL5A_Host.DLLType.None, p, 1) AndAlso Val(time) <> 0
+                used(p - 1) = PTN_GetParameter(timePno, time, DLLVersion, IL5A_Host.DLLType.None, p, 1) AndAlso time.Trim() <> "65535"
             Next
         End If
         SegNum = used.Length.ToString()
