@@ -147,23 +147,17 @@ Partial Public Class Decrela
     End Function
 
     Public Function R10401_PAR_GetMenuInfoByIndex(ByVal sheetNo As Integer, ByVal menuIndex As Integer, ByRef menuName As String, ByRef paramNum As Integer, ByRef groupNum As Integer, ByRef paramNo As Integer, ByRef dispAtr As Integer) As Integer
-        Dim a() As Object = {sheetNo, menuIndex, menuName, paramNum, groupNum, paramNo, dispAtr}
-        R10401_PAR_GetMenuInfoByIndex = UT5x_R10401("PAR_GetMenuInfoByIndex", GetType(IMP_PAR_GetMenuInfoByIndex), a)
-        menuName = CStr(a(2)) : paramNum = CInt(a(3)) : groupNum = CInt(a(4)) : paramNo = CInt(a(5)) : dispAtr = CInt(a(6))
+        Return MenuInfoByIndex("PAR_GetMenuInfoByIndex", GetType(IMP_PAR_GetMenuInfoByIndex), sheetNo, menuIndex, menuName, paramNum, groupNum, paramNo, dispAtr)
     End Function
 
     Public Function R10401_PAR_GetMenuInfoByName(ByVal menuName As String, ByRef sheetNo As Integer, ByRef menuIndex As Integer, ByRef paramNum As Integer, ByRef groupNum As Integer, ByRef paramNo As Integer, ByRef dispAtr As Integer) As Integer
-        Dim a() As Object = {menuName, sheetNo, menuIndex, paramNum, groupNum, paramNo, dispAtr}
-        R10401_PAR_GetMenuInfoByName = UT5x_R10401("PAR_GetMenuInfoByName", GetType(IMP_PAR_GetMenuInfoByName), a)
-        sheetNo = CInt(a(1)) : menuIndex = CInt(a(2)) : paramNum = CInt(a(3)) : groupNum = CInt(a(4)) : paramNo = CInt(a(5)) : dispAtr = CInt(a(6))
+        Return MenuInfoByName("PAR_GetMenuInfoByName", GetType(IMP_PAR_GetMenuInfoByName), menuName, sheetNo, menuIndex, paramNum, groupNum, paramNo, dispAtr)
     End Function
 
     Public Function R10401_PAR_GetParaInfoByScreen(ByVal sheetNo As Integer, ByVal menuIndex As Integer, ByVal groupNum As Integer, ByVal displayLevel As Integer _
                                                   , ByVal screenParaIndex As Integer, ByRef paramIndex As Integer, ByRef paramName As String _
                                                   , ByRef attrbute As Integer, ByVal cancel_skipcheck As Integer) As Integer
-        Dim a() As Object = {sheetNo, menuIndex, groupNum, displayLevel, screenParaIndex, paramIndex, paramName, attrbute, cancel_skipcheck}
-        R10401_PAR_GetParaInfoByScreen = UT5x_R10401("PAR_GetParaInfoByScreen", GetType(IMP_PAR_GetParaInfoByScreen), a)
-        paramIndex = CInt(a(5)) : paramName = CStr(a(6)) : attrbute = CInt(a(7))
+        Return ParaInfoByScreen("PAR_GetParaInfoByScreen", GetType(IMP_PAR_GetParaInfoByScreen), sheetNo, menuIndex, groupNum, displayLevel, screenParaIndex, paramIndex, paramName, attrbute, cancel_skipcheck)
     End Function
 
     Public Function R10401_PAR_GetParaNoByDRegNo(ByVal DRegNo As Integer, ByRef paramNo As Integer, ByRef isCommVisible As Integer, ByRef isRead As Integer, ByRef isWrite As Integer, ByRef isFloat As Integer) As Integer
@@ -219,15 +213,11 @@ Partial Public Class Decrela
     End Function
 
     Public Function R10401_PAR_GetSelectionName(ByVal pno As Integer, ByVal sno As Integer, ByRef sname As String, ByRef dispselection As String) As Integer
-        Dim a() As Object = {pno, sno, sname, dispselection}
-        R10401_PAR_GetSelectionName = UT5x_R10401("PAR_GetSelectionName", GetType(IMP_PAR_GetSelectionName), a)
-        sname = CStr(a(2)) : dispselection = CStr(a(3))
+        Return SelectionName("PAR_GetSelectionName", GetType(IMP_PAR_GetSelectionName), pno, sno, sname, dispselection)
     End Function
 
     Public Function R10401_PAR_GetSelectionName_NoLimit(ByVal pno As Integer, ByVal sno As Integer, ByRef sname As String, ByRef dispselection As String) As Integer
-        Dim a() As Object = {pno, sno, sname, dispselection}
-        R10401_PAR_GetSelectionName_NoLimit = UT5x_R10401("PAR_GetSelectionName_NoLimit", GetType(IMP_PAR_GetSelectionName_NoLimit), a)
-        sname = CStr(a(2)) : dispselection = CStr(a(3))
+        Return SelectionName("PAR_GetSelectionName_NoLimit", GetType(IMP_PAR_GetSelectionName_NoLimit), pno, sno, sname, dispselection)
     End Function
 
     Public Function R10401_PAR_GetSize(ByVal pno As Integer, ByRef paraSize As Integer) As Integer
@@ -287,23 +277,17 @@ Partial Public Class Decrela
     End Function
 
     Public Function R10401_PTN_GetMenuInfoByIndex(ByVal sheetNo As Integer, ByVal menuIndex As Integer, ByRef menuName As String, ByRef paramNum As Integer, ByRef groupNum As Integer, ByRef paramNo As Integer, ByRef dispAtr As Integer) As Integer
-        Dim a() As Object = {sheetNo, menuIndex, menuName, paramNum, groupNum, paramNo, dispAtr}
-        R10401_PTN_GetMenuInfoByIndex = UT5x_R10401("PTN_GetMenuInfoByIndex", GetType(IMP_PTN_GetMenuInfoByIndex), a)
-        menuName = CStr(a(2)) : paramNum = CInt(a(3)) : groupNum = CInt(a(4)) : paramNo = CInt(a(5)) : dispAtr = CInt(a(6))
+        Return MenuInfoByIndex("PTN_GetMenuInfoByIndex", GetType(IMP_PTN_GetMenuInfoByIndex), sheetNo, menuIndex, menuName, paramNum, groupNum, paramNo, dispAtr)
     End Function
 
     Public Function R10401_PTN_GetMenuInfoByName(ByRef menuName As String, ByRef sheetNo As Integer, ByRef menuIndex As Integer, ByRef paramNum As Integer, ByRef groupNum As Integer, ByRef paramNo As Integer, ByRef dispAtr As Integer) As Integer
-        Dim a() As Object = {menuName, sheetNo, menuIndex, paramNum, groupNum, paramNo, dispAtr}
-        R10401_PTN_GetMenuInfoByName = UT5x_R10401("PTN_GetMenuInfoByName", GetType(IMP_PTN_GetMenuInfoByName), a)
-        sheetNo = CInt(a(1)) : menuIndex = CInt(a(2)) : paramNum = CInt(a(3)) : groupNum = CInt(a(4)) : paramNo = CInt(a(5)) : dispAtr = CInt(a(6))
+        Return MenuInfoByName("PTN_GetMenuInfoByName", GetType(IMP_PTN_GetMenuInfoByName), menuName, sheetNo, menuIndex, paramNum, groupNum, paramNo, dispAtr)
     End Function
 
     Public Function R10401_PTN_GetParaInfoByScreen(ByVal sheetNo As Integer, ByVal MenuIndex As Integer, ByVal groupNum As Integer, ByVal DisplayLevel As Integer _
                                                   , ByVal screenParaIndex As Integer, ByRef paramIndex As Integer, ByRef paramName As String _
                                                   , ByRef attrbute As Integer, ByVal cancel_skipcheck As Integer) As Integer
-        Dim a() As Object = {sheetNo, MenuIndex, groupNum, DisplayLevel, screenParaIndex, paramIndex, paramName, attrbute, cancel_skipcheck}
-        R10401_PTN_GetParaInfoByScreen = UT5x_R10401("PTN_GetParaInfoByScreen", GetType(IMP_PTN_GetParaInfoByScreen), a)
-        paramIndex = CInt(a(5)) : paramName = CStr(a(6)) : attrbute = CInt(a(7))
+        Return ParaInfoByScreen("PTN_GetParaInfoByScreen", GetType(IMP_PTN_GetParaInfoByScreen), sheetNo, menuIndex, groupNum, displayLevel, screenParaIndex, paramIndex, paramName, attrbute, cancel_skipcheck)
     End Function
 
     Public Function R10401_PTN_GetParameter(ByVal pno As Integer, ByRef pData As String, ByVal a_Ptnno As Integer, ByVal a_Segno As Integer) As Integer
@@ -343,6 +327,34 @@ Partial Public Class Decrela
     End Function
 
 #End Region
+
+    ' PAR_ と PTN_ (または _NoLimit) で同じ引数の形の呼び出し。関数名とデリゲート型を受け取る。
+
+    Private Shared Function MenuInfoByIndex(ByVal functionName As String, ByVal delegateType As Type, ByVal sheetNo As Integer, ByVal menuIndex As Integer, ByRef menuName As String, ByRef paramNum As Integer, ByRef groupNum As Integer, ByRef paramNo As Integer, ByRef dispAtr As Integer) As Integer
+        Dim a() As Object = {sheetNo, menuIndex, menuName, paramNum, groupNum, paramNo, dispAtr}
+        MenuInfoByIndex = UT5x_R10401(functionName, delegateType, a)
+        menuName = CStr(a(2)) : paramNum = CInt(a(3)) : groupNum = CInt(a(4)) : paramNo = CInt(a(5)) : dispAtr = CInt(a(6))
+    End Function
+
+    Private Shared Function MenuInfoByName(ByVal functionName As String, ByVal delegateType As Type, ByVal menuName As String, ByRef sheetNo As Integer, ByRef menuIndex As Integer, ByRef paramNum As Integer, ByRef groupNum As Integer, ByRef paramNo As Integer, ByRef dispAtr As Integer) As Integer
+        Dim a() As Object = {menuName, sheetNo, menuIndex, paramNum, groupNum, paramNo, dispAtr}
+        MenuInfoByName = UT5x_R10401(functionName, delegateType, a)
+        sheetNo = CInt(a(1)) : menuIndex = CInt(a(2)) : paramNum = CInt(a(3)) : groupNum = CInt(a(4)) : paramNo = CInt(a(5)) : dispAtr = CInt(a(6))
+    End Function
+
+    Private Shared Function ParaInfoByScreen(ByVal functionName As String, ByVal delegateType As Type, ByVal sheetNo As Integer, ByVal menuIndex As Integer, ByVal groupNum As Integer, ByVal displayLevel As Integer _
+                                             , ByVal screenParaIndex As Integer, ByRef paramIndex As Integer, ByRef paramName As String _
+                                             , ByRef attrbute As Integer, ByVal cancel_skipcheck As Integer) As Integer
+        Dim a() As Object = {sheetNo, menuIndex, groupNum, displayLevel, screenParaIndex, paramIndex, paramName, attrbute, cancel_skipcheck}
+        ParaInfoByScreen = UT5x_R10401(functionName, delegateType, a)
+        paramIndex = CInt(a(5)) : paramName = CStr(a(6)) : attrbute = CInt(a(7))
+    End Function
+
+    Private Shared Function SelectionName(ByVal functionName As String, ByVal delegateType As Type, ByVal pno As Integer, ByVal sno As Integer, ByRef sname As String, ByRef dispselection As String) As Integer
+        Dim a() As Object = {pno, sno, sname, dispselection}
+        SelectionName = UT5x_R10401(functionName, delegateType, a)
+        sname = CStr(a(2)) : dispselection = CStr(a(3))
+    End Function
 
     ''' <summary>GetParameterDetails の結果(args の 1-17)を ByRef の引数へ写す。</summary>
     Private Shared Sub CopyDetails(ByVal a() As Object, ByRef pSign As String, ByRef pName As String, ByRef pData As String, ByRef pUnit As String, ByRef pKeyName As String, ByRef pDCUName As String _
