@@ -1,7 +1,5 @@
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG.FST
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_MNT
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class RegisterTuning

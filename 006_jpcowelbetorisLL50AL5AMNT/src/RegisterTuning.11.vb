@@ -2,8 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_MNT
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 Partial Public Class RegisterTuning
 	Inherits System.Windows.Forms.Form
 

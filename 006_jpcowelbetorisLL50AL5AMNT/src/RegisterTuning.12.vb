@@ -87,6 +87,7 @@ Partial Public Class RegisterTuning
         Abort
         DPParamRead
         KahenRegister_Copy
+        SpecifiedTrend_01 = KoteiRegister
     End Enum
 
 #End Region

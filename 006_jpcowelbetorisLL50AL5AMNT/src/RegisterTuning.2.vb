@@ -349,7 +349,7 @@ Partial Public Class RegisterTuning
             AddressOf CommunicationIntervalChanged
 
         'アイドル開始時
-        AddHandler Application.Idle, AddressOf OnIaIdle
+        AddHandler Application.Idle, AddressOf Application_Idle
 
         PreData = New PreviewData
         ' Each of these gets two elements, indices 0 and 1.

@@ -411,9 +411,9 @@ Partial Public Class RegisterTuning
             '対象のアドレスが見つかると設定値テーブルに設定
             '-----------------------------------------------------
             Dim i As Integer = CommExecType.Index
-            ' Only read replies are copied into the address list. A write reply returns True
-            ' without changing any data.
-            If CommExecType._CommMode(i).CommFuncCode = IL5A_Host.CommFuncCode.Read Then
+            ' Only read replies (Read, TrendMsgRead) are copied into the address list. A write reply
+            ' returns True without changing any data.
+            If CommExecType._CommMode(i).CommFuncCode = IL5A_Host.CommFuncCode.Read OrElse CommExecType._CommMode(i).CommFuncCode = IL5A_Host.CommFuncCode.TrendMsgRead Then
                 'パラメータ設定
                 MyOwner.Host.ExchangeRecvData(CommExecType._CommMode(i).AdrList, CommReceive.byteRecvData)
             End If
@@ -518,7 +518,7 @@ Partial Public Class RegisterTuning
                             '範囲内に入っているか判定
                             If UInt16.TryParse(CommReceiveDataString, u16) = False Then
                                 MyOwner.NeptuneMsgBox(My.Resources.MSG_N_INPUTERR, MsgBoxStyle.Exclamation)
-                                _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0) = _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0)
+                                _CommExecType(Base.COMM_DATASET_WINDOW_OPEN)._CommMode(0).AdrList(0) = _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0)
                                 If _DataSetWindow_IsRun = True Then
                                     '通信要求の発行 
                                     CommRequest = MyOwner.Host.GetCommunicationRequestCommand(_CommExecType(Base.COMM_DATASET_WINDOW_OPEN), IL5A_Host.CommSourceIDType.SelfForm)
@@ -559,7 +559,7 @@ Partial Public Class RegisterTuning
 
                             If setErr = True Then
                                 MyOwner.NeptuneMsgBox(My.Resources.MSG_N_INPUTERR, MsgBoxStyle.Exclamation)
-                                _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0) = _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0)
+                                _CommExecType(Base.COMM_DATASET_WINDOW_OPEN)._CommMode(0).AdrList(0) = _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0)
                                 If _DataSetWindow_IsRun = True Then
                                     '通信要求の発行 
                                     CommRequest = MyOwner.Host.GetCommunicationRequestCommand(_CommExecType(Base.COMM_DATASET_WINDOW_OPEN), IL5A_Host.CommSourceIDType.SelfForm)
@@ -574,7 +574,7 @@ Partial Public Class RegisterTuning
                             '範囲内に入っているか判定
                             If Int16.TryParse(CommReceiveDataString, s16) = False Then
                                 MyOwner.NeptuneMsgBox(My.Resources.MSG_N_INPUTERR, MsgBoxStyle.Exclamation)
-                                _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0) = _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0)
+                                _CommExecType(Base.COMM_DATASET_WINDOW_OPEN)._CommMode(0).AdrList(0) = _CommExecType(Base.COMM_DATASET_WINDOW_WRITE)._CommMode(0).AdrList(0)
                                 If _DataSetWindow_IsRun = True Then
                                     '通信要求の発行 
                                     CommRequest = MyOwner.Host.GetCommunicationRequestCommand(_CommExecType(Base.COMM_DATASET_WINDOW_OPEN), IL5A_Host.CommSourceIDType.SelfForm)

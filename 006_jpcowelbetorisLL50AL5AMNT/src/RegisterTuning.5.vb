@@ -376,11 +376,11 @@ Partial Public Class RegisterTuning
                 ' PNO_CTLMD arrives later in the same reply, the check uses the previous mode.
                 Case "PNO_UP_A_M_L1"
                     If CheckCascadeType(TuningData.CtrlMode) = False Then
-                        commReceive_windowopen_ComboBox(ComboBoxAutoMan, Param(TE_ENHANCED_PARAM_TYPE.PCNO_CAM), CommList(Num).nData)
+                        commReceive_windowopen_ComboBox(ComboboxCAM, Param(TE_ENHANCED_PARAM_TYPE.PCNO_CAM), CommList(Num).nData)
                     End If
                 Case "PNO_UP_A_M_L2"
                     If CheckCascadeType(TuningData.CtrlMode) Then
-                        commReceive_windowopen_ComboBox(ComboBoxAutoMan, Param(TE_ENHANCED_PARAM_TYPE.PCNO_CAM), CommList(Num).nData)
+                        commReceive_windowopen_ComboBox(ComboboxCAM, Param(TE_ENHANCED_PARAM_TYPE.PCNO_CAM), CommList(Num).nData)
                     End If
                 Case Else
                     ' The locals passed here are handed to the loop-info and fixed-register setup

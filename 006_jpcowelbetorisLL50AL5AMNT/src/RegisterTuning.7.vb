@@ -1,6 +1,4 @@
 Imports System.Resources
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_MNT
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 Imports jp.co.welbetor.[is].LL50A.L5A_MNT.LL50ACommon
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
 
@@ -13,10 +11,6 @@ Partial Public Class RegisterTuning
 
 #Region "変数宣言"
 
-    ''' <summary>
-    ''' Rows 2 and 3 hold the 11 scale labels of loop 0 and loop 1.
-    ''' </summary>
-    Private _lbl()() As Label
 
 #End Region
 

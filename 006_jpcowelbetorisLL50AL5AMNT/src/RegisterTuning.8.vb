@@ -1,7 +1,6 @@
 Partial Public Class RegisterTuning
     Inherits System.Windows.Forms.Form
 
-    Private _lbl()() As Label
 
 #Region "BarGraph描画"
     ''' <summary>
@@ -495,7 +494,7 @@ Partial Public Class RegisterTuning
                             AllString = String.Empty
                             ' The comma in the format pattern splits date and time into the Date
                             ' and Time columns.
-                            AllString = Format(TrendData(j).GetTime(), "yyyy/MM/dd,HH:mm:ss")
+                            AllString = Format(TrendData(j).GetTime, "yyyy/MM/dd,HH:mm:ss")
 
                             AllString = AllString & ","         'セパレータ保存
 

@@ -361,8 +361,8 @@ Partial Public Class RegisterTuning
         Me.DataGridView_Kotei.RowHeadersVisible = False
 
         Me.DataGridView_Kotei.Rows.Clear()
-        ' Five rows of four registers give 20 slots per grid.
-        Me.DataGridView_Kotei.Rows.Add(5)
+        ' Six rows of four registers give the RegisterMax (24) slots per grid.
+        Me.DataGridView_Kotei.Rows.Add(RegisterMax \ 4)
         Me.DataGridView_Kotei.AllowUserToResizeColumns = False
         Me.DataGridView_Kotei.AllowUserToResizeRows = False
 
@@ -387,7 +387,7 @@ Partial Public Class RegisterTuning
         Me.DataGridView_Kahen.RowHeadersVisible = False
 
         Me.DataGridView_Kahen.Rows.Clear()
-        Me.DataGridView_Kahen.Rows.Add(5)
+        Me.DataGridView_Kahen.Rows.Add(RegisterMax \ 4)
 
 
         Me.DataGridView_Kahen.ClearSelection()
@@ -434,7 +434,6 @@ Partial Public Class RegisterTuning
 
         With _CommExecType(CType(Commtype, Integer))._CommMode(0)
             AddressListIndex = 0
-            Array.Resize(.AdrList, .AdrList.Length + 1)
         End With
 
         If (Grid.Equals(DataGridView_Kotei)) Then

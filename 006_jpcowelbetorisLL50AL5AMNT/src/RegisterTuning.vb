@@ -1,5 +1,3 @@
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_MNT
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_General
 
 Partial Public Class RegisterTuning
@@ -563,7 +561,7 @@ Partial Public Class RegisterTuning
 
     Private Sub RegisterTuning_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         'Hostに通知
-        If _myOwner.Host.GetRegisterMenuChecked() Then _myOwner.Host.set_VisibleWindow(TypeSubWindow.RegisterMonitor, True)
+        If _myOwner.Host.GetRegisterMenuChecked() Then _myOwner.Host.VisibleWindow(TypeSubWindow.RegisterMonitor) = True
         _ActivateWindow = True
 
     End Sub
