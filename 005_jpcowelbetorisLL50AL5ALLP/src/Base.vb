@@ -243,7 +243,7 @@ Public Class Base
         ' The entries with a series suffix are never called by that name. They let
         ' GetIMPDLLDelegate pick a series-specific delegate type and export. Several entries point
         ' at the same export with different byte sizes. For example, @84 is 21 four-byte
-        ' arguments, @88 is 22 and @92 is 23.
+        ' arguments, @88 is 22, @92 is 23 and @96 is 24.
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UT3J", "_PAR_IsValidityMSCode@96")
         Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UT3J", GetType(Decrela.IMP_PAR_IsValidityMSCode_UT3J))
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UM3", "_PAR_IsValidityMSCode@84")
