@@ -8,6 +8,7 @@ Imports System.Runtime.InteropServices
 ' 属性値を変更してください。
 
 ' アセンブリ属性の値を確認します。
+<Assembly: AssemblyTitle("L5A_PAR パラメータ画面")>
 
 ' ComVisible を false に設定すると、その型はこのアセンブリ内で COM コンポーネントから 
 ' 参照不可能になります。 COM からこのアセンブリ内の型にアクセスする場合は、

@@ -1,7 +1,6 @@
 Option Explicit On 
 Imports System.Linq
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_PAR
 
 Partial Public Class Base
     Implements IL5A_PAR
@@ -30,7 +29,7 @@ Partial Public Class Base
 
         ' The groupCount argument is always overwritten here. If this test fails, Nothing is
         ' returned and RFlg stays False.
-        If UBound(Parameter(intsheetCnt).menuPara) > mIndex AndAlso Not (Parameter(intsheetCnt).menuPara(mIndex).paraInfo Is Nothing) Then
+        If UBound(Parameter(intsheetCnt).menuPara) >= mIndex AndAlso Not (Parameter(intsheetCnt).menuPara(mIndex).paraInfo Is Nothing) Then
             '----------------------------------------
             '選択メニューのタブ数とグループ番号最大数を取得する
             groupCount = GetTabGroupCount(Parameter(intsheetCnt).menuPara(mIndex).MenuName, Parameter(intsheetCnt).menuPara(mIndex).GroupNum, RFlg, _dllVersion)
@@ -96,13 +95,13 @@ Partial Public Class Base
     ''' パラメータ画面表示
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub ShowCustom(ByVal Index As Integer)
+    Public Sub ShowCustom(ByVal Index As Integer) Implements IL5A_PAR.ShowCustom
         '画面表示中フラグセット
         _isexecute_custom = True
 
         ' A second call reuses the open window and only switches its index and reloads.
         If IsNothing(_customDisp) Then
-            If Not _host.AddSubWindow(IL5A_Host.TypeSubWindow.PAR, Nothing) Then
+            If Not _host.AddSubWindow(IL5A_Host.TypeSubWindow.CustomDisp, Nothing) Then
                 Exit Sub
             End If
 
@@ -140,7 +139,7 @@ Partial Public Class Base
     ''' パラメータ画面表示
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub Show()
+    Public Sub Show() Implements IL5A_PAR.Show
         '画面表示中フラグセット
         _isexecute = True
 
@@ -442,7 +441,7 @@ Partial Public Class Base
                 isGroup = True
 
                 _host.PAR_GetParameterNoByName("PNO_PIDGRP_L1", pno, DLLVersion)
-                _host.PAR_GetParameter(pno, groupCount, _dllVersion)
+                _host.PAR_GetParameter(pno, groupCount, DLLVersion)
 
                 _host.PAR_GetParameterNoByName(ParaPIDGNum(i), groupPno, DLLVersion)
                 _host.PAR_GetParameter(groupPno, groupMaxStr, DLLVersion)

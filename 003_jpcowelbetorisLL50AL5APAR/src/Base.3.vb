@@ -1,5 +1,4 @@
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_PAR
 
 Partial Public Class Base
     Implements jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_PAR
@@ -173,7 +172,7 @@ Partial Public Class Base
 
         If backColor = _irelayBackcolor Or backColor = _dregbackcolor Then
             'データの貼付
-            dgv(1, row).Selected = True
+            dgv.CurrentCell = dgv(1, row)
             ' Puts the sign into the editing control and sends Enter, so the dropped value goes
             ' through the same CellValidating conversion, limit check and write as typed input.
             ' TextEditCtrl must refer to the control that BeginEdit opens.
@@ -206,7 +205,7 @@ Partial Public Class Base
                     If txtBox IsNot Nothing Then
 
                         txtBox.AutoCompleteMode = AutoCompleteMode.SuggestAppend
-                        txtBox.AutoCompleteSource = AutoCompleteSource.CustomSource
+                        txtBox.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
 
                         Dim autoCompleteSource As New AutoCompleteStringCollection
                         Dim autoCompleteCandidateList As String() = Nothing

@@ -1,5 +1,4 @@
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_PAR
 
 Partial Public Class Base
     Implements IL5A_PAR
@@ -355,8 +354,7 @@ Partial Public Class Base
             intWritedGCnt = intGroupCnt 'グループ機能対応
             gParaInfoSave = gParaInfo 'グループ機能対応
             RFlgSave = GroupRFlg
-            ' intSystemCnt is reset to the saved system index, not the current one.
-            intSystemCnt = intWSystemCnt 'グループ機能対応
+            intWSystemCnt = intSystemCnt 'グループ機能対応
             SystemFlgSave = systemFlg 'グループ機能対応
 
             blnLoopflg = True 'グループ機能対応

@@ -44,10 +44,6 @@ Partial Public Class Base : Implements IL5A_PAR
 
 #Region "ウィザード"
 
-    Public Event AbortWizard(ByVal sender As Object, ByVal e As IL5A_PAR.AbortWizardEventArgs) Implements IL5A_PAR.AbortWizard
-    Public Event SaveWizard(ByVal sender As Object, ByVal e As IL5A_PAR.SaveWizardEventArgs) Implements IL5A_PAR.SaveWizard
-    Public Event SynchronizeParameterDLL(ByVal sender As Object, _
-                              ByVal e As System.EventArgs) Implements IL5A_PAR.SynchronizeParameterDLL
     Public Event PrintParameterGroup As IL5A_PAR.PrintParameterGroupEventHandler Implements IL5A_PAR.PrintParameterGroup
     Public _WizardSave As Boolean
     Public _WizardSaveResult As Boolean
@@ -660,7 +656,7 @@ Partial Public Class Base : Implements IL5A_PAR
 
                     gParaInfoSave = gParaInfo
                     RFlgSave = RFlg
-                    MIdx = intWSystemCnt
+                    intWSystemCnt = MIdx
                     SystemFlgSave = intDispLevlSw
                     blnLoopflg = True
                     '' Modify 印刷中断の終了Pageより開始 2011/08/1 
@@ -764,7 +760,7 @@ Partial Public Class Base : Implements IL5A_PAR
 
                 gParaInfoSave = gParaInfo
                 RFlgSave = RFlg
-                MIdx = intWSystemCnt
+                intWSystemCnt = MIdx
                 SystemFlgSave = intDispLevlSw
                 blnLoopflg = True
                 '' Modify 印刷中断の終了Pageより開始 2011/08/1 

@@ -159,6 +159,7 @@ Public Class CustomDisp
 #Region ":: plublic メソッド"
     Public Sub New()
         InitializeComponent()
+        InitializeItemAreas()
         AddHandler DataGridView1.CellEndEdit, AddressOf DataGridView1_CellEndEdit
     End Sub
 
@@ -611,7 +612,7 @@ Public Class CustomDisp
         If _initialized = False Then Return
         If IsNothing(paraInfo) Then Return
         If e.RowIndex < 0 Then Return
-        If e.RowIndex > paraInfo.Length Then Return
+        If e.RowIndex >= paraInfo.Length Then Return
         Dim MouseOnItem As Boolean
         Dim MouseMoveItems As CUSTOMDISP_INFO
         Dim KeyName As String

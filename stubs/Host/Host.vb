@@ -146,6 +146,7 @@ Partial Public Class Host
                 _par.DataParameter = New IL5A_PAR.L5A_DataParameter
                 _par.L5AStatus = _status
                 _par.LEVL_PARA = IL5A_Host.LEVL_PARAMETER.CONF_LEVL_ADVANCE
+                ConfigureParameterWindow()
                 If _target = "PAR" Then _par.Show() Else _par.ShowCustom(0)
             Case "LAD", "LADMONITOR", "LADDEBUG"
                 _lad = LoadPlugin(Of IL5A_LAD)("L5A_LAD")
@@ -511,7 +512,7 @@ Partial Public Class Host
         Return _llp IsNot Nothing AndAlso _llp.PAR_GetParameter(pno, pData, DLLVersion, dllType)
     End Function
 
-    Public Function PAR_GetParameterDetails(ByVal pno As Integer, ByRef pSign As String, ByRef pName As String, ByRef pData As String, ByRef pUnit As String, ByRef pKeyName As String, ByRef pDCUName As String, ByRef pUpper As Double, ByRef pLower As Double, ByRef Flg_UpDate As Integer, ByRef Flg_Para As Integer, ByRef Flg_LadLD As Integer, ByRef Flg_LadST As Integer, ByRef Flg_Dbg As Integer, ByRef Flg_Mnt As Integer, ByRef Flg_Profile As Integer, ByRef CanWriteDreg As Integer, ByRef pAttr As Integer, Optional ByVal DLLVersion As String = "", Optional ByVal dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.None) As Boolean Implements IL5A_Host.PAR_GetParameterDetails
+    Public Function PAR_GetParameterDetails(ByVal pno As Integer, ByRef pSign As String, Optional ByRef pName As String = "", Optional ByRef pData As String = "", Optional ByRef pUnit As String = "", Optional ByRef pKeyName As String = "", Optional ByRef pDCUName As String = "", Optional ByRef pUpper As Double = 0, Optional ByRef pLower As Double = 0, Optional ByRef Flg_UpDate As Integer = 0, Optional ByRef Flg_Para As Integer = 0, Optional ByRef Flg_LadLD As Integer = 0, Optional ByRef Flg_LadST As Integer = 0, Optional ByRef Flg_Dbg As Integer = 0, Optional ByRef Flg_Mnt As Integer = 0, Optional ByRef Flg_Profile As Integer = 0, Optional ByRef CanWriteDreg As Integer = 0, Optional ByRef pAttr As Integer = 0, Optional ByVal DLLVersion As String = "", Optional ByVal dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.None) As Boolean Implements IL5A_Host.PAR_GetParameterDetails
         Return _llp IsNot Nothing AndAlso _llp.PAR_GetParameterDetails(pno, pSign, pName, pData, pUnit, pKeyName, pDCUName, pUpper, pLower, Flg_UpDate, Flg_Para, Flg_LadLD, Flg_LadST, Flg_Dbg, Flg_Mnt, Flg_Profile, CanWriteDreg, pAttr, DLLVersion, dllType)
     End Function
 
