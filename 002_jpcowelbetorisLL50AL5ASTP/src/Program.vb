@@ -292,7 +292,7 @@ Partial Public Class StepForm
                 rowIndex = DataGridViewSTAT.Rows.Add(paraInfo(index).ParaDispName, "", paraInfo(index).ParaUnit, paraInfo(index).ParaMark)
                 DataGridViewSTAT.Rows(rowIndex).HeaderCell.Value = paraInfo(index).ParaMark
 
-                DispSetValueSTAT(paraInfo(index), index)
+                DispSetValueSTAT(paraInfo(index), rowIndex)
             End If
         Next
 

@@ -353,14 +353,14 @@ Partial Public Class StepForm
             Return selectTimeEvent2(iSegNo, iTimeEventNo)
         End If
 
-        Tof_str = "SEG_TOF"
+        Tof_str = "PNO_SEG_TOF"
         Tof_str_ = Tof_str + iTimeEventNo.ToString
         MyOwner.Host.PAR_GetParameterNoByName(Tof_str_, Pno1, PARA_VER)
         MyOwner.Host.PTN_GetParameter(Pno1, tmpstr, PARA_VER, , _ptnInfo.CurrentPattern, iSegNo)
 
         TOF_data = Integer.Parse(tmpstr)
 
-        Ton_str = "SEG_TON"
+        Ton_str = "PNO_SEG_TON"
         Ton_str_ = Ton_str + iTimeEventNo.ToString
         MyOwner.Host.PAR_GetParameterNoByName(Ton_str_, Pno1, PARA_VER)
         MyOwner.Host.PTN_GetParameter(Pno1, tmpstr, PARA_VER, , _ptnInfo.CurrentPattern, iSegNo)
@@ -425,14 +425,14 @@ Partial Public Class StepForm
 
         SEG_T = Integer.Parse(tmpstr)
 
-        Tof_str = "SEG_TOF"
+        Tof_str = "PNO_SEG_TOF"
         Tof_str_ = Tof_str + iTimeEventNo.ToString
         MyOwner.Host.PAR_GetParameterNoByName(Tof_str_, Pno1, PARA_VER)
         MyOwner.Host.PTN_GetParameter(Pno1, tmpstr, PARA_VER, , _ptnInfo.CurrentPattern, iSegNo)
 
         TOF_data = Integer.Parse(tmpstr)
 
-        Ton_str = "SEG_TON"
+        Ton_str = "PNO_SEG_TON"
         Ton_str_ = Ton_str + iTimeEventNo.ToString
         MyOwner.Host.PAR_GetParameterNoByName(Ton_str_, Pno1, PARA_VER)
         MyOwner.Host.PTN_GetParameter(Pno1, tmpstr, PARA_VER, , _ptnInfo.CurrentPattern, iSegNo)
@@ -584,16 +584,16 @@ Partial Public Class StepForm
         End If
 
         'TSP-start
-        If _ptnInfo.CurrentSegment = 1 Then     ' Segmentが1の時のTSP-Start）はSSP
+        If iSegNo = 1 Then     ' Segmentが1の時のTSP-Start）はSSP
             MyOwner.Host.PAR_GetParameterNoByName(strSSPno, Pno1, PARA_VER)
             MyOwner.Host.PTN_GetParameter(Pno1, tmpstr, PARA_VER, , _ptnInfo.CurrentPattern, iSegNo)
             dblTSPstart = MyOwner.Host.ExPeriodNumberToGlobalNumber(tmpstr)
-        ElseIf _ptnInfo.CurrentSegment > 1 Then ' Segmentが2以降の時のTSP-Start）は真前のSEGのTSP
+        ElseIf iSegNo > 1 Then ' Segmentが2以降の時のTSP-Start）は真前のSEGのTSP
             MyOwner.Host.PAR_GetParameterNoByName(strTSPno, Pno1, PARA_VER)
             MyOwner.Host.PTN_GetParameter(Pno1, tmpstr, PARA_VER, , _ptnInfo.CurrentPattern, iSegNo - 1)
             dblTSPstart = MyOwner.Host.ExPeriodNumberToGlobalNumber(tmpstr)
         Else
-            ' A current segment below 1 leaves the graph untouched.
+            ' A segment below 1 leaves the graph untouched.
             Return
         End If
 

@@ -68,6 +68,8 @@ Partial Public Class StepForm
             Next i
             .Columns(0).ReadOnly = True '項目名は編集不可
             .Columns(2).ReadOnly = True '単位は編集不可
+            ' The rows carry the parameter mark in a fourth, hidden column (DataGridViewSTATCol.OCL_DATA).
+            .Columns(.Columns.Add("OCL_DATA", "")).Visible = False
 
             .RowHeadersWidth = 170 'ヘッダーの幅
             .Columns(0).Width = 180 '項目名
@@ -647,8 +649,8 @@ Partial Public Class StepForm
 
         ''パラメータの作成
         Dim m_myParam As New BaseParameter
-        m_myParam.Parameter("PNO_PV_RH_L1").ParaData = PVRLL1.ToString
-        m_myParam.Parameter("PNO_PV_RL_L1").ParaData = PVRHL1.ToString
+        m_myParam.Parameter("PNO_PV_RH_L1").ParaData = PVRHL1.ToString
+        m_myParam.Parameter("PNO_PV_RL_L1").ParaData = PVRLL1.ToString
         m_myParam.Parameter("PNO_PV_DP_L1").ParaData = iPVDPL1.ToString
 
         MyOwner.makeRange(m_myParam, "PNO_PV_RH_L1", "PNO_PV_RL_L1", DataGridViewSEG.Columns(0).HeaderCell.Size.Height, DataGridViewSEG.Rows(0).Height, Rect_P, ZeroP, MaxP)
@@ -690,8 +692,8 @@ Partial Public Class StepForm
             iPVDPL1 = CInt(MyOwner.ChangeDecimalPoint(iParamNo, sParaData, True, 1, 1))
 
             ''パラメータの作成
-            m_myParam.Parameter("PNO_PV_RH_L2").ParaData = PVRLL1.ToString
-            m_myParam.Parameter("PNO_PV_RL_L2").ParaData = PVRHL1.ToString
+            m_myParam.Parameter("PNO_PV_RH_L2").ParaData = PVRHL1.ToString
+            m_myParam.Parameter("PNO_PV_RL_L2").ParaData = PVRLL1.ToString
             m_myParam.Parameter("PNO_PV_DP_L2").ParaData = iPVDPL1.ToString
 
             MyOwner.makeRange(m_myParam, "PNO_PV_RH_L2", "PNO_PV_RL_L2", DataGridViewSEG.Columns(0).HeaderCell.Size.Height, DataGridViewSEG.Rows(0).Height, Rect_P, ZeroP, MaxP)

@@ -65,8 +65,19 @@ static const Param P[] = {
  {"PNO_PTN_PNAME", "PNAME", "Pattern name", "", T_STR, A_PTN, 20, 0, 0, 0, 0, "", 0, 0, 0, 0, NULL, 2, 1, 1, 0},
  {"PNO_PTN_SSP1", "SSP", "Starting target setpoint", "", T_NUM, A_PTN, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 1, 1, 0},
  {"PNO_SEG_TMRT", "TM.RT", "Segment time or ramp rate", "", T_SEL, A_PTN, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "TIME|Segment time;RATE|Ramp rate", 2, 1, 1, 0},
- {"PNO_SEG_TSP", "TSP", "Final target setpoint", "", T_NUM, A_SEG, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 1, 2, 0},
- {"PNO_SEG_TIME", "TIME", "Segment time", "s", T_NUM, A_SEG, 2, 0, 0, 0, 59999, "65535", 0, 1, 0, 0, NULL, 2, 1, 2, 0},
+ {"PNO_SEG_TSP", "TSP", "Final target setpoint", "", T_NUM, A_SEG, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 2, 1, 0},
+ {"PNO_SEG_TIME", "TIME", "Segment time", "s", T_NUM, A_SEG, 2, 0, 0, 0, 59999, "65535", 0, 1, 0, 0, NULL, 2, 2, 1, 0},
+ /* step editor (part 002): program settings, segment operation (71 insert, 72 delete), PV and time events */
+ {"PNO_PROG_SEGT", "SEG.T", "Segment setting method", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "TIME|Segment time;RATE|Ramp rate", 1, 3, 1, 0},
+ {"PNO_PRG_PTN2_TRA", "PT2.G", "Pattern 2 (loop 2) in use", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "OFF|Off;ON|On", 0, 0, 0, 0},
+ {"PNO_SYS_PROG", "PROG", "Program function", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "STD|Standard;EXT|Extended", 0, 0, 0, 0},
+ {"PNO_ZON_L1", "ZON", "Zone PID", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "OFF|Off;ON|On", 1, 3, 1, 2},
+ {"PNO_PROG_TMU", "TMU", "Program time unit", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "HM|Hour.minute;MS|Minute.second", 1, 3, 1, 0},
+ {"PNO_SEG_JC", "JC", "Segment operation", "", T_NUM, A_SEG, 2, 0, 0, 0, 99, "0", 0, 1, 0, 0, NULL, 0, 0, 0, 0},
+ {"PNO_SEG_PTY1", "PV1.TY", "PV event 1 type", "", T_SEL, A_SEG, 2, 0, 0, 0, 4, "0", 0, 1, 0, 0, "OFF|Off;PV.H|PV high limit;PV.L|PV low limit;DV.H|Deviation high limit;DV.L|Deviation low limit", 2, 2, 1, 0},
+ {"PNO_SEG_TSC1", "TY1", "Time event 1 type", "", T_SEL, A_SEG, 2, 0, 0, 0, 1, "0", 0, 1, 0, 0, "TIME|On/off time;SEG|Segment", 2, 2, 1, 0},
+ {"PNO_SEG_TON1", "ON1", "Time event 1 on time", "s", T_NUM, A_SEG, 2, 0, 0, 0, 59999, "0", 0, 1, 0, 0, NULL, 2, 2, 1, 0},
+ {"PNO_SEG_TOF1", "OFF1", "Time event 1 off time", "s", T_NUM, A_SEG, 2, 0, 0, 0, 59999, "0", 0, 1, 0, 0, NULL, 2, 2, 1, 0},
  /* registers of the tuning / register monitor (006): operation, loop 2, PID groups, setpoints, setup */
  {"PNO_S_R", "R/S", "Run/stop", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 2103, 1, 0, 0, "RUN|Run;STOP|Stop", 0, 0, 0, 0},
  {"PNO_C_A_M", "C/A/M", "Cascade/automatic/manual", "", T_SEL, A_PAR, 2, 0, 0, 0, 2, "1", 2104, 1, 0, 0, "CAS|Cascade;AUTO|Automatic;MAN|Manual", 0, 0, 0, 0},
@@ -132,6 +143,7 @@ static const Param P[] = {
 typedef struct { const char *name; int sheet, menu; } Menu;
 static const Menu M[] = {
     {"PNO_MENU_OPE", 1, 1}, {"PNO_MENU_ALARM", 1, 2}, {"PNO_MENU_SETUP", 1, 3}, {"PNO_MENU_PROG", 2, 1},
+    {"PNO_MENU_PROG_SEG", 2, 2},
 };
 #define NMENU ((int)(sizeof(M) / sizeof(M[0])))
 
@@ -231,9 +243,32 @@ static int limit_check(int p, const char *data)
     return (v >= P[p].lower && v <= P[p].upper) ? 0 : 1;
 }
 
+static int find_by(const char *s, int by_sign);
+
+/* Segment operation (PNO_SEG_JC): 71 inserts a segment at sg (time 0, the later segments move up),
+ * 72 deletes segment sg (the later segments move down). */
+static int seg_operation(int p, const char *data, int ptn, int sg)
+{
+    int op = atoi(data);
+    if (strcmp(P[p].key, "PNO_SEG_JC") != 0 || (op != 71 && op != 72)) return -1;
+    for (int i = 0; i < nseg; i++) {
+        if (seg[i].ptn != ptn || P[seg[i].p].area != A_SEG) continue;
+        if (op == 72 && seg[i].seg == sg) { seg[i--] = seg[--nseg]; continue; }
+        if (seg[i].seg > sg || (op == 71 && seg[i].seg == sg)) seg[i].seg += (op == 71) ? 1 : -1;
+    }
+    if (op == 71) {
+        char *t = ptn_slot(find_by("PNO_SEG_TIME", 0), ptn, sg, 1);
+        if (!t) return 1;
+        strcpy(t, "0");
+    }
+    return 0;
+}
+
 static int set_val(int p, const char *data, int ptn, int sg)
 {
     if (!data) return 1;
+    int op = PAT(p) ? seg_operation(p, data, ptn, sg) : -1;
+    if (op >= 0) return op;
     char *dst = PAT(p) ? ptn_slot(p, ptn, sg, 1) : val[p];
     if (!dst) return 1;
     snprintf(dst, VLEN, "%s", data);
@@ -272,7 +307,7 @@ static int details(int p, char *sign, wchar16 *name, char *data, char *unit, cha
 static int menu_find(int sheet, int menu, int pattern)
 {
     for (int i = 0; i < NMENU; i++)
-        if (M[i].sheet == sheet && M[i].menu == menu && (strcmp(M[i].name, "PNO_MENU_PROG") == 0) == pattern) return i;
+        if (M[i].sheet == sheet && M[i].menu == menu && (strncmp(M[i].name, "PNO_MENU_PROG", 13) == 0) == pattern) return i;
     return -1;
 }
 
@@ -415,7 +450,7 @@ API PAR_IsNotSkipPara(int pno, int atb, int level)
     int p = idx(pno);
     (void)atb;
     if (p < 0) return 1;
-    return P[p].level > level ? 0 : 1;   /* 0: skipped (not shown at this level) */
+    return P[p].level > level ? 1 : 0;   /* 0: shown at this level, 1: skipped */
 }
 
 API PAR_GetParameterDetails(int pno, char *sign, wchar16 *name, char *data, char *unit, char *key, char *dcu,
