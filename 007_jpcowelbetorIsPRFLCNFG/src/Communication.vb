@@ -933,7 +933,7 @@ Public Class Communication
 
       Try
 
-        RSData.lRecvByte = tSocket.Receive(RSData.byteRecvData, RSData.lRecvByte, tSocket.Available, SocketFlags.None)
+        RSData.lRecvByte += tSocket.Receive(RSData.byteRecvData, RSData.lRecvByte, tSocket.Available, SocketFlags.None)
 
       Catch exSocket As SocketException
 
@@ -962,7 +962,7 @@ Public Class Communication
         lResultSize = BitConverter.ToInt16(bytelenthData, 0)
 
         'データが全て来る前にタイムアウトでは困るので総数が来ていればタイマーを止める
-        If (RSData.lRecvByte - 6) <= lResultSize Then
+        If (RSData.lRecvByte - 6) >= lResultSize Then
           RSData.ReceivedTime = Now
           TimeoutTimer_Stop()
           Exit Do

@@ -471,7 +471,7 @@ Partial Public Class CommunicationDialog
                 Else
                     ' If Series does not equal 2, this increment plus the common one below skips
                     ' entry 2.
-                    If _INF.Series.Equals(2) Then
+                    If _INF.Series.Equals("2") Then
                     Else
                         _CommExecType(SourceId_Kbn).Index += 1
                     End If

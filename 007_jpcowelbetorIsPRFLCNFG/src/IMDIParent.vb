@@ -10,15 +10,16 @@ Public Interface IMDIParent
     Function GetCommunicationRequestCommand(ByVal CommExecType As CommExecType, ByVal SourceID As CommSourceIDType) As uCommRequest
     Sub SetCommunicationAddress(ByRef CommExecType As CommExecType, Optional ByVal IsCommunicationDialog As Boolean = False, Optional ByVal dRegList As List(Of RegisterManager.DRegisterInfo) = Nothing)
 
+    ''' <summary>Requests; the values of SGET_RANDOM, SSET_RANDOM and MODBUS_65 are the function codes sent.</summary>
     Enum CommFuncCode
         NONE = 0
-        SGET_RANDOM
-        SSET_RANDOM
-        MODELINFO_SYS1
+        SGET_RANDOM = &H66
+        SSET_RANDOM = &H67
+        MODELINFO_SYS1 = &H100
         MODELINFO_INF
         MODELINFO_INFF
-        MODBUS_65
-        COMREMOVE
+        MODBUS_65 = &H41
+        COMREMOVE = &H200
         COMSTOP
     End Enum
 
@@ -100,7 +101,7 @@ Public Interface IMDIParent
             lower = 0
             DataSize = 0
             ParaType = ParameterType.NORMAL
-            Enabled = False
+            Enabled = True
             SelectionItems = Nothing
             SelectionItemCount = 0
         End Sub

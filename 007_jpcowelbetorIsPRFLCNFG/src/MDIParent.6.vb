@@ -445,7 +445,7 @@ Partial Public Class MDIParent
 
                 For ii As Integer = 0 To CommExecType._CommMode(CommExecType.Index).AdrList.Length - 1
 
-                    CommRequest.uDRWrite.lDRNo(ii) = CommExecType._CommMode(CommExecType.Index).AdrList(ii).DRegNum
+                    CommRequest.uDRWrite.lDRNo(cnt \ 2) = CommExecType._CommMode(CommExecType.Index).AdrList(ii).DRegNum
                     CommRequest.uDRWrite.RetryMax = CommExecType._CommMode(CommExecType.Index).RetryMax
 
                     '2016/2/21 ５桁対応
@@ -471,7 +471,7 @@ Partial Public Class MDIParent
                         CommRequest.uDRWrite.lDataCnt += 1
                         ReDim Preserve CommRequest.uDRWrite.lDRNo(CommRequest.uDRWrite.lDataCnt - 1)
                         ReDim Preserve CommRequest.uDRWrite.byteDRData(CommRequest.uDRWrite.lDataCnt * 2 - 1)
-                        CommRequest.uDRWrite.lDRNo(ii + 1) = CommExecType._CommMode(CommExecType.Index).AdrList(ii).DRegNum + 1
+                        CommRequest.uDRWrite.lDRNo(cnt \ 2 + 1) = CommExecType._CommMode(CommExecType.Index).AdrList(ii).DRegNum + 1
 
                         Dim fByte() As Byte = BitConverter.GetBytes(Single.Parse(Common.ExPeriodNumberToGlobalNumber(CommExecType._CommMode(CommExecType.Index).AdrList(ii).Data)))
                         ReDim writeBytes(fByte.Length - 1)

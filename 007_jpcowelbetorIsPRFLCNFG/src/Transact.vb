@@ -14,6 +14,8 @@ Public Module Transact
         CHECKSUM
         WRITE
         CHIPERASE
+        READPROFILE
+        GETSIZE
     End Enum
 
     Public Enum OpenNetworkBoardSeq
@@ -29,12 +31,12 @@ Public Module Transact
         Commn_Dia = 0
     End Enum
 
-    ''' <summary>Model information of the connected controller (series, grade, size, type).</summary>
+    ''' <summary>Model information of the connected controller (series, grade, size, type: one hex digit each).</summary>
     Public Structure INF
-        Public Series As Integer
-        Public Grade As Integer
-        Public Size As Integer
-        Public Type As Integer
+        Public Series As String
+        Public Grade As String
+        Public Size As String
+        Public Type As String
     End Structure
 
     Public Enum compare_result
