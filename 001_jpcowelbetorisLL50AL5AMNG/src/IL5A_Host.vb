@@ -426,8 +426,8 @@ Partial Public Interface IL5A_Host
     Enum TE_PARA_AREA
         NO_PARAMETER = 0
         PAR_ARE
-        PTN_CMT_ARE
-        PTN_UPDOWN_ARE
+        PTN_CMT_ARE = 6
+        PTN_UPDOWN_ARE = 7
     End Enum
 
     ''' <summary>入力値の種類(NumKeyPressCheck)</summary>

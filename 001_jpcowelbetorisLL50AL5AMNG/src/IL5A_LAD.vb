@@ -336,9 +336,34 @@ Public Interface IL5A_LAD
     Function UserLadderExport(ByVal DefaultFolderPath As String, ByVal LadCampasData As LadderClass) As Boolean
 #End Region
 
+#Region "[Dialogs and editor calls]"
+    Function ShowProgramNameSetDialog() As System.Windows.Forms.DialogResult
+    Function ShowBurnOutInfoForm() As System.Windows.Forms.DialogResult
+    Function ShowRetrievalDialog() As System.Windows.Forms.DialogResult
+    Function ShowReplacementDialog() As System.Windows.Forms.DialogResult
+    Function ShowOptionSetDialog() As System.Windows.Forms.DialogResult
+    Function ShowConstValueSetForm() As System.Windows.Forms.DialogResult
+    Function ShowCommandInputDialog(ByRef CmdNo As Integer, ByRef CustomLadderName As String) As System.Windows.Forms.DialogResult
+    Function GetCommandInfo(ByVal commandNo As Integer, Optional ByVal commandName As String = "", Optional ByVal paraVer As String = "", Optional ByVal dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.NOTHING) As TS_LADDER_COMMAND?
+    Function GetCoreCommandInfo(ByVal LadCampasData As LadderClass, ByVal RowNo As Integer, ByVal ColNo As Integer, Optional ByRef CoreCmdColNo As Integer = 0, Optional ByVal paraVer As String = "", Optional ByVal dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.NOTHING) As TS_LADDER_COMMAND?
+    Function IsExistCellCommand(ByVal TargetCellInfo As CellInfomation, Optional ByVal isContainsLine As Boolean = False, Optional ByVal IsConteainsORLine As Boolean = False) As Boolean
+    Function GetConstComboBoxList(ByVal pNo As Integer) As IL5A_Host.SelectionItem()
+    Function GetMarkListForEnabledBit(ByVal EnabledBit As IL5A_Host.RegisterEnabledBit, ByVal nept As IL5A_Host.NeptuneResource, Optional ByVal isReadOnlyPara As Boolean = True) As String()
+    Function SelectedGridCell(ByVal type As Integer, ByVal row As Integer, ByVal column As Integer) As Boolean
+    Function CommRequested(ByVal CommRequest As IL5A_Host.uCommRequest) As Boolean
+    Sub CallSetUndoData()
+    Sub GridLadderRefresh()
+    Sub UpdateModified()
+    Sub SaveProperty()
+    Function isCheckTargetRow(ByVal LadCampasData As LadderClass, ByVal CheckRowNo As Integer) As Boolean
+    Function GetCustomLadderCommandCount() As Integer
+    Function EqualsCustomLadderName_FileName(ByVal Path As String) As Boolean
+#End Region
+
 #Region "LadderCommand"
     ''' <summary>
     ''' ラダーコマンドのヘルプページ番号を取得する
+
     ''' </summary>
     ''' <param name="CoreCmdInfo">対象のコマンド情報</param>
     ''' <param name="isUpLine">上ライン付きか</param>
@@ -1960,7 +1985,37 @@ Public Interface IL5A_LAD
         CNTBit
         TIMBit_BK
         CNTBit_BK
+        ' The names the ladder plug-in (004) uses for the same register kinds.
+        NONE = NoRegister
+        InputNone = NoRegister
+        L_Register = BitInput
+        LD = BitInput
+        S_Register = BitOutput
+        ST = BitOutput
+        SKIP_FUNC = BitOutput
+        AtInput_Register = AppInput
+        APP_RegInput = AppInput
+        AtOutput_Register = AppOutPut
+        APP_RegOutput = AppOutPut
+        TimerClock = TimeClock
+        CNT = TIMBit
+        TIM_BIT = TIMBit
+        TimerSym = TIMBit
+        TIMER = TIMBit
+        TT = CNTBit
+        CNT_BIT = CNTBit
+        CounterSym = CNTBit
+        COUNTER = CNTBit
+        TT_BK = TIMBit_BK
+        TIM_BIT_BK = TIMBit_BK
+        TimerBKSym = TIMBit_BK
+        CT_BK = CNTBit_BK
+        CNT_BIT_BK = CNTBit_BK
+        CounterBKSym = CNTBit_BK
+        BitX_Memory = 10
+        BitY_Memory = 11
     End Enum
+
 
     ''' <summary>
     ''' 特殊なアクセスをする命令のフラグリスト
@@ -2074,7 +2129,13 @@ Public Interface IL5A_LAD
         none
         basic
         application
+        ' The names the ladder plug-in (004) uses.
+        PureConnectSymbol = none
+        Align = basic
+        Circuit = application
+        APPLIED = application
     End Enum
+
 
     ''' <summary>
     ''' モニター時のコマンドのシンボル
@@ -2101,7 +2162,9 @@ Public Interface IL5A_LAD
         FLOAT
         INT
         BIT
+        iword = INT
     End Enum
+
 
     ''' <summary>
     ''' コマンドが入出力どちらのシートに使用するか
@@ -2110,7 +2173,18 @@ Public Interface IL5A_LAD
         none
         input
         output
+        ''' <summary>入力・出力のどちらのシートにも置ける(上書き不可)</summary>
+        Both
+        ' The names the ladder plug-in (004) uses.
+        NO_IO = none
+        InputData = input
+        InputCmd = input
+        InputOnly = input
+        OutputData = output
+        OutputCmd = output
+        OutPutOnly = output
     End Enum
+
 
     ''' <summary>
     ''' カスタムラダーコマンドの番号割り当て
@@ -2129,13 +2203,23 @@ Public Interface IL5A_LAD
     Enum PrintLadderUnit
         RowUnit = 0
         CircuitUnit = 1
+        Row = RowUnit
     End Enum
 
     Enum RvsCompileType
         LadderUpload = 0
         LadderMonitor = 1
         FileRead = 2
+        ''' <summary>カスタムラダーの定義から</summary>
+        FROM_CUSTOMLADDER = 3
+        ''' <summary>機器(ネプチューン)から読んだデータ: 自動生成のカスタムラダーを作る前に確認する</summary>
+        Neptune = 4
+        ' The names the ladder plug-in (004) uses.
+        [DEFAULT] = LadderUpload
+        Inline = LadderMonitor
+        CreateAfterDecompileByCompileData = FileRead
     End Enum
+
 
 #End Region
 

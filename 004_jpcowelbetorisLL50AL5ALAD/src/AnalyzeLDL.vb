@@ -24,7 +24,7 @@ Friend Class AnalyzeLDL
                 ' InANDLoad is True, so this load starts a series block. It goes one column right
                 ' and opens a new AND start at that cell.
                 attribute.Column = attribute.Column + 1
-                attribute.Row = attribute.RowBuffer()
+                attribute.Row = attribute.RowBuffer
                 attribute.AndStartIndex = attribute.AndStartIndex + 1
                 attribute.AndStart(attribute.AndStartIndex).X = attribute.Column
                 attribute.AndStart(attribute.AndStartIndex).Y = attribute.Row

@@ -16,7 +16,6 @@ Partial Public Class Base
 #End Region
 
 #Region "Event"
-    Public Event ClosedLadder As L5A_MNG.IL5A_LAD.ClosedLadderEventHandler Implements L5A_MNG.IL5A_LAD.ClosedLadder
 
 #End Region
 
@@ -218,7 +217,7 @@ Partial Public Class Base
 #End Region
 
 #Region "印刷"
-    Public Sub Print_Init()
+    Public Sub Print_Init() Implements IL5A_LAD.Print_Init
         PrintType = PrintingLadderType.LadderCampasData
         printPage = 0
         printedCampasRowCount = 0
@@ -525,7 +524,7 @@ Partial Public Class Base
 
         For hp As Integer = 1 To UBound(dispConst, 1)           'Masking
             disp_koumoku = String.Empty
-            Host.PAR_GetParameterDetails(ConstData(hp - 1).ParamNo, disp_koumoku, , , , , , , , , , , , , , , , , L5A_DataSystem.PARA_VER)
+            Host.PAR_GetParameterDetails(ConstData(hp - 1).ParamNo, disp_koumoku, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, L5A_DataSystem.PARA_VER)
             dispConst(hp, 0) = disp_koumoku
             ' Example: Data 12.5 with DecimalPlace 2 gives "12.50". DecimalPlace also indexes the
             ' selection list below, so it must lie within that list.

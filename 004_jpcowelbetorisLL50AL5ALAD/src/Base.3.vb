@@ -1,7 +1,5 @@
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_DLL
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 
 Partial Public Class Base
   Implements IL5A_LAD

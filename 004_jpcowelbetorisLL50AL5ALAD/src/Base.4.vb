@@ -3,8 +3,6 @@ Option Explicit On
 Imports System.Windows.Forms
 Imports System.IO
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 
 Partial Public Class Base
     Implements IL5A_LAD
@@ -59,7 +57,7 @@ Partial Public Class Base
     ''' <returns>コマンド情報。参照出来なかった場合はNothingが返却されます。</returns>
     ''' <remarks></remarks>
     Public Function GetCommandInfo(ByVal commandNo As Integer _
-                                , ByVal commandName As String _
+                                , Optional ByVal commandName As String = "" _
                                 , Optional ByVal paraVer As String = "" _
                                 , Optional ByVal dllType As IL5A_Host.DLLType = IL5A_Host.DLLType.NOTHING _
                                 ) As TS_LADDER_COMMAND? Implements IL5A_LAD.GetCommandInfo
@@ -372,7 +370,7 @@ Partial Public Class Base
         cmdNoList = New List(Of Integer)
 
         'DoubleCoil
-        If _ladderSetting.LadderOption.DoubleCoil <> DoubleCheck.DoNothing Then
+        If _ladderSetting.LadderOption.DoubleCoil <> LadderOptionType.LadderOptions.IsNoCheck Then
             'OUT命令 
             cmdNoList.Clear()
             cmdNoList.Add(54)
@@ -383,7 +381,7 @@ Partial Public Class Base
         End If
 
         'DoubleSET_RST
-        If _ladderSetting.LadderOption.DoubleSET_RST <> DoubleCheck.DoNothing Then
+        If _ladderSetting.LadderOption.DoubleSET_RST <> LadderOptionType.LadderOptions.IsNoCheck Then
             'SET, APS命令 
             cmdNoList.Clear()
             cmdNoList.Add(55)
@@ -404,7 +402,7 @@ Partial Public Class Base
         End If
 
         'DoubleTIM_CNT
-        If _ladderSetting.LadderOption.DoubleTIM_CNT <> DoubleCheck.DoNothing Then
+        If _ladderSetting.LadderOption.DoubleTIM_CNT <> LadderOptionType.LadderOptions.IsNoCheck Then
             'TIM, TIMS命令 
             cmdNoList.Clear()
             cmdNoList.Add(57)
@@ -425,7 +423,7 @@ Partial Public Class Base
         End If
 
         'DoubleUT75A
-        If _ladderSetting.LadderOption.DoubleUT75A <> DoubleCheck.DoNothing Then
+        If _ladderSetting.LadderOption.DoubleUT75A <> LadderOptionType.LadderOptions.IsNoCheck Then
             '75Aシリーズで定義されたラダーコマンド
             cmdNoList.Clear()
             cmdNoList.Add(-200)

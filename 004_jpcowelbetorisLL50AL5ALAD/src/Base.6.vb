@@ -3,7 +3,6 @@ Option Explicit On
 Option Infer Off
 
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
 Imports System.Xml.Serialization
 Imports System.Reflection
 
@@ -748,7 +747,7 @@ NextRowColumn:
             If IsNothing(table) Then
                 Dim xmlTable As CompileTables = New CompileTables()
                 If xmlTable.Load(ladderVer) Then
-                    CompileTable.Initialize(ladderVer, xmlTable.CompileTable)
+                    Global.jp.co.welbetor.[is].LL50A.L5A_LAD.CompileTable.Initialize(ladderVer, xmlTable.CompileTable)
                     table = xmlTable.CompileTable
                 End If
             End If

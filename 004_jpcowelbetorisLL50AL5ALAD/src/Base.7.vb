@@ -1,6 +1,5 @@
 Imports System.IO
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
 
 Partial Public Class Base
     Implements IL5A_LAD
@@ -476,7 +475,7 @@ Partial Public Class Base
 
 #Region "関数（ＰＲＩＶＡＴＥ）"
     ''' <summary>カスタムラダーコマンドパスを生成します。</summary>
-    Public Function CreateCustomLadderFilePath(ByVal CommandName As String) As String
+    Public Function CreateCustomLadderFilePath(ByVal CommandName As String) As String Implements IL5A_LAD.CreateCustomLadderFilePath
         Dim FolderInfo As New IL5A_Host.FolderInfo
         ' ChangeExtension replaces anything after the last dot. "ABC" becomes "ABC.lcf", but "A.B"
         ' becomes "A.lcf".
@@ -663,7 +662,7 @@ Partial Public Class Base
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function IsUseCustomLadderCommand(ByVal LadderCanvasData() As LadderClass, _
-                                             ByVal CustomLadderCommandName As String) As Boolean
+                                             ByVal CustomLadderCommandName As String) As Boolean Implements IL5A_LAD.IsUseCustomLadderCommand
         Dim Flag As Boolean = False
         Dim enm As System.Collections.IEnumerator
         Dim customladdercommandHT As Hashtable = GetCustomLadderHashTableFromCampassData(LadderCanvasData)
@@ -879,7 +878,7 @@ Partial Public Class Base
     ''' <param name="Expression"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function CheckCustomLadderFahrenheit(ByVal FahrenheitList As List(Of String), ByVal Expression As String) As Boolean
+    Public Function CheckCustomLadderFahrenheit(ByVal FahrenheitList As List(Of String), ByVal Expression As String) As Boolean Implements IL5A_LAD.CheckCustomLadderFahrenheit
         Dim Flag As Boolean = False
         ' In Fahrenheit mode every expression passes. Otherwise an expression passes only if it
         ' contains none of the listed strings, so an empty list lets everything through.

@@ -1,6 +1,4 @@
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host.RegisterAddress
 Imports IL5A_Lad = jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
 Imports IL5A_MNG = jp.co.welbetor.[is].LL50A.L5A_MNG
@@ -66,7 +64,7 @@ Partial Public Class Base
     ''' <summary>
     ''' ホストオブジェクトのリソースマネージャ情報を取得または設定します.
     ''' </summary>
-    Public Property Nept() As NeptuneResource
+    Public Property Nept() As NeptuneResource Implements IL5A_LAD.Nept
         Get
             Return (_nept)
         End Get
@@ -78,14 +76,14 @@ Partial Public Class Base
 
 #Region "公開変数:ConvertAlarmValue"
     Private _isCelsius As Boolean
-    Public WriteOnly Property IsCelsius() As Boolean
+    Public WriteOnly Property IsCelsius() As Boolean Implements IL5A_LAD.IsCelsius
         Set(ByVal value As Boolean)
             _isCelsius = value
         End Set
     End Property
 
     Private _isFahrenheit As Boolean
-    Public Property IsFahrenheit() As Boolean
+    Public Property IsFahrenheit() As Boolean Implements IL5A_LAD.IsFahrenheit
         Get
             Return _isFahrenheit
         End Get
@@ -100,7 +98,7 @@ Partial Public Class Base
 
 #Region "公開変数:CompileNST81"
     Private _customLadderRegisters As String()
-    Public Property CustomLadderRegisters() As String()
+    Public Property CustomLadderRegisters() As String() Implements IL5A_LAD.CustomLadderRegisters
         Get
             Return _customLadderRegisters
         End Get

@@ -1,5 +1,3 @@
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 
 Partial Public Class CommandInputDialog
 

@@ -3,8 +3,6 @@ Option Explicit On
 
 Imports System.ComponentModel
 
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 
 Partial Public Class CommandWindowForm
 

@@ -1,5 +1,3 @@
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 
 ''' <summary>
 ''' Dialog that edits the constants of the owner's ladder data. Each grid row is the ConstRegister

@@ -441,7 +441,7 @@ Public Class ConvertCompile
         Dim chekStep As Integer
 
         ' Every pair of labels is compared exactly, and each later copy is reported once.
-        For filter = 0 To UBound(kiridasi)
+        For filter As Integer = 0 To UBound(kiridasi)
             If kiridasi(filter).CmdData.Chars(0) = AT_MARK Then
                 For chekStep = filter + 1 To UBound(kiridasi)
                     If kiridasi(chekStep).CmdData.Chars(0) = AT_MARK Then

@@ -1,7 +1,5 @@
 Imports System.Text.RegularExpressions
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
 
 ''' <summary>
 ''' ニモニック変換

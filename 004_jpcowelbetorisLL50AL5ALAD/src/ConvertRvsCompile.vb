@@ -167,7 +167,7 @@ Public Class ConvertRvsCompile
                 Dim ParaNo As Integer = 0
                 ' The preset value is neither 6 nor 7, so if the area lookup does not set it, the
                 ' PAR_ branch is taken.
-                Dim paraArea As IL5A_Host.TE_PARA_AREA = CType(11, IL5A_Host.TE_PARA_AREA)
+                Dim paraArea As Integer = CType(11, IL5A_Host.TE_PARA_AREA)
                 ' The operand is a parameter number in the search version. Its name is found
                 ' there, then the number with the same name in the target version (paraVer,
                 ' dllType), and the text is taken from that target entry. Areas 6 and 7 go through
@@ -242,7 +242,7 @@ Public Class ConvertRvsCompile
         Dim Analog_text As String = Nothing
         Dim ParaNo As Integer = 0
         Dim itemCount As Integer = -1
-        Dim paraArea As IL5A_Host.TE_PARA_AREA
+        Dim paraArea As Integer
 
         ' -1 means the operand is not in the resource list. Every failed lookup returns Nothing.
         itemCount = searchNept.GetIndexByParaNo(operand)

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Xml.Serialization
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 ''' <summary>
 ''' Custom ladder command stored as XML and encrypted into one file. Load fills this instance in
 ''' place rather than returning a new one.

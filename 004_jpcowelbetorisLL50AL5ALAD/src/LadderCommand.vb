@@ -54,7 +54,16 @@ Public Class LadderCommands
 End Class
 
 Module LadderCommand
+    ''' <summary>Command numbers of the empty cell, the connect lines and the comment</summary>
+    Public Const NONE As Integer = 0
+    Public Const CONNECT As Integer = 1
+    Public Const CONNECT_UP As Integer = 2
+    Public Const CONNECT_DOWN As Integer = 3
+    Public Const CONNECT_UP_DOWN As Integer = 4
+    Public Const COMMENT As Integer = 8
+
     Public R0_00_12_LadderCommand As IL5A_LAD.TS_LADDER_COMMAND()
+
     Public R0_00_13_LadderCommand As IL5A_LAD.TS_LADDER_COMMAND()
 
     Public Sub Initialize(ByVal COMPVER As String, ByVal CommandTable As IL5A_LAD.TS_LADDER_COMMAND())

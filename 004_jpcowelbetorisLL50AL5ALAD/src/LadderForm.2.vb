@@ -3,9 +3,7 @@
 Imports System.Runtime.InteropServices
 Imports jp.co.welbetor.[is].LL50A.L5A_LAD.Base
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Common
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
 
 #End Region
 

@@ -1,6 +1,4 @@
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_FIL
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
 Imports System
 Imports System.Collections.Generic
 Imports System.Data

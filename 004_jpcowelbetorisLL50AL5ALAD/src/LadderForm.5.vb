@@ -1,7 +1,6 @@
 Imports System.Drawing.Drawing2D
 Imports System.Runtime.InteropServices
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
-Imports jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_LAD
 
 Partial Public Class LadderForm
     Inherits System.Windows.Forms.Form
@@ -100,7 +99,7 @@ Partial Public Class LadderForm
             If _ActivateMonitor = False Or _host.IsExecuteComm = True Then
                 Exit Sub
             End If
-            CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(DataType.Word), L5A_MNG.IL5A_Host.CommSourceIDType.LADDER)
+            CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(CommType.CommCycle), L5A_MNG.IL5A_Host.CommSourceIDType.LADDER)
             Dim RequestSucceed As Boolean = substanceOwner.CommRequested(CommRequest)
             'ステータス表示
             If LadderMonitor_StatusStrip.Status <> StatusStripMonitor.CommunicationStatus.OFF Then
@@ -130,7 +129,7 @@ Partial Public Class LadderForm
         Dim t As Timer
         t = CType(sender, Timer)
 
-        CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(DataType.Bit), L5A_MNG.IL5A_Host.CommSourceIDType.LADDER)
+        CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(CommType.GetLadderMode), L5A_MNG.IL5A_Host.CommSourceIDType.LADDER)
         CommRequest.priority = 1
         Dim RequestSucceed As Boolean = substanceOwner.CommRequested(CommRequest)
         If RequestSucceed Then
@@ -172,9 +171,9 @@ Partial Public Class LadderForm
     '---------------------------------------------------------------------------
     Private Sub cboLadderMode_SelectedValueChanged(sender As System.Object, e As System.EventArgs)
 
-        If IsNothing(_CommExecType(DataType.DWord)) Then Return
-        If IsNothing(_CommExecType(DataType.DWord)._CommMode(0)) Then Return
-        If IsNothing(_CommExecType(DataType.DWord)._CommMode(0).AdrList(0)) Then Return
+        If IsNothing(_CommExecType(CommType.SetLadderMode)) Then Return
+        If IsNothing(_CommExecType(CommType.SetLadderMode)._CommMode(0)) Then Return
+        If IsNothing(_CommExecType(CommType.SetLadderMode)._CommMode(0).AdrList(0)) Then Return
         ' Reselecting the mode already held in _LadderModeValue sends nothing. SelectedValue must
         ' be a boxed Integer for Equals to match CInt of the mode.
         If cboLadderMode.ComboBox.SelectedValue.Equals(CInt(_LadderModeValue)) = True Then Return
@@ -184,8 +183,8 @@ Partial Public Class LadderForm
         btn1Scan.Enabled = False
         ' The mode change and the one-scan command share one address entry, the first address of
         ' the first DWord mode. Each one overwrites the Data the other wrote.
-        _CommExecType(DataType.DWord)._CommMode(0).AdrList(0).Data = cboLadderMode.ComboBox.SelectedValue.ToString
-        CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(DataType.DWord), L5A_MNG.IL5A_Host.CommSourceIDType.LADDER)
+        _CommExecType(CommType.SetLadderMode)._CommMode(0).AdrList(0).Data = cboLadderMode.ComboBox.SelectedValue.ToString
+        CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(CommType.SetLadderMode), L5A_MNG.IL5A_Host.CommSourceIDType.LADDER)
         CommRequest.priority = 1
         Dim RequestSucceed As Boolean = substanceOwner.CommRequested(CommRequest)
         If Not RequestSucceed Then
@@ -204,13 +203,13 @@ Partial Public Class LadderForm
     '---------------------------------------------------------------------------
     Private Sub btn1Scan_Click(sender As System.Object, e As System.EventArgs)
 
-        If IsNothing(_CommExecType(DataType.DWord)) Then Exit Sub
-        If IsNothing(_CommExecType(DataType.DWord)._CommMode(0)) Then Exit Sub
-        If IsNothing(_CommExecType(DataType.DWord)._CommMode(0).AdrList(0)) Then Exit Sub
+        If IsNothing(_CommExecType(CommType.SetLadderMode)) Then Exit Sub
+        If IsNothing(_CommExecType(CommType.SetLadderMode)._CommMode(0)) Then Exit Sub
+        If IsNothing(_CommExecType(CommType.SetLadderMode)._CommMode(0).AdrList(0)) Then Exit Sub
         cboLadderMode.Enabled = False
         btn1Scan.Enabled = False
-        _CommExecType(DataType.DWord)._CommMode(0).AdrList(0).Data = CInt(ModeLadder.OneScan).ToString
-        CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(DataType.DWord), L5A_MNG.IL5A_Host.CommSourceIDType.LADDER)
+        _CommExecType(CommType.SetLadderMode)._CommMode(0).AdrList(0).Data = CInt(ModeLadder.Scan1Mode).ToString
+        CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(CommType.SetLadderMode), L5A_MNG.IL5A_Host.CommSourceIDType.LADDER)
         Dim RequestSucceed As Boolean = substanceOwner.CommRequested(CommRequest)
         'コマンド実行が失敗した時の処理
         If Not RequestSucceed Then
@@ -500,8 +499,8 @@ Partial Public Class LadderForm
     '----------------------------------------------------------------------
     Private Sub GridLadder_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles GridLadder.RowPostPaint
         ' RowComment must hold an entry for every row index that gets painted.
-        If Not String.IsNullOrEmpty(LadderCampasData(CType(SelectSheetType, Int32)).RowComment.Item(e.RowIndex)) Then
-            Dim textSize As Size = TextRenderer.MeasureText(LadderCampasData(CType(SelectSheetType, Int32)).RowComment.Item(e.RowIndex), CommentFont)
+        If Not String.IsNullOrEmpty(LadderCampasData(CType(SelectSheetType, Int32)).RowComment(e.RowIndex)) Then
+            Dim textSize As Size = TextRenderer.MeasureText(LadderCampasData(CType(SelectSheetType, Int32)).RowComment(e.RowIndex), CommentFont)
             ' The text start moves left with horizontal scrolling, so the comment scrolls with the
             ' cells while the clip keeps it right of the header.
             Dim x2 As Single = GridLadder.RowHeadersWidth - GridLadder.HorizontalScrollingOffset
@@ -526,7 +525,7 @@ Partial Public Class LadderForm
             rectFirstClip.X = RowHeaderWidth
             e.Graphics.SetClip(rectFirstClip)
             ' Draw the text.
-            e.Graphics.DrawString(LadderCampasData(CType(SelectSheetType, Int32)).RowComment.Item(e.RowIndex), CommentFont, CommentBrush, rect)
+            e.Graphics.DrawString(LadderCampasData(CType(SelectSheetType, Int32)).RowComment(e.RowIndex), CommentFont, CommentBrush, rect)
             ' restore the one-time-clip to the original clip bounds
             e.Graphics.SetClip(containerGrid)
         End If

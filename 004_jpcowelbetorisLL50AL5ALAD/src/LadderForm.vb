@@ -204,6 +204,9 @@ Partial Public Class LadderForm
     Private _CommExecType() As IL5A_Host.CommExecType
     Private CommRequest As IL5A_Host.uCommRequest
     Private Const CommKbn_DIFFERENCE As Integer = 50
+    ''' <summary>The connect line that fills open cells of a row</summary>
+    Private Const CommKbn_NOR As Integer = LadderCommand.CONNECT
+
     Private CommCount As Integer
     Private NextTime As DateTime
     ''' <summary>

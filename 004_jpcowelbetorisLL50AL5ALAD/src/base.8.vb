@@ -423,12 +423,6 @@ Partial Public Class Base
         End If
     End Function
 
-    Private Enum userladder_exportcheck
-        OK
-        ExistCustomLadder
-        CommandNothing
-    End Enum
-
     Private Function CheckUserLadderExport(ByVal LadCampasData As LadderClass) As userladder_exportcheck
         ' The scan stops at the first custom ladder command. CommandNothing is set only when no
         ' Align or Circuit command was found at all.
@@ -457,7 +451,18 @@ Partial Public Class Base
         End If
     End Function
 
+    ''' <summary>コマンドツリーから表示名(コマンドシンボル)の一致するノードを探す(無ければNothing)</summary>
+    Private Function GetNode(ByVal nodes As TreeNodeCollection, ByVal text As String) As TreeNode
+        For Each node As TreeNode In nodes
+            If node.Text = text Then Return node
+            Dim found As TreeNode = GetNode(node.Nodes, text)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
     Private Function CheckUserLadderImport_CommandList(ByVal LadCampassData As LadderClass) As Boolean
+
         CheckUserLadderImport_CommandList = True
         Dim CommandNode As TreeNode = CreateCommandNode(_l5a_dataSystem.PARA_VER)
         For iRow As Integer = 0 To LadCampassData.CellInfo.GetUpperBound(0)

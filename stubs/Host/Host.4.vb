@@ -1,0 +1,153 @@
+' Stand-in plug-in host, not part of the product: the IL5A_Host members the ladder plug-in (004)
+' calls - sub windows, the plug-in's tool bar, zip files of user ladders, the custom-ladder
+' password dialogs, and the saving of the ladder data.
+Partial Public Class Host
+
+    ''' <summary>Register-tree nodes the plug-in asked to expand (the stand-in has no tree)</summary>
+    Private ReadOnly _expandedNodes As New List(Of String)
+    Private _helpPage As Integer
+
+    Public Function AddSubWindow(ByVal type As IL5A_Host.TypeSubWindow, ByVal window As Form, Optional ByVal isVisible As Boolean = True) As Boolean Implements IL5A_Host.AddSubWindow
+        _subWindows(type) = window
+        If window Is Nothing Then Return True
+        If Not window.IsMdiChild Then window.MdiParent = Me
+        Dim show As Boolean = isVisible
+        If _visibleWindows.ContainsKey(type) Then show = _visibleWindows(type)
+        _visibleWindows(type) = show
+        If show Then window.Show()
+        Return True
+    End Function
+
+    Public Sub RemoveWindow(ByVal type As IL5A_Host.TypeSubWindow) Implements IL5A_Host.RemoveWindow
+        Dim window As Form = Nothing
+        If _subWindows.TryGetValue(type, window) Then
+            _subWindows.Remove(type)
+            If window IsNot Nothing AndAlso Not window.IsDisposed Then window.Close()
+        End If
+    End Sub
+
+    Public Sub ExpandRegisterTree(ByVal ExpandNodes As List(Of String)) Implements IL5A_Host.ExpandRegisterTree
+        _expandedNodes.Clear()
+        If ExpandNodes IsNot Nothing Then _expandedNodes.AddRange(ExpandNodes)
+    End Sub
+
+    ''' <summary>Puts the plug-in's tool bar under the host's menu</summary>
+    Public Sub JoinToolStrip(ByVal toolStrip As ToolStrip) Implements IL5A_Host.JoinToolStrip
+        If toolStrip Is Nothing OrElse Controls.Contains(toolStrip) Then Return
+        toolStrip.Dock = DockStyle.Top
+        Controls.Add(toolStrip)
+        toolStrip.BringToFront()
+        MainMenu.SendToBack()
+    End Sub
+
+    Public Sub HelpWindowState(ByVal state As FormWindowState) Implements IL5A_Host.HelpWindowState
+    End Sub
+
+    Public Sub ShowHelpWindow(ByVal page As Integer) Implements IL5A_Host.ShowHelpWindow
+        _helpPage = page
+        ShowStatus("help page " & page.ToString())
+    End Sub
+
+    Public Sub ShowSystemdataForm(ByVal owner As IL5A_Host, ByVal systemData As IL5A_Host.L5A_DataSystem) Implements IL5A_Host.ShowSystemdataForm
+        ShowStatus("system data: CTLMD=" & _dataSystem.CTLMD.ToString())
+    End Sub
+
+    ''' <summary>Saves the ladder data to Ladder.xml in the data folder</summary>
+    Public Sub ForceSaveData(ByVal showMessage As Boolean) Implements IL5A_Host.ForceSaveData
+        If _lad Is Nothing OrElse _lad.LadderData Is Nothing Then Return
+        _lad.LadderData.Save(IO.Path.Combine(_folderInfo.CommonAppDataFolder, "Ladder.xml"))
+        _modified = False
+        ShowStatus("ladder data saved")
+        If showMessage Then NeptuneMsgBox("Saved.", MsgBoxStyle.Information)
+    End Sub
+
+    Public Function ZipFile(ByVal zipPath As String, ByVal files As List(Of String)) As Boolean Implements IL5A_Host.ZipFile
+        Try
+            If IO.File.Exists(zipPath) Then IO.File.Delete(zipPath)
+            Using archive As IO.Compression.ZipArchive = IO.Compression.ZipFile.Open(zipPath, IO.Compression.ZipArchiveMode.Create)
+                For Each file As String In files
+                    IO.Compression.ZipFileExtensions.CreateEntryFromFile(archive, file, IO.Path.GetFileName(file))
+                Next
+            End Using
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Extracts the archive into a new folder under Temp and adds the extracted paths to files</summary>
+    Public Function UnZipFile(ByVal zipPath As String, ByRef files As List(Of String)) As Boolean Implements IL5A_Host.UnZipFile
+        Try
+            Dim target As String = IO.Path.Combine(_folderInfo.TempFolder, "unzip_" & Guid.NewGuid().ToString("N"))
+            IO.Compression.ZipFile.ExtractToDirectory(zipPath, target)
+            If files Is Nothing Then files = New List(Of String)
+            files.AddRange(IO.Directory.GetFiles(target))
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    Public Function ShowDialogConfirmCustomLadderPassword(ByVal password As String) As Boolean Implements IL5A_Host.ShowDialogConfirmCustomLadderPassword
+        Dim entered As String = String.Empty
+        If Not AskPassword("Password", False, entered) Then Return False
+        If entered <> password Then
+            NeptuneMsgBox("The password is wrong.", MsgBoxStyle.Exclamation)
+            Return False
+        End If
+        Return True
+    End Function
+
+    Public Function ShowDialogSetCustomLadderPassword(ByRef password As String) As Boolean Implements IL5A_Host.ShowDialogSetCustomLadderPassword
+        Dim entered As String = String.Empty
+        If Not AskPassword("New password", True, entered) Then Return False
+        password = entered
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A password dialog (form "PasswordDialog": text boxes "Password" and, with confirm, "Confirm";
+    ''' buttons "OK", "Cancel"). OK with an empty password, or with two different entries, is refused.
+    ''' </summary>
+    Private Function AskPassword(ByVal caption As String, ByVal confirm As Boolean, ByRef entered As String) As Boolean
+        Using dialog As New Form With {.Name = "PasswordDialog", .Text = caption, .FormBorderStyle = FormBorderStyle.FixedDialog,
+                                       .StartPosition = FormStartPosition.CenterParent, .ClientSize = New Size(260, If(confirm, 110, 80)),
+                                       .MinimizeBox = False, .MaximizeBox = False, .ShowInTaskbar = False}
+            Dim first As New TextBox With {.Name = "Password", .UseSystemPasswordChar = True, .Location = New Point(10, 10), .Width = 240}
+            Dim second As New TextBox With {.Name = "Confirm", .UseSystemPasswordChar = True, .Location = New Point(10, 40), .Width = 240, .Visible = confirm}
+            Dim ok As New Button With {.Name = "OK", .Text = "OK", .Location = New Point(90, If(confirm, 75, 45))}
+            Dim cancel As New Button With {.Name = "Cancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel, .Location = New Point(175, If(confirm, 75, 45))}
+            AddHandler ok.Click, Sub()
+                                     If first.Text.Length = 0 OrElse (confirm AndAlso first.Text <> second.Text) Then
+                                         ShowStatus("password refused")
+                                         Return
+                                     End If
+                                     dialog.DialogResult = DialogResult.OK
+                                 End Sub
+            dialog.Controls.AddRange(New Control() {first, second, ok, cancel})
+            dialog.AcceptButton = ok
+            dialog.CancelButton = cancel
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return False
+            entered = first.Text
+            Return True
+        End Using
+    End Function
+
+    Public ReadOnly Property SUBJECTID_LADDER As Integer Implements IL5A_Host.SUBJECTID_LADDER
+        Get
+            Return IL5A_Host.CommSourceIDType.LADDER
+        End Get
+    End Property
+
+    Public ReadOnly Property SUBJECTID_KBN_EXTERNAL As Integer Implements IL5A_Host.SUBJECTID_KBN_EXTERNAL
+        Get
+            Return -1
+        End Get
+    End Property
+
+    Public ReadOnly Property FUNCCODE_HANDLE_DEACTIVATED As Integer Implements IL5A_Host.FUNCCODE_HANDLE_DEACTIVATED
+        Get
+            Return -1
+        End Get
+    End Property
+End Class
