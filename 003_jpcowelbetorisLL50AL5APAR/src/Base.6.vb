@@ -62,6 +62,10 @@ Partial Public Class Base
                 col.Width = widths(i)
                 col.SortMode = DataGridViewColumnSortMode.NotSortable
                 col.ReadOnly = (i <> GridCol.COL_VALUE)
+                If i = GridCol.COL_VALUE Then
+                    col.MinimumWidth = widths(i)
+                    col.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                End If
                 If i <> GridCol.COL_VALUE Then col.DefaultCellStyle.BackColor = Color.LightYellow
                 .Columns.Add(col)
             Next

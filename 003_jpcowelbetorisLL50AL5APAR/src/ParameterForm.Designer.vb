@@ -74,7 +74,7 @@ Partial Class ParameterForm
         Me.SplitContainer1.Panel2.Controls.Add(Me.DataGridView1)
         Me.SplitContainer1.Panel2.Controls.Add(Me.TabGroup)
         Me.SplitContainer1.Panel2.Controls.Add(Me.PanelRange)
-        Me.SplitContainer1.SplitterDistance = 200
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
         '
         'TreeViewMenu
         '

@@ -90,6 +90,7 @@ Public Class ParameterForm
 #End Region
 
     Private Sub ParameterForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        SplitContainer1.SplitterDistance = 180
         MyOwner.DataGridViewDefaultSetting(DataGridView1)
         Dim levels As IL5A_Host.SelectionItem() = Nothing
         If MyOwner.Host.PAR_GetALLSelectionNamesByName("PNO_LEVL_PARAMETER", levels, PARA_VER) AndAlso levels IsNot Nothing AndAlso levels.Length > 0 Then

@@ -628,6 +628,9 @@ Partial Public Class Host
                 If items.Count > 0 OrElse sno > 0 Then Exit For
                 Continue For
             End If
+            ' the table gives the display texts of all selections ('A'@'B'@...): this one is the n-th
+            Dim texts As String() = disp.Trim().Split("@"c)
+            If disp.Trim().StartsWith("'") AndAlso items.Count < texts.Length Then disp = texts(items.Count).Trim("'"c)
             items.Add(New IL5A_Host.SelectionItem With {.Item = item, .DispItem = disp, .Value = sno})
         Next
         Return items.ToArray()

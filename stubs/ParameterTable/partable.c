@@ -42,37 +42,37 @@ typedef struct {
 static const Param P[] = {
  {"PNO_SYS_MODEL", "MODEL", "Model", "", T_SEL, A_PAR, 2, 0, 0, 1, 2, "1", 0, 0, 0, RO, "UT55A|UT55A;UT52A|UT52A", 0, 0, 0, 0},
  {"PNO_PARA_VER", "P.VER", "Parameter table version", "", T_STR, A_PAR, 8, 0, 0, 0, 0, "R1.04.01", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
- {"PNO_CTLMD", "CTLMD", "Control mode", "", T_SEL, A_PAR, 2, 0, 0, 1, 4, "1", 5101, 0, 0, 0, "SINGLE|Single-loop control;CAS|Cascade control;CAS2|Cascade control 2;2LP|Dual-loop control", 1, 3, 1, 0},
- {"PNO_SMP", "SMP", "Control period", "", T_SEL, A_PAR, 2, 0, 0, 0, 2, "0", 5102, 0, 0, 0, "50|50 ms;100|100 ms;200|200 ms", 1, 3, 1, 2},
+ {"PNO_CTLMD", "CTLMD", "Control mode", "", T_SEL, A_PAR, 2, 0, 0, 1, 4, "1", 5101, 0, 0, 0, "SINGLE|Single-loop control;CAS|Cascade control;CAS2|Cascade control 2;2LP|Dual-loop control", 1, 2, 1, 0},
+ {"PNO_SMP", "SMP", "Control period", "", T_SEL, A_PAR, 2, 0, 0, 0, 2, "0", 5102, 0, 0, 0, "50|50 ms;100|100 ms;200|200 ms", 1, 2, 1, 2},
  {"PNO_PRG_PTN_MAX", "PTN.MX", "Number of patterns", "", T_NUM, A_PAR, 2, 0, 0, 1, 30, "30", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
  {"PNO_PRG_SEG_MAX", "SEG.MX", "Number of segments", "", T_NUM, A_PAR, 2, 0, 0, 1, 99, "99", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
  {"PNO_PV_L1", "PV", "Process value (loop 1)", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "0", 2003, 1, 0, RO, NULL, 0, 0, 0, 0},
- {"PNO_CSP_L1", "SP", "Target setpoint (loop 1)", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "0", 2004, 1, 0, 0, NULL, 1, 1, 1, 0},
+ {"PNO_CSP_L1", "SP", "Target setpoint (loop 1)", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "0", 2004, 1, 0, 0, NULL, 1, 0, 1, 0},
  {"PNO_OUT_L1", "OUT", "Control output (loop 1)", "%", T_NUM, A_PAR, 2, 1, 0, -50, 1050, "0", 2005, 1, 0, RO, NULL, 0, 0, 0, 0},
- {"PNO_SPNO_L1", "SPNO", "Target setpoint number", "", T_NUM, A_PAR, 2, 0, 0, 1, 8, "1", 2301, 1, 0, 0, NULL, 1, 1, 1, 0},
- {"PNO_PIDNO_L1", "PIDNO", "PID number", "", T_NUM, A_PAR, 2, 0, 0, 1, 8, "1", 2302, 1, 0, 0, NULL, 1, 1, 1, 0},
- {"PNO_A_M_L1", "A/M", "Automatic/manual (loop 1)", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 2101, 1, 1, 0, "AUTO|Automatic;MAN|Manual", 1, 1, 1, 0},
- {"PNO_AT_L1", "AT", "Auto-tuning (loop 1)", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 2102, 1, 2, 0, "OFF|Off;ON|On", 1, 1, 1, 0},
- {"PNO_P_L1_P1", "P", "Proportional band", "%", T_NUM, A_PAR, 2, 1, 0, 1, 9999, "50", 3001, 1, 0, 0, NULL, 1, 1, 2, 0},
- {"PNO_I_L1_P1", "I", "Integral time", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "240", 3002, 1, 0, 0, NULL, 1, 1, 2, 0},
- {"PNO_D_L1_P1", "D", "Derivative time", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "60", 3003, 1, 0, 0, NULL, 1, 1, 2, 0},
- {"PNO_PV_RH_L1", "RH", "PV range upper limit", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "10000", 5201, 1, 0, 0, NULL, 1, 3, 1, 0},
- {"PNO_PV_RL_L1", "RL", "PV range lower limit", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "0", 5202, 1, 0, 0, NULL, 1, 3, 1, 0},
- {"PNO_PV_DP_L1", "SDP", "PV decimal point position", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "1", 5203, 1, 0, 0, "0|0;1|0.0;2|0.00;3|0.000;4|0.0000", 1, 3, 1, 2},
- {"PNO_PV_UNI_L1", "UNIT", "PV unit", "", T_SEL, A_PAR, 2, 0, 0, 0, 2, "1", 5204, 1, 0, 0, "-|No unit;C|degC;F|degF", 1, 3, 1, 0},
- {"PNO_AL1_SEL_L1", "AL1", "Alarm 1 type", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "1", 4001, 1, 0, 0, "OFF|Off;PH|PV high limit;PL|PV low limit;DH|Deviation high limit;DL|Deviation low limit", 1, 2, 1, 0},
- {"PNO_A1_L1", "A1", "Alarm 1 setpoint", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "10000", 4002, 1, 3, 0, NULL, 1, 2, 1, 0},
+ {"PNO_SPNO_L1", "SPNO", "Target setpoint number", "", T_NUM, A_PAR, 2, 0, 0, 1, 8, "1", 2301, 1, 0, 0, NULL, 1, 0, 1, 0},
+ {"PNO_PIDNO_L1", "PIDNO", "PID number", "", T_NUM, A_PAR, 2, 0, 0, 1, 8, "1", 2302, 1, 0, 0, NULL, 1, 0, 1, 0},
+ {"PNO_A_M_L1", "A/M", "Automatic/manual (loop 1)", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 2101, 1, 1, 0, "AUTO|Automatic;MAN|Manual", 1, 0, 1, 0},
+ {"PNO_AT_L1", "AT", "Auto-tuning (loop 1)", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 2102, 1, 2, 0, "OFF|Off;ON|On", 1, 0, 1, 0},
+ {"PNO_P_L1_P1", "P", "Proportional band", "%", T_NUM, A_PAR, 2, 1, 0, 1, 9999, "50", 3001, 1, 0, 0, NULL, 1, 0, 2, 0},
+ {"PNO_I_L1_P1", "I", "Integral time", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "240", 3002, 1, 0, 0, NULL, 1, 0, 2, 0},
+ {"PNO_D_L1_P1", "D", "Derivative time", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "60", 3003, 1, 0, 0, NULL, 1, 0, 2, 0},
+ {"PNO_PV_RH_L1", "RH", "PV range upper limit", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "10000", 5201, 1, 0, 0, NULL, 1, 2, 1, 0},
+ {"PNO_PV_RL_L1", "RL", "PV range lower limit", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "0", 5202, 1, 0, 0, NULL, 1, 2, 1, 0},
+ {"PNO_PV_DP_L1", "SDP", "PV decimal point position", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "1", 5203, 1, 0, 0, "0|0;1|0.0;2|0.00;3|0.000;4|0.0000", 1, 2, 1, 2},
+ {"PNO_PV_UNI_L1", "UNIT", "PV unit", "", T_SEL, A_PAR, 2, 0, 0, 0, 2, "1", 5204, 1, 0, 0, "-|No unit;C|degC;F|degF", 1, 2, 1, 0},
+ {"PNO_AL1_SEL_L1", "AL1", "Alarm 1 type", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "1", 4001, 1, 0, 0, "OFF|Off;PH|PV high limit;PL|PV low limit;DH|Deviation high limit;DL|Deviation low limit", 1, 1, 1, 0},
+ {"PNO_A1_L1", "A1", "Alarm 1 setpoint", "", T_NUM, A_PAR, 2, 1, 1, -19999, 30000, "10000", 4002, 1, 3, 0, NULL, 1, 1, 1, 0},
  {"PNO_PTN_PNAME", "PNAME", "Pattern name", "", T_STR, A_PTN, 20, 0, 0, 0, 0, "", 0, 0, 0, 0, NULL, 2, 1, 1, 0},
  {"PNO_PTN_SSP1", "SSP", "Starting target setpoint", "", T_NUM, A_PTN, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 1, 1, 0},
  {"PNO_SEG_TMRT", "TM.RT", "Segment time or ramp rate", "", T_SEL, A_PTN, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "TIME|Segment time;RATE|Ramp rate", 2, 1, 1, 0},
  {"PNO_SEG_TSP", "TSP", "Final target setpoint", "", T_NUM, A_SEG, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 2, 1, 0},
  {"PNO_SEG_TIME", "TIME", "Segment time", "s", T_NUM, A_SEG, 2, 0, 0, 0, 59999, "65535", 0, 1, 0, 0, NULL, 2, 2, 1, 0},
  /* step editor (part 002): program settings, segment operation (71 insert, 72 delete), PV and time events */
- {"PNO_PROG_SEGT", "SEG.T", "Segment setting method", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "TIME|Segment time;RATE|Ramp rate", 1, 3, 1, 0},
+ {"PNO_PROG_SEGT", "SEG.T", "Segment setting method", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "TIME|Segment time;RATE|Ramp rate", 1, 2, 1, 0},
  {"PNO_PRG_PTN2_TRA", "PT2.G", "Pattern 2 (loop 2) in use", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "OFF|Off;ON|On", 0, 0, 0, 0},
  {"PNO_SYS_PROG", "PROG", "Program function", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "STD|Standard;EXT|Extended", 0, 0, 0, 0},
- {"PNO_ZON_L1", "ZON", "Zone PID", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "OFF|Off;ON|On", 1, 3, 1, 2},
- {"PNO_PROG_TMU", "TMU", "Program time unit", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "HM|Hour.minute;MS|Minute.second", 1, 3, 1, 0},
+ {"PNO_ZON_L1", "ZON", "Zone PID", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "OFF|Off;ON|On", 1, 2, 1, 2},
+ {"PNO_PROG_TMU", "TMU", "Program time unit", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "HM|Hour.minute;MS|Minute.second", 1, 2, 1, 0},
  {"PNO_SEG_JC", "JC", "Segment operation", "", T_NUM, A_SEG, 2, 0, 0, 0, 99, "0", 0, 1, 0, 0, NULL, 0, 0, 0, 0},
  {"PNO_SEG_PTY1", "PV1.TY", "PV event 1 type", "", T_SEL, A_SEG, 2, 0, 0, 0, 4, "0", 0, 1, 0, 0, "OFF|Off;PV.H|PV high limit;PV.L|PV low limit;DV.H|Deviation high limit;DV.L|Deviation low limit", 2, 2, 1, 0},
  {"PNO_SEG_TSC1", "TY1", "Time event 1 type", "", T_SEL, A_SEG, 2, 0, 0, 0, 1, "0", 0, 1, 0, 0, "TIME|On/off time;SEG|Segment", 2, 2, 1, 0},
@@ -136,14 +136,47 @@ static const Param P[] = {
  {"PNO_CTL_TYPE_L2", "CNT2", "Control type (loop 2)", "", T_SEL, A_PAR, 2, 0, 0, 0, 7, "0", 5107, 2, 0, 0, "PID|PID;ONOF|On-off;ONOF2|Two-position;H/C|Heating/cooling;H/C2|Heating/cooling 2;PI|PI;PID2|PID 2;PD|PD", 0, 0, 0, 0},
  {"PNO_SYS_E1", "E1", "Suffix code E1", "", T_NUM, A_PAR, 2, 0, 0, 0, 99, "0", 5108, 0, 0, RO, NULL, 0, 0, 0, 0},
  {"PNO_SYS_E3", "E3", "Suffix code E3", "", T_NUM, A_PAR, 2, 0, 0, 0, 99, "0", 5109, 0, 0, RO, NULL, 0, 0, 0, 0},
+ /* parameter window (003): menu names, input level, program pattern of setpoints, custom display 1 */
+ {"PNO_MENU_OPE", "OPE", "Operation parameters", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_MENU_ALARM", "ALRM", "Alarm parameters", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_MENU_SETUP", "SETUP", "Setup parameters", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_MENU_PROG", "PROG", "Program pattern (setpoints)", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_MENU_CUSTOM_DISPLAY1_TOOL", "CD1", "Custom display 1", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_LEVL_PARAMETER", "LEVL", "Input level", "", T_SEL, A_PAR, 2, 0, 0, 1, 3, "3", 0, 0, 0, 0, "EASY|Easy setting;STD|Standard setting;PRO|Professional setting", 0, 0, 0, 0},
+ {"PNO_UT_PTN_TSP0_L1", "SSP_SEG0", "Starting target setpoint", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "200", 0, 1, 0, 0, NULL, 2, 0, 1, 0},
+ {"PNO_UT_PTN_TSP1_L1", "TSP_SEG1", "Target setpoint", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "500", 0, 1, 0, 0, NULL, 2, 0, 2, 0},
+ {"PNO_UT_PTN_TIME_SEG1", "TIME_SEG1", "Segment time", "min", T_NUM, A_PAR, 2, 0, 0, -1, 5999, "60", 0, 1, 0, 0, NULL, 2, 0, 2, 0},
+ {"PNO_UT_PTN_TSP2_L1", "TSP_SEG2", "Target setpoint", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "800", 0, 1, 0, 0, NULL, 2, 0, 3, 0},
+ {"PNO_UT_PTN_TIME_SEG2", "TIME_SEG2", "Segment time", "min", T_NUM, A_PAR, 2, 0, 0, -1, 5999, "30", 0, 1, 0, 0, NULL, 2, 0, 3, 0},
+ {"PNO_UT_PTN_TSP3_L1", "TSP_SEG3", "Target setpoint", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "300", 0, 1, 0, 0, NULL, 2, 0, 4, 0},
+ {"PNO_UT_PTN_TIME_SEG3", "TIME_SEG3", "Segment time", "min", T_NUM, A_PAR, 2, 0, 0, -1, 5999, "90", 0, 1, 0, 0, NULL, 2, 0, 4, 0},
+ {"PNO_UT_PTN_TSP4_L1", "TSP_SEG4", "Target setpoint", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 0, 5, 0},
+ {"PNO_UT_PTN_TIME_SEG4", "TIME_SEG4", "Segment time", "min", T_NUM, A_PAR, 2, 0, 0, -1, 5999, "-1", 0, 1, 0, 0, NULL, 2, 0, 5, 0},
+ {"PNO_PVDISP_DREG_CD1", "PV.D", "PV display D register", "", 12, A_PAR, 2, 0, 0, 0, 9999, "2004", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_DATADISP_DREG_CD1", "DT.D", "Data display D register", "", 12, A_PAR, 2, 0, 0, 0, 9999, "2005", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_BARUPDISP_SEL_CD1", "BARU.S", "Upper bar display", "", T_SEL, A_PAR, 2, 0, 0, 0, 3, "1", 0, 0, 0, 0, "OFF|Off;PV|PV;SP|Setpoint;OUT|Output", 3, 0, 1, 0},
+ {"PNO_BARUPDISP_TYPE_CD1", "BARU.T", "Upper bar type", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "0", 0, 0, 0, 0, "0|Type 0;1|Type 1;2|Type 2;3|Type 3;4|Type 4", 3, 0, 1, 0},
+ {"PNO_BARDOWNDISP_SEL_CD1", "BARD.S", "Lower bar display", "", T_SEL, A_PAR, 2, 0, 0, 0, 3, "0", 0, 0, 0, 0, "OFF|Off;PV|PV;SP|Setpoint;OUT|Output", 3, 0, 1, 0},
+ {"PNO_BARDOWNDISP_TYPE_CD1", "BARD.T", "Lower bar type", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "0", 0, 0, 0, 0, "0|Type 0;1|Type 1;2|Type 2;3|Type 3;4|Type 4", 3, 0, 1, 0},
+ {"PNO_EVENT1_RERAY_CD1", "EV1.I", "Event lamp 1 I relay", "", 11, A_PAR, 2, 0, 0, 0, 9999, "1", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_EVENT2_RERAY_CD1", "EV2.I", "Event lamp 2 I relay", "", 11, A_PAR, 2, 0, 0, 0, 9999, "2", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_EVENT3_RERAY_CD1", "EV3.I", "Event lamp 3 I relay", "", 11, A_PAR, 2, 0, 0, 0, 9999, "0", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_EVENT4_RERAY_CD1", "EV4.I", "Event lamp 4 I relay", "", 11, A_PAR, 2, 0, 0, 0, 9999, "0", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_EVENT5_RERAY_CD1", "EV5.I", "Event lamp 5 I relay", "", 11, A_PAR, 2, 0, 0, 0, 9999, "0", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_EVENT6_RERAY_CD1", "EV6.I", "Event lamp 6 I relay", "", 11, A_PAR, 2, 0, 0, 0, 9999, "0", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_EVENT7_RERAY_CD1", "EV7.I", "Event lamp 7 I relay", "", 11, A_PAR, 2, 0, 0, 0, 9999, "0", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_EVENT8_RERAY_CD1", "EV8.I", "Event lamp 8 I relay", "", 11, A_PAR, 2, 0, 0, 0, 9999, "0", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
+ {"PNO_STS_LOOP_CD1", "STS.L", "Status display loop", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "1", 0, 0, 0, 0, "OFF|Off;L1|Loop 1", 3, 0, 1, 0},
 };
 #define NPAR ((int)(sizeof(P) / sizeof(P[0])))
 #define PAT(p) (P[p].area != A_PAR)
 
-typedef struct { const char *name; int sheet, menu; } Menu;
+typedef struct { const char *name; int sheet, menu, pattern; } Menu;   /* pattern: PTN_* menu */
 static const Menu M[] = {
-    {"PNO_MENU_OPE", 1, 1}, {"PNO_MENU_ALARM", 1, 2}, {"PNO_MENU_SETUP", 1, 3}, {"PNO_MENU_PROG", 2, 1},
-    {"PNO_MENU_PROG_SEG", 2, 2},
+    {"PNO_MENU_OPE", 1, 0, 0}, {"PNO_MENU_ALARM", 1, 1, 0}, {"PNO_MENU_SETUP", 1, 2, 0}, {"PNO_MENU_PROG", 2, 1, 1},
+    {"PNO_MENU_PROG_SEG", 2, 2, 1},
+    /* parameter window (003): program pattern of setpoints (START, SEG1..4) and custom display 1 */
+    {"PNO_MENU_PROG", 2, 0, 0}, {"PNO_MENU_CUSTOM_DISPLAY1_TOOL", 3, 0, 0},
 };
 #define NMENU ((int)(sizeof(M) / sizeof(M[0])))
 
@@ -307,7 +340,7 @@ static int details(int p, char *sign, wchar16 *name, char *data, char *unit, cha
 static int menu_find(int sheet, int menu, int pattern)
 {
     for (int i = 0; i < NMENU; i++)
-        if (M[i].sheet == sheet && M[i].menu == menu && (strncmp(M[i].name, "PNO_MENU_PROG", 13) == 0) == pattern) return i;
+        if (M[i].sheet == sheet && M[i].menu == menu && M[i].pattern == pattern) return i;
     return -1;
 }
 
