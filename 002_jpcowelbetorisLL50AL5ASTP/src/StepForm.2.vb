@@ -126,7 +126,7 @@ Partial Public Class StepForm
 			End If
 
 
-		Catch ex As Exception
+		Catch ex As Exception : Console.Error.WriteLine("DBG " & ex.ToString)
 		Finally
 			If Not IsNothing(_editParam) Then
 				' _editParam is kept only when it is the last entry of _paramSEG; any other
@@ -407,7 +407,7 @@ Partial Public Class StepForm
 				End If
 
 			End With
-		Catch ex As Exception
+		Catch ex As Exception : Console.Error.WriteLine("DBG2 " & ex.ToString)
 		End Try
 	End Sub
 
@@ -510,8 +510,10 @@ Partial Public Class StepForm
 						End If
 				End Select
 
-				' 値を確定する
+				' 値を確定する (Mono raises CellValidating again from CommitEdit; the flag keeps it out)
+				Me._calcelDGVEvent = True
 				CType(sender, DataGridView).CommitEdit(DataGridViewDataErrorContexts.Commit)
+				Me._calcelDGVEvent = False
 
 			Else
 				Me._myOwner.Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation)

@@ -155,6 +155,8 @@ Partial Public Class StepForm
         If DataGridViewSEG.ColumnCount <= DataGridViewSEGCol.COL_VALUE Then Exit Sub
 
         DrawScale(e, 0)
+        ' DrawGraph reads the values left of the first scrolling column (index 2 or more)
+        If DataGridViewSEG.FirstDisplayedScrollingColumnIndex < DataGridViewSEGCol.COL_VALUE Then Exit Sub
         DrawGraph(GraphDataCol, e, System.Drawing.Color.FromArgb(PatternSetting.Line1Color), 2, Drawing2D.DashStyle.Solid)
         If _ptnInfo.PRG_PTN2_TRA > 0 Then
             DrawGraph(GraphDataCol2, e, System.Drawing.Color.FromArgb(PatternSetting.Line2Color), 2, Drawing2D.DashStyle.Dash)

@@ -73,6 +73,8 @@ static const Param P[] = {
  {"PNO_SYS_PROG", "PROG", "Program function", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "STD|Standard;EXT|Extended", 0, 0, 0, 0},
  {"PNO_ZON_L1", "ZON", "Zone PID", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "OFF|Off;ON|On", 1, 2, 1, 2},
  {"PNO_PROG_TMU", "TMU", "Program time unit", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, 0, "HM|Hour.minute;MS|Minute.second", 1, 2, 1, 0},
+ {"PNO_PTN_SSP2", "SSP2", "Starting target setpoint 2", "", T_NUM, A_PTN, 2, 1, 1, 0, 10000, "0", 0, 2, 0, 0, NULL, 0, 0, 0, 0},
+ {"PNO_SEG_TSP2", "TSP2", "Final target setpoint 2", "", T_NUM, A_SEG, 2, 1, 1, 0, 10000, "0", 0, 2, 0, 0, NULL, 0, 0, 0, 0},
  {"PNO_SEG_JC", "JC", "Segment operation", "", T_NUM, A_SEG, 2, 0, 0, 0, 99, "0", 0, 1, 0, 0, NULL, 0, 0, 0, 0},
  {"PNO_SEG_PTY1", "PV1.TY", "PV event 1 type", "", T_SEL, A_SEG, 2, 0, 0, 0, 4, "0", 0, 1, 0, 0, "OFF|Off;PV.H|PV high limit;PV.L|PV low limit;DV.H|Deviation high limit;DV.L|Deviation low limit", 2, 2, 1, 0},
  {"PNO_SEG_TSC1", "TY1", "Time event 1 type", "", T_SEL, A_SEG, 2, 0, 0, 0, 1, "0", 0, 1, 0, 0, "TIME|On/off time;SEG|Segment", 2, 2, 1, 0},
