@@ -111,16 +111,20 @@ Public Class ConnectionForm
     Private Sub ShowConnectionInfo(ByVal IsMaster As Boolean)
         If IsMaster Then
             DefaultDataGridViewSetting(DataGridViewMaster, _profileStatus, SelectedProtocol)
+            DataGridViewDefaultSetting(DataGridViewMaster, DefaultGridType.ConnectionForm)
             Dim m As Connection = _connectionInfo.ModbusMaster.MasterInfo
             Dim models() As String = GetMasterModels(SelectedProtocol)
             Dim model As String = GetComboBoxItem(models, GetModelName(m.Model))
             If String.IsNullOrEmpty(model) Then model = models(0)
             DataGridViewMaster(ConnectType.Model, 0).Value = model
-            DataGridViewMaster(ConnectType.Address, 0).Value = "01"
+            ' The master is always unit 01; its address is shown as text only.
+            DataGridViewMaster(ConnectType.Address, 0) = New DataGridViewTextBoxCell With {.Value = "01"}
+            DataGridViewMaster(ConnectType.Address, 0).ReadOnly = True
             SetCtlmdCell(DataGridViewMaster, 0, ModelDataConvert(model), m.CTLMD, True)
             DataGridViewMaster(ConnectType.Wordorder, 0).Value = If(m.WordOrder = Connection.WordOrders.LH, My.Resources.WORDORDER_LH, My.Resources.WORDORDER_HL)
         Else
             DefaultDataGridViewSetting(DataGridViewSlave, _profileStatus, SelectedProtocol)
+            DataGridViewDefaultSetting(DataGridViewSlave, DefaultGridType.ConnectionForm)
             For i As Integer = 0 To 30
                 Dim s As Connection = _connectionInfo.ModbusSlave.SlaveInfo(i)
                 DataGridViewSlave(ConnectType.Model, i).Value = GetModelName(s.Model)

@@ -279,21 +279,35 @@ Public Class Filedlg
         If DialogStyle = DialogStyleTypes.OpenDialog Then
 
             If _protcol = OpennetworkProtcols.PROFIBUS_DP Then
-                If GetOpenFileName(ofn) Then
-                    d = DialogResult.OK
-                Else
-                    d = DialogResult.Cancel
-                End If
+                Try
+                    If GetOpenFileName(ofn) Then
+                        d = DialogResult.OK
+                    Else
+                        d = DialogResult.Cancel
+                    End If
+                Catch ex As DllNotFoundException
+                    ' No Windows file dialog library (Mono): the standard dialog chooses the file.
+                    Filter = Filter.Replace(ControlChars.NullChar, "|").TrimEnd("|"c)
+                    d = ShowStandardOpenFileDialog(FileName)
+                End Try
             Else
                 d = ShowStandardOpenFileDialog(FileName)
             End If
         Else
             If _protcol = OpennetworkProtcols.PROFIBUS_DP Then
-                If GetSaveFileName(ofn) Then
-                    d = DialogResult.OK
-                Else
-                    d = DialogResult.Cancel
-                End If
+                Try
+                    If GetSaveFileName(ofn) Then
+                        d = DialogResult.OK
+                    Else
+                        d = DialogResult.Cancel
+                    End If
+                Catch ex As DllNotFoundException
+                    ' No Windows file dialog library (Mono): the standard dialog chooses the file in
+                    ' the folder to save to.
+                    Filter = Filter.Replace(ControlChars.NullChar, "|").TrimEnd("|"c)
+                    FileName = IO.Path.Combine(If(FileName, String.Empty).TrimEnd(ControlChars.NullChar), ProfileFileName)
+                    d = ShowStandardSaveFileDialog(FileName)
+                End Try
             Else
                 d = ShowStandardSaveFileDialog(FileName)
             End If

@@ -456,7 +456,8 @@ Friend Module Module_ProfileForm
                 Dim cliboardCmdDataList As List(Of CommandDefinitionTable)
                 Dim clipboardObj As IDataObject = Clipboard.GetDataObject()
                 ' Other columns paste whole rows copied as a command list.
-                If False = clipboardObj.GetDataPresent(GetType(List(Of CommandDefinitionTable))) Then
+                ' Mono returns no data object for an empty clipboard.
+                If IsNothing(clipboardObj) OrElse False = clipboardObj.GetDataPresent(GetType(List(Of CommandDefinitionTable))) Then
                     '* check exist CommandData in Clipboard
                     Return False
                 Else

@@ -203,7 +203,7 @@ Partial Public Class ProfileForm
             cpData = Clipboard.GetDataObject
             ' Row paste accepts only a List(Of CommandDefinitionTable) on the clipboard; any other
             ' content is ignored.
-            If cpData.GetDataPresent(GetType(List(Of CommandDefinitionTable))) = False Then
+            If IsNothing(cpData) OrElse cpData.GetDataPresent(GetType(List(Of CommandDefinitionTable))) = False Then
                 Exit Sub
             End If
             Dim pastedCmdData As List(Of CommandDefinitionTable)

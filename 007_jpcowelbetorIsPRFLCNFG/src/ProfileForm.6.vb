@@ -63,6 +63,9 @@ Partial Public Class ProfileForm
             setGridColProperty(_areaOUT_DataGridView, _prfproperty.ProfileSettings.GridWriteColInfo)
         End If
 
+        SetTableLayoutStyles()
+        SplitContainer1.SplitterDistance = 225
+
         CreateGridContextMenu()
         KoteiDatadetailsToolStripMenuItem.Checked = _prfstatus.KoteiDataDetails
         LabelRDSize.Text = _profileData.ProfileInfo.RdAreaSize.ToString()
@@ -72,6 +75,24 @@ Partial Public Class ProfileForm
         ReloadProfileForm()
         ChangeGridEditMode(False)
         RaiseEvent ProfileForm_ToolBarSetting()
+    End Sub
+
+    ''' <summary>
+    ''' Row and column styles of the table layouts: grids and the tab control take the free space,
+    ''' labels their own height (Mono does not apply these layout settings from the resources).
+    ''' </summary>
+    Private Sub SetTableLayoutStyles()
+        For Each tlp As TableLayoutPanel In {TableLayoutPanelArea, TableLayoutPanelLeft, TableLayoutPanelRight,
+                                             TableLayoutPanelCCLinkINBit, TableLayoutPanelCCLinkINWord, TableLayoutPanelCCLinkOUTBit, TableLayoutPanelCCLinkOUTWord}
+            tlp.ColumnStyles.Clear()
+            tlp.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
+            tlp.RowStyles.Clear()
+            For row As Integer = 0 To tlp.RowCount - 1
+                Dim c As Control = tlp.GetControlFromPosition(0, row)
+                tlp.RowStyles.Add(If(TypeOf c Is DataGridView OrElse TypeOf c Is TabControl,
+                                     New RowStyle(SizeType.Percent, 100), New RowStyle(SizeType.AutoSize)))
+            Next
+        Next
     End Sub
 
     Private Sub ProfileForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing

@@ -66,6 +66,10 @@ Public Class ProtcolSelectDialog
       Me.RadioButtonDeviceNet.Text = My.Resources.PROTOCOL_DEVICENET
       ' One button covers both CC-Link versions, so its text joins both resource names with " / ".
       Me.RadioButtonCCLink.Text = My.Resources.PROTOCOL_CCLINK_V1 & " / " & My.Resources.PROTOCOL_CCLINK_V2
+      ' The protocol handed in is the one offered.
+      Me.RadioButtonPROFIBUSDP.Checked = (_protcol = ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
+      Me.RadioButtonDeviceNet.Checked = (_protcol = ModbusMaster.OpennetworkProtcols.DeviceNet)
+      Me.RadioButtonCCLink.Checked = (_protcol = ModbusMaster.OpennetworkProtcols.CCLinkV1 Or _protcol = ModbusMaster.OpennetworkProtcols.CCLinkV2)
    End Sub
 
    Public Sub New()
