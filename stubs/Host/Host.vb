@@ -23,6 +23,8 @@ Partial Public Class Host
     ''' <summary>Registers of the stand-in controller, answered to the plug-ins' requests</summary>
     Private ReadOnly _bank As New LL50ADevice.RegisterBank
     Private _pendingComm As Integer
+    ''' <summary>Requests and replies are written to the console when LL50A_HOST_TRACE is set</summary>
+    Private ReadOnly _trace As Boolean = Not String.IsNullOrEmpty(Environment.GetEnvironmentVariable("LL50A_HOST_TRACE"))
     Private ReadOnly _subWindows As New Dictionary(Of IL5A_Host.TypeSubWindow, Form)
     Private ReadOnly _visibleWindows As New Dictionary(Of IL5A_Host.TypeSubWindow, Boolean)
 
@@ -34,7 +36,15 @@ Partial Public Class Host
     Public Shared Sub Main(ByVal args As String())
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
-        Application.Run(New Host(If(args.Length > 0, args(0), "PAR")))
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+        Dim window As New Host(If(args.Length > 0, args(0), "PAR"))
+        ' a plug-in's fault is reported and leaves the host running
+        AddHandler Application.ThreadException,
+            Sub(sender As Object, e As Threading.ThreadExceptionEventArgs)
+                Console.Error.WriteLine(e.Exception.ToString())
+                window.ShowStatus(e.Exception.GetType().Name & ": " & e.Exception.Message)
+            End Sub
+        Application.Run(window)
     End Sub
 
     Public Sub New(ByVal target As String)
@@ -239,16 +249,37 @@ Partial Public Class Host
         ShowStatus("environmental setting")
     End Sub
 
+    ''' <summary>Menus of the active child merged by the host (children without a MainMenuStrip)</summary>
+    Private ReadOnly _mergedMenus As New List(Of MenuStrip)
+
     ''' <summary>
-    ''' MatchOnly items of a child's menu merge by Text: the host's top-level menus take the texts of
-    ''' the child's menus of the same Name (EditMenu, ViewMenu ...) before the merge.
+    ''' Merges the active child's menus into the host's (as an MDI parent does): MatchOnly items merge
+    ''' by Text, so the host's top-level menus first take the texts of the child's menus of the same
+    ''' Name (EditMenu, ViewMenu ...). A child's MainMenuStrip is merged by Windows Forms itself; the
+    ''' other MenuStrips of a child are merged here and hidden while merged.
     ''' </summary>
     Protected Overrides Sub OnMdiChildActivate(ByVal e As EventArgs)
+        If _mergedMenus.Count > 0 Then
+            ToolStripManager.RevertMerge(MainMenu)
+            For Each strip As MenuStrip In _mergedMenus
+                If Not strip.IsDisposed Then strip.Visible = True
+            Next
+            _mergedMenus.Clear()
+        End If
         Dim child As Form = ActiveMdiChild
-        If child IsNot Nothing AndAlso child.MainMenuStrip IsNot Nothing Then
-            For Each item As ToolStripItem In child.MainMenuStrip.Items
-                Dim mine As ToolStripItem = MainMenu.Items(item.Name)
-                If mine IsNot Nothing AndAlso Not String.IsNullOrEmpty(item.Text) Then mine.Text = item.Text
+        If child IsNot Nothing Then
+            Dim strips As List(Of MenuStrip) = If(child.MainMenuStrip IsNot Nothing, New List(Of MenuStrip) From {child.MainMenuStrip},
+                                                  child.Controls.OfType(Of MenuStrip)().Where(Function(m) m.AllowMerge).ToList())
+            For Each strip As MenuStrip In strips
+                For Each item As ToolStripItem In strip.Items
+                    Dim mine As ToolStripItem = MainMenu.Items(item.Name)
+                    If mine IsNot Nothing AndAlso Not String.IsNullOrEmpty(item.Text) Then mine.Text = item.Text
+                Next
+                If child.MainMenuStrip Is Nothing Then
+                    ToolStripManager.Merge(strip, MainMenu)
+                    strip.Visible = False
+                    _mergedMenus.Add(strip)
+                End If
             Next
         End If
         MyBase.OnMdiChildActivate(e)
@@ -266,12 +297,14 @@ Partial Public Class Host
 
     ''' <summary>
     ''' Accepts a request and answers it later on the UI thread (as a communication thread would):
-    ''' reads return the bank's values, 2 bytes per register big-endian; writes store WriteData.
+    ''' reads (Read, TrendMsgRead, REG_BROADREAD) return the bank's values, 2 bytes per register
+    ''' big-endian; writes (Write, TrendMsgWrite) store WriteData.
     ''' Requests of other function codes (notices) are accepted without a reply.
     ''' </summary>
     Private Function Answer(ByVal request As IL5A_Host.uCommRequest, ByVal reply As Action(Of IL5A_Host.uCommReceive)) As Boolean
         Select Case request.FuncCode
-            Case IL5A_Host.CommFuncCode.Read, IL5A_Host.CommFuncCode.REG_BROADREAD, IL5A_Host.CommFuncCode.Write
+            Case IL5A_Host.CommFuncCode.Read, IL5A_Host.CommFuncCode.TrendMsgRead, IL5A_Host.CommFuncCode.REG_BROADREAD,
+                 IL5A_Host.CommFuncCode.Write, IL5A_Host.CommFuncCode.TrendMsgWrite
             Case Else
                 Return True
         End Select
@@ -279,7 +312,10 @@ Partial Public Class Host
         BeginInvoke(New MethodInvoker(
             Sub()
                 _pendingComm -= 1
-                reply(Execute(request))
+                Dim receive As IL5A_Host.uCommReceive = Execute(request)
+                If _trace Then Console.WriteLine("comm {0}/{1} {2} [{3}] -> {4} [{5}]", request.SourceId, request.SourceId_Kbn, request.FuncCode,
+                                                 String.Join(",", If(request.DRegNo, New Integer() {})), receive.Errcd, BitConverter.ToString(receive.byteRecvData))
+                reply(receive)
             End Sub))
         Return True
     End Function
@@ -298,7 +334,7 @@ Partial Public Class Host
             Return receive
         End If
         receive.Errcd = IL5A_Host.RSSEQ_ERR.NORMAL
-        If request.FuncCode = IL5A_Host.CommFuncCode.Write Then
+        If request.FuncCode = IL5A_Host.CommFuncCode.Write OrElse request.FuncCode = IL5A_Host.CommFuncCode.TrendMsgWrite Then
             _bank.Write(registers, If(request.WriteData, New Integer(registers.Length - 1) {}))
         Else
             Dim values As UShort() = _bank.Read(registers)
@@ -327,7 +363,7 @@ Partial Public Class Host
                 If Not PAR_DRegNo(item.PNo, regStart, regEnd, PARA_VER) Then regStart = -1
                 registers.Add(regStart)
                 If item.IsFloat Then registers.Add(If(regStart < 0, -1, regStart + 1))
-                If mode.CommFuncCode <> IL5A_Host.CommFuncCode.Write Then Continue For
+                If mode.CommFuncCode <> IL5A_Host.CommFuncCode.Write AndAlso mode.CommFuncCode <> IL5A_Host.CommFuncCode.TrendMsgWrite Then Continue For
                 Dim number As Double
                 If Not Double.TryParse(item.Data, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number) Then
                     number = If(item.IsFloat, item.fData, item.nData)
