@@ -221,7 +221,7 @@ Public Interface IL5A_MNT
     End Class
 
     Class DataRegister
-        Public DRegInfo As IL5A_Host.DRegisterInfo
+        Public DRegInfo As New IL5A_Host.DRegisterInfo
         Public DataType As IL5A_Host.TE_PARA_TYPE
         Public Param() As IL5A_Host.TS_PARAMETER_TABLE
     End Class

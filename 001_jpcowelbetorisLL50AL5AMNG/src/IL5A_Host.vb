@@ -402,11 +402,12 @@ Partial Public Interface IL5A_Host
 
     ''' <summary>パラメータの型</summary>
     Enum TE_PARA_TYPE
-        INT_STR_TYPE = 0
-        INT_SEL_TYPE
-        REAL_TYPE
-        VarSTRING
-        TYPE_ADDR
+        ' 選択(0)・数値(1)・文字列(8)はパラメータ表の型(PAR_GetType)の値
+        INT_STR_TYPE = 8
+        INT_SEL_TYPE = 0
+        REAL_TYPE = 1
+        VarSTRING = 8
+        TYPE_ADDR = 4
         DP_DATA
         DP_HEX_VALUE
         DP_INSTSTUS

@@ -92,7 +92,7 @@ Public Class DataSetWindow
             ComboBoxValue.Items.Clear()
             If value IsNot Nothing Then
                 For Each item As IL5A_Host.SelectionItem In value
-                    If Not String.IsNullOrEmpty(item.Item) Then ComboBoxValue.Items.Add(item.Item)
+                    ComboBoxValue.Items.Add(item.Item)
                 Next
             End If
             ComboBoxValue.Visible = ComboBoxValue.Items.Count > 0
@@ -101,7 +101,7 @@ Public Class DataSetWindow
     End Property
 
     ''' <summary>
-    ''' 読んだ現在値(選択型は選択肢の番号か名称)。空は値が無い(読めなかった)ことを表し、入力できない。
+    ''' 読んだ現在値(選択型は選択肢の値か名称)。空は値が無い(読めなかった)ことを表し、入力できない。
     ''' </summary>
     Public WriteOnly Property SetRegisterData As String
         Set(ByVal value As String)
@@ -111,12 +111,10 @@ Public Class DataSetWindow
                 Exit Property
             End If
             If ComboBoxValue.Visible Then
-                Dim index As Integer
-                If Integer.TryParse(value, index) AndAlso index >= 0 AndAlso index < ComboBoxValue.Items.Count Then
-                    ComboBoxValue.SelectedIndex = index
-                Else
-                    ComboBoxValue.SelectedItem = value
-                End If
+                Dim number As Integer
+                Dim index As Integer = -1
+                If Integer.TryParse(value, number) Then index = Array.FindIndex(_comboString, Function(s) s.Value = number)
+                If index >= 0 Then ComboBoxValue.SelectedIndex = index Else ComboBoxValue.SelectedItem = value
             Else
                 TextBoxValue.Text = value
             End If
@@ -182,8 +180,9 @@ Public Class DataSetWindow
     Private Sub ButtonOK_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim result As String
         If ComboBoxValue.Visible Then
+            ' 選択型は選択肢の値を書く
             If ComboBoxValue.SelectedIndex < 0 Then Exit Sub
-            result = ComboBoxValue.SelectedItem.ToString
+            result = _comboString(ComboBoxValue.SelectedIndex).Value.ToString
         Else
             result = TextBoxValue.Text
             If SetspecialValue <> 0 Then result = MyOwner.GetBeforeValue(SetspecialValue, result)
