@@ -641,6 +641,9 @@ Partial Public Class MDIParent
     '印刷前の初期化処理
     Private Sub GetPrintSettings(ByRef pd As PrintDocument)
         pd = New Drawing.Printing.PrintDocument()
+        ' The data rows are measured with the font they are printed in; the preview's print button starts print_start.
+        Font_DataArea = New Font(Me.Font.Name, 10, FontStyle.Regular)
+        print_click = AddressOf print_start
         AddHandler pd.QueryPageSettings, AddressOf QueryPageSettings
         AddHandler pd.PrintPage, AddressOf PrintPage
         AddHandler pd.EndPrint, AddressOf pdEndPrint

@@ -112,12 +112,10 @@ Public Class WordSizeDialog
 
         ' データ削除（必要な場合）
         Select Case Me.checkUpdateWordSize(CommandDefinitionTable.AreaTypes.ReadArea)
-            Case DeleteResult.NoDeleteData
+            Case DeleteResult.NoDeleteData, DeleteResult.Delete_OK
                 If Me.checkUpdateWordSize(CommandDefinitionTable.AreaTypes.WriteArea) = DeleteResult.Delete_NG Then
                     Return CheckResult.FailWrSize
                 End If
-            Case DeleteResult.Delete_OK
-                Return CheckResult.OK
             Case DeleteResult.Delete_NG
                 Return CheckResult.FailRdSize
         End Select

@@ -36,7 +36,9 @@ Public Class ProgramTests
 
         ' File - Exit closes the program.
         main.Invoke(Sub() main.ExitToolStripMenuItem.PerformClick())
-        Assert.True(ui.Join(30000), "the program did not end after Exit")
+        Dim ended As Boolean = ui.Join(30000)
+        If Not ended Then Console.WriteLine("OPEN: " & String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Text)))
+        Assert.True(ended, "the program did not end after Exit")
         Assert.Null(failure)
     End Sub
 End Class
