@@ -84,8 +84,8 @@ Public Interface IL5A_STP
         AllPatternDownload
         FullDownload
         ' Names the step editor (part 002) uses.
-        ADD = MakePattern
         ADD_PATTERN
+        ADD = MakePattern
         SEGTOTAL = PatternCopy
         LOAD_PATTERN_OTHER = OnePatternRead
         EEPROM_LARGE = AllPatternRead

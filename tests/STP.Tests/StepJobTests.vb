@@ -1,0 +1,158 @@
+Imports Xunit
+
+''' <summary>
+''' The step editor's jobs through its Base, joined to the stand-in host as the host joins it.
+''' The host's message boxes are recorded (answered OK/Yes) instead of shown.
+''' </summary>
+Public Class StepJobTests
+    Implements IDisposable
+
+    Private Class TestHost
+        Inherits LL50AHost.Host
+        Implements IL5A_Host
+        Public ReadOnly Messages As New List(Of String)
+        Public Sub New()
+            ' no plug-in of its own: the tests hand the host's data to Base as OpenTarget does
+            MyBase.New("NONE")
+        End Sub
+        Public Function NeptuneMsgBox(ByVal Prompt As String, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly) As MsgBoxResult Implements IL5A_Host.NeptuneMsgBox
+            Messages.Add(Prompt)
+            Return If((Buttons And MsgBoxStyle.YesNo) = MsgBoxStyle.YesNo, MsgBoxResult.Yes, MsgBoxResult.Ok)
+        End Function
+    End Class
+
+    Private ReadOnly _host As TestHost
+    Private ReadOnly _stp As Base
+    Private ReadOnly _ver As String
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("LL50A_DATA", IO.Path.Combine(IO.Path.GetTempPath(), "ll50a-stp-tests"))
+        _host = New TestHost
+        _ver = _host.PARA_VER
+        _stp = New Base
+        _stp.Host = _host
+        _stp.PARA_VER = _ver
+        _stp.LEVL_PARA = IL5A_Host.LEVL_PARAMETER.CONF_LEVL_ADVANCE
+        For ptn As Integer = 1 To 30
+            _stp.DeletePattern(ptn, False)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For ptn As Integer = 1 To 30
+            _stp.DeletePattern(ptn, False)
+        Next
+        _host.Dispose()
+    End Sub
+
+    ''' <summary>Writes segments (TSP, TIME) 1.. of a pattern and its name into the table.</summary>
+    Private Sub MakePattern(ByVal ptn As Integer, ByVal name As String, ParamArray segs As Integer())
+        Dim tsp, time, pname As Integer
+        _host.PAR_GetParameterNoByName("PNO_SEG_TSP", tsp, _ver)
+        _host.PAR_GetParameterNoByName("PNO_SEG_TIME", time, _ver)
+        _host.PAR_GetParameterNoByName("PNO_PTN_PNAME", pname, _ver)
+        _host.PTN_SetParameter(pname, name, _ver, 0, ptn, 1)
+        For s As Integer = 1 To segs.Length
+            _host.PTN_SetParameter(tsp, segs(s - 1).ToString, _ver, 0, ptn, s)
+            _host.PTN_SetParameter(time, "60", _ver, 0, ptn, s)
+        Next
+    End Sub
+
+    Private Function SegValue(ByVal key As String, ByVal ptn As Integer, ByVal seg As Integer) As String
+        Dim pno As Integer
+        Dim data As String = String.Empty
+        _host.PAR_GetParameterNoByName(key, pno, _ver)
+        _host.PTN_GetParameter(pno, data, _ver, , ptn, seg)
+        Return data.Trim()
+    End Function
+
+    <Fact>
+    Public Sub OpenEditor_ShowsThePatternsInTabs()
+        MakePattern(2, "RAMP", 1000, 5000)
+        _host.Show()
+        _stp.PatternSetting = New IL5A_STP.PatternSettings
+        _stp.Show()
+        Application.DoEvents()
+        Dim form As Form = _host.MdiChildren.Single()
+        Dim tabs As TabControl = DirectCast(form.Controls.Find("TabPattern", True).Single(), TabControl)
+        Assert.Equal("PTN2", tabs.TabPages(0).Text)
+        Assert.Equal(New Integer() {2}, _stp.L5A_StepData.PatternNum.ToArray())
+        Assert.Equal("RAMP", _stp.L5A_StepData.PatternDatas(0).PTN_PNAME)
+        Assert.Equal("Segments used: 2 / 99", DirectCast(form.Controls.Find("StatusStrip1", True).Single(), StatusStrip).Items(0).Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CopyThenDeletePattern_MovesSegmentsInTheTable()
+        MakePattern(1, "SOURCE", 100, 200, 300)
+        _stp.CopyPTN(1, 4)
+        Assert.Equal(3, _host.GetPTN_USE_SEG(_ver, 4))
+        Assert.Equal("200", SegValue("PNO_SEG_TSP", 4, 2))
+        Assert.Equal("SOURCE", SegValue("PNO_PTN_PNAME", 4, 1))
+
+        Assert.True(_stp.DeletePattern(4, True))
+        Assert.Equal(0, _host.GetPTN_USE_SEG(_ver, 4))
+        Assert.Equal(3, _host.GetPTN_USE_SEG(_ver, 1))
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndReload_StepData_RestoresThePatterns()
+        MakePattern(3, "SAVED", 150, 250)
+        Dim saved As New Text.StringBuilder
+        Using writer As Xml.XmlWriter = Xml.XmlWriter.Create(saved)
+            writer.WriteStartElement("STP")
+            _stp.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        _stp.DeletePattern(3, False)
+        Assert.Equal(0, _host.GetPTN_USE_SEG(_ver, 3))
+
+        Using reader As Xml.XmlReader = Xml.XmlReader.Create(New IO.StringReader(saved.ToString))
+            reader.MoveToContent()
+            _stp.ReadXml(reader)
+        End Using
+        Assert.Equal(2, _host.GetPTN_USE_SEG(_ver, 3))
+        Assert.Equal("250", SegValue("PNO_SEG_TSP", 3, 2))
+        Assert.Equal("SAVED", SegValue("PNO_PTN_PNAME", 3, 1))
+        Assert.Equal(New Integer() {3}, _stp.L5A_StepData.PatternNum.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub PatternCsv_HoldsNameAndSegmentValues()
+        MakePattern(5, "CSV, ONE", 10, 20)
+        Dim data As New IL5A_STP.L5A_DataStep
+        data.PatternDatas = New IL5A_STP.PatternData() {_host.GetParaDataDLLBySteoOne(5, _host.GetAllMenuInfoByPTN(1, _ver), _ver, True)}
+        Dim lines As String() = _stp.GetPatternCSVData(5, data, _ver).ToString().Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal("PTN5,""CSV, ONE""", lines(0))
+        Assert.Contains("Final target setpoint,,10,20", lines)
+        Assert.Contains("Segment time,s,60,60", lines)
+    End Sub
+
+    <Fact>
+    Public Sub SegmentLimits_RefuseMoreThanTheMaximum()
+        ' total segments (PNO_PRG_SEG_MAX 99): a copy adds the source and drops the destination's
+        Assert.True(_stp.CheckOneSegNum(IL5A_STP.MaxSegCheckType.SEGTOTAL, 1, 10, 90, 1))
+        Assert.False(_stp.CheckOneSegNum(IL5A_STP.MaxSegCheckType.SEGTOTAL, 1, 10, 90, 0))
+        Assert.Contains("(100 of 99)", _host.Messages.Last())
+        ' adding one segment counts the segments in use
+        MakePattern(1, "A", Enumerable.Repeat(1, 50).ToArray())
+        MakePattern(2, "B", Enumerable.Repeat(1, 48).ToArray())
+        Assert.True(_stp.CheckOneSegNum(IL5A_STP.MaxSegCheckType.ADD, 1, 51))
+        MakePattern(3, "C", 1)
+        Assert.False(_stp.CheckOneSegNum(IL5A_STP.MaxSegCheckType.ADD, 1, 52))
+        ' inserting into one pattern: its segments plus the inserted ones
+        Assert.True(_stp.CheckOnePatternSegNum(IL5A_STP.SegCheckType.InsertSegment, 98, 1, 1))
+        Assert.False(_stp.CheckOnePatternSegNum(IL5A_STP.SegCheckType.InsertSegment, 99, 1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub PatternNumberRange_IsOneToPatternMaximum()
+        Assert.False(_stp.CheckOnePatternSegNum(IL5A_STP.SegCheckType.LOAD_PATTERN_INCLUDE_SEG0, 0, 0))
+        Assert.True(_stp.CheckOnePatternSegNum(IL5A_STP.SegCheckType.LOAD_PATTERN_INCLUDE_SEG0, 30, 30))
+        Assert.False(_stp.CheckOnePatternSegNum(IL5A_STP.SegCheckType.LOAD_PATTERN_INCLUDE_SEG0, 31, 31))
+        _host.Messages.Clear()
+        Assert.False(_stp.DeletePattern(31, True))
+        Assert.False(_stp.DeletePattern(0, False))
+        Assert.Equal(New String() {"Pattern 31 is outside the pattern numbers."}, _host.Messages.ToArray())
+    End Sub
+End Class
