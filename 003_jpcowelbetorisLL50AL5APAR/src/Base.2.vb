@@ -526,7 +526,7 @@ Partial Public Class Base
     ''' <param name="DivisionType">除算区分 0で乗算 1で除算</param>
     ''' <returns>変換後表示データ</returns>
     ''' <remarks></remarks>
-    Public Function ChangeDecimalPoint(ByVal pno As Integer, ByVal ChangeData As String, Optional ByVal DivisionType As Boolean = True) As String
+    Public Function ChangeDecimalPoint(ByVal pno As Integer, ByVal ChangeData As String, Optional ByVal DivisionType As Boolean = False) As String
         Dim ParaType As Integer
         Dim srcNum As String = _host.ExPeriodNumberToGlobalNumber(ChangeData)
 

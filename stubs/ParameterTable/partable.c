@@ -25,7 +25,7 @@
 
 typedef uint16_t wchar16;
 
-enum { T_SEL = 0, T_NUM = 1, T_STR = 8 };           /* PAR_GetType values */
+enum { T_SEL = 0, T_NUM = 5, T_STR = 8 };           /* PAR_GetType values (1 would be a floating value) */
 enum { A_PAR = 1, A_PTN = 2, A_SEG = 3 };            /* PAR_GetArea: parameter, pattern, segment */
 enum { RO = 1 };                                     /* flags: read only */
 
