@@ -4,6 +4,97 @@ Partial Public Class Host
 
     Private Const SEG_TIME_UNUSED As String = "65535"
 
+#Region "File menu for the step editor (save/open step data, pattern CSV, pattern print)"
+    Private Sub Host_LoadStepMenus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        If _target <> "STP" Then Return
+        Dim items As ToolStripItem() = {
+            New ToolStripMenuItem("&Save step data...", Nothing, AddressOf SaveStepData_Click) With {.Name = "SaveStepDataMenuItem"},
+            New ToolStripMenuItem("&Open step data...", Nothing, AddressOf OpenStepData_Click) With {.Name = "OpenStepDataMenuItem"},
+            New ToolStripMenuItem("Pattern &CSV...", Nothing, AddressOf PatternCsv_Click) With {.Name = "PatternCsvMenuItem"},
+            New ToolStripMenuItem("&Print pattern...", Nothing, AddressOf PrintPattern_Click) With {.Name = "PrintPatternMenuItem"},
+            New ToolStripSeparator()}
+        For i As Integer = 0 To items.Length - 1
+            FileMenu.DropDownItems.Insert(i, items(i))
+        Next
+    End Sub
+
+    ''' <summary>Writes &lt;STP&gt; holding the plug-in's step data (IXmlSerializable.WriteXml).</summary>
+    Private Sub SaveStepData_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If _stp Is Nothing Then Return
+        Using dialog As New SaveFileDialog With {.Filter = "Step data (*.xml)|*.xml", .InitialDirectory = _folderInfo.CommonAppDataFolder, .FileName = New IL5A_STP.L5A_DataStep().GetFileName()}
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            Using writer As Xml.XmlWriter = Xml.XmlWriter.Create(dialog.FileName, New Xml.XmlWriterSettings With {.Indent = True})
+                writer.WriteStartElement("STP")
+                _stp.WriteXml(writer)
+                writer.WriteEndElement()
+            End Using
+            _modified = False
+            ShowStatus("step data saved: " & dialog.FileName)
+        End Using
+    End Sub
+
+    ''' <summary>Reads a file written by SaveStepData into the plug-in (IXmlSerializable.ReadXml).</summary>
+    Private Sub OpenStepData_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If _stp Is Nothing Then Return
+        Using dialog As New OpenFileDialog With {.Filter = "Step data (*.xml)|*.xml", .InitialDirectory = _folderInfo.CommonAppDataFolder}
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            Using reader As Xml.XmlReader = Xml.XmlReader.Create(dialog.FileName)
+                reader.MoveToContent()
+                _stp.ReadXml(reader)
+            End Using
+            _modified = False
+            ShowStatus("step data read: " & dialog.FileName)
+        End Using
+    End Sub
+
+    ''' <summary>The patterns ticked in the plug-in's pattern select dialog, read from the table.</summary>
+    Private Function SelectPatterns(ByVal type As IL5A_STP.L5A_DataStep.PatternSelectType) As IL5A_STP.L5A_DataStep
+        Dim ticks As New List(Of Boolean)
+        If _stp.ShowPatternSelectDialog(_stp.GetPTNBaseParameter(PARA_VER), Nothing, _stp.GetSegmentData(PARA_VER), Nothing, type, ticks, New Hashtable, Me) <> DialogResult.OK Then Return Nothing
+        Dim menus As IL5A_PAR.MenuParameter() = GetAllMenuInfoByPTN(1, PARA_VER)
+        Dim datas As New List(Of IL5A_STP.PatternData)
+        For i As Integer = 0 To ticks.Count - 1
+            If ticks(i) Then datas.Add(GetParaDataDLLBySteoOne(i + 1, menus, PARA_VER, True))
+        Next
+        If datas.Count = 0 Then Return Nothing
+        Dim data As New IL5A_STP.L5A_DataStep
+        data.PatternDatas = datas.ToArray()
+        Return data
+    End Function
+
+    Private Sub PatternCsv_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If _stp Is Nothing Then Return
+        Dim data As IL5A_STP.L5A_DataStep = SelectPatterns(IL5A_STP.L5A_DataStep.PatternSelectType.CSVPatternFileSave)
+        If data Is Nothing Then Return
+        Dim ptn As Integer = data.PatternDatas(0).PTN_No
+        Using dialog As New SaveFileDialog With {.Filter = "CSV (*.csv)|*.csv", .InitialDirectory = _folderInfo.CommonAppDataFolder, .FileName = "PTN" & ptn.ToString() & ".csv"}
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            IO.File.WriteAllText(dialog.FileName, _stp.GetPatternCSVData(ptn, data, PARA_VER).ToString())
+            ShowStatus("pattern CSV saved: " & dialog.FileName)
+        End Using
+    End Sub
+
+    ''' <summary>Print preview of the ticked patterns (the plug-in draws each page below the host's title).</summary>
+    Private Sub PrintPattern_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If _stp Is Nothing Then Return
+        Dim data As IL5A_STP.L5A_DataStep = SelectPatterns(IL5A_STP.L5A_DataStep.PatternSelectType.PrintPattern)
+        If data Is Nothing Then Return
+        Using document As New Drawing.Printing.PrintDocument With {.DocumentName = "Program pattern"}
+            AddHandler document.BeginPrint, Sub(s As Object, a As Drawing.Printing.PrintEventArgs) _stp.Print_Init()
+            AddHandler document.PrintPage,
+                Sub(s As Object, a As Drawing.Printing.PrintPageEventArgs)
+                    Using font As New Font("Arial", 12, FontStyle.Bold)
+                        a.Graphics.DrawString("Program pattern  " & PARA_VER, font, Brushes.Black, a.MarginBounds.Left, a.MarginBounds.Top)
+                    End Using
+                    _stp.GetPrintPage(data, a, a.MarginBounds.Top + 30, a.MarginBounds.Bottom)
+                End Sub
+            Using preview As New PrintPreviewDialog With {.Document = document, .Width = 800, .Height = 700}
+                preview.ShowDialog(Me)
+            End Using
+        End Using
+    End Sub
+#End Region
+
     ''' <summary>Segments in use: 1, 2, ... up to the first whose PNO_SEG_TIME is 65535.</summary>
     Public Function GetPTN_USE_SEG(ByVal DLLVersion As String, ByVal PatternNo As Integer) As Integer Implements IL5A_Host.GetPTN_USE_SEG
         Dim pno As Integer
