@@ -50,7 +50,7 @@ Partial Public Class Host
     Public Sub New(ByVal target As String)
         _target = target.Trim().ToUpperInvariant()
         InitializeComponent()
-        InstallParameterTables()
+        InstallData()
         _llp = LoadPlugin(Of IL5A_LLP)("L5A_LLP")
         If _llp IsNot Nothing Then
             Dim models As New IL5A_Host.ModelDLLReference
@@ -94,11 +94,26 @@ Partial Public Class Host
     End Sub
 
 #Region "Plug-ins"
-    ''' <summary>Copies the parameter tables shipped next to the exe (UT5xPAR10401.dll ...) into the Table folder, as an installer would.</summary>
-    Private Sub InstallParameterTables()
-        For Each table As String In IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*PAR?????.dll")
-            Dim target As String = IO.Path.Combine(_folderInfo.TableFolder, IO.Path.GetFileName(table))
-            If Not IO.File.Exists(target) OrElse IO.File.GetLastWriteTimeUtc(target) < IO.File.GetLastWriteTimeUtc(table) Then IO.File.Copy(table, target, True)
+    ''' <summary>
+    ''' Installs what is shipped next to the exe into the data folder, as an installer would: the
+    ''' parameter tables (UT5xPAR10401.dll ...) into the Table folder, the ladder data (Ladder\) below
+    ''' CommonAppDataFolder. Newer files replace older ones.
+    ''' </summary>
+    Private Sub InstallData()
+        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim files As New List(Of KeyValuePair(Of String, String))
+        For Each table As String In IO.Directory.GetFiles(dir, "*PAR?????.dll")
+            files.Add(New KeyValuePair(Of String, String)(table, IO.Path.Combine(_folderInfo.TableFolder, IO.Path.GetFileName(table))))
+        Next
+        Dim ladder As String = IO.Path.Combine(dir, "Ladder")
+        If IO.Directory.Exists(ladder) Then
+            IO.Directory.CreateDirectory(IO.Path.Combine(_folderInfo.CommonAppDataFolder, "Ladder"))
+            For Each file As String In IO.Directory.GetFiles(ladder)
+                files.Add(New KeyValuePair(Of String, String)(file, IO.Path.Combine(_folderInfo.CommonAppDataFolder, "Ladder", IO.Path.GetFileName(file))))
+            Next
+        End If
+        For Each f As KeyValuePair(Of String, String) In files
+            If Not IO.File.Exists(f.Value) OrElse IO.File.GetLastWriteTimeUtc(f.Value) < IO.File.GetLastWriteTimeUtc(f.Key) Then IO.File.Copy(f.Key, f.Value, True)
         Next
     End Sub
 
@@ -167,7 +182,7 @@ Partial Public Class Host
                 Dim settings As New IL5A_LAD.LadderSettings
                 settings.Initialize()
                 _lad.LadderSetting = settings
-                _lad.Nept = New IL5A_Host.NeptuneResource
+                _lad.Nept = LadderRegisters()
                 Dim ladder As New IL5A_LAD.L5A_DataLadder
                 Try
                     ladder.Initialize(Me, IL5A_Host.DLLType.UT5x, PARA_VER)
@@ -249,14 +264,33 @@ Partial Public Class Host
         ShowStatus("environmental setting")
     End Sub
 
-    ''' <summary>Menus of the active child merged by the host (children without a MainMenuStrip)</summary>
+    ''' <summary>
+    ''' Gives the host's menus what the child's items merge into, matched by Name: the child's text,
+    ''' and for a Replace item that finds nothing a disabled item of its text (a placeholder that
+    ''' stays when the child is gone).
+    ''' </summary>
+    Private Shared Sub PrepareMerge(ByVal source As ToolStripItemCollection, ByVal target As ToolStripItemCollection)
+        For Each item As ToolStripItem In source
+            If String.IsNullOrEmpty(item.Name) Then Continue For
+            Dim mine As ToolStripItem = target(item.Name)
+            If mine IsNot Nothing AndAlso Not String.IsNullOrEmpty(item.Text) Then mine.Text = item.Text
+            If mine Is Nothing AndAlso item.MergeAction = MergeAction.Replace AndAlso TypeOf item Is ToolStripMenuItem Then
+                mine = New ToolStripMenuItem(item.Text) With {.Name = item.Name, .Enabled = False}
+                target.Add(mine)
+            End If
+            If item.MergeAction = MergeAction.MatchOnly AndAlso TypeOf item Is ToolStripDropDownItem AndAlso TypeOf mine Is ToolStripDropDownItem Then
+                PrepareMerge(DirectCast(item, ToolStripDropDownItem).DropDownItems, DirectCast(mine, ToolStripDropDownItem).DropDownItems)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Menus of the active child merged into the host's</summary>
     Private ReadOnly _mergedMenus As New List(Of MenuStrip)
 
     ''' <summary>
-    ''' Merges the active child's menus into the host's (as an MDI parent does): MatchOnly items merge
-    ''' by Text, so the host's top-level menus first take the texts of the child's menus of the same
-    ''' Name (EditMenu, ViewMenu ...). A child's MainMenuStrip is merged by Windows Forms itself; the
-    ''' other MenuStrips of a child are merged here and hidden while merged.
+    ''' Merges the active child's menus into the host's (as an MDI parent does; MatchOnly and Replace
+    ''' items merge by Text, see PrepareMerge). The child's MainMenuStrip (else its MenuStrips) is
+    ''' merged and hidden while merged.
     ''' </summary>
     Protected Overrides Sub OnMdiChildActivate(ByVal e As EventArgs)
         If _mergedMenus.Count > 0 Then
@@ -271,15 +305,11 @@ Partial Public Class Host
             Dim strips As List(Of MenuStrip) = If(child.MainMenuStrip IsNot Nothing, New List(Of MenuStrip) From {child.MainMenuStrip},
                                                   child.Controls.OfType(Of MenuStrip)().Where(Function(m) m.AllowMerge).ToList())
             For Each strip As MenuStrip In strips
-                For Each item As ToolStripItem In strip.Items
-                    Dim mine As ToolStripItem = MainMenu.Items(item.Name)
-                    If mine IsNot Nothing AndAlso Not String.IsNullOrEmpty(item.Text) Then mine.Text = item.Text
-                Next
-                If child.MainMenuStrip Is Nothing Then
-                    ToolStripManager.Merge(strip, MainMenu)
-                    strip.Visible = False
-                    _mergedMenus.Add(strip)
-                End If
+                PrepareMerge(strip.Items, MainMenu.Items)
+                If strip.Items.Count = 0 Then Continue For
+                ToolStripManager.Merge(strip, MainMenu)
+                strip.Visible = False
+                _mergedMenus.Add(strip)
             Next
         End If
         MyBase.OnMdiChildActivate(e)
