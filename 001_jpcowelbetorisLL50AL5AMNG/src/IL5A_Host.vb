@@ -54,9 +54,9 @@ Partial Public Interface IL5A_Host
     Function NeptuneMsgBox(ByVal Prompt As String, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly) As MsgBoxResult
     ''' <summary>"@CRLF@" を改行に置き換える</summary>
     Function ReplaceCRLF(ByVal str As String) As String
-    ''' <summary>地域の小数点表記("1,5")をピリオド表記("1.5")に変換する</summary>
+    ''' <summary>ピリオド表記("1.5")を地域の小数点表記("1,5"など)に変換する(表示用)</summary>
     Function ExPeriodNumberToGlobalNumber(ByVal str As String) As String
-    ''' <summary>ピリオド表記("1.5")を地域の小数点表記に変換する</summary>
+    ''' <summary>地域の小数点表記("1,5"など)をピリオド表記("1.5")に変換する(入力値の解釈用)</summary>
     Function ExGlobalNumberToPeriodNumber(ByVal str As String) As String
 #End Region
 
