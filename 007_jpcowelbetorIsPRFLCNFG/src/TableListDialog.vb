@@ -42,6 +42,9 @@ Public Class TableListDialog
         'ListViewの表示形式
         ListViewTableInfo.View = View.Details
         ListViewTableInfo.SmallImageList = Img
+        ' With its handle made, the list copies each image when it is added (Mono otherwise keeps
+        ' the image, which is disposed below, until the list is drawn).
+        Dim imgHandle As IntPtr = Img.Handle
 
         For y = 0 To dbFiles.Length - 1
             Dim df As New SHFILEINFO
