@@ -70,8 +70,8 @@ Partial Public Interface IL5A_Host
     ''' <param name="Value">値(変換結果で置き換える)</param>
     ''' <param name="Result">変換結果</param>
     Sub ProcessingDivision(ByVal DispStyle As Integer, ByRef Value As String, ByRef Result As String, Optional ByVal DLLVersion As String = "", Optional ByVal IsInput As Boolean = False, Optional ByVal IsNoLimit As Boolean = False)
-    ''' <summary>各パターンの使用有無(使用セグメント数を SegNum に返す)</summary>
-    Function GetPTN_USE(ByVal DLLVersion As String, Optional ByRef SegNum As String = "", Optional ByVal PatternCount As Integer = 0) As Boolean()
+    ''' <summary>各パターンの使用有無(SegNum に配列の長さ=最大パターン数、PatternCount に使用中のパターン数を返す)</summary>
+    Function GetPTN_USE(ByVal DLLVersion As String, Optional ByRef SegNum As Integer = 0, Optional ByRef PatternCount As Integer = 0) As Boolean()
 #End Region
 
 #Region "通信"

@@ -514,9 +514,9 @@ Partial Public Class Host
 
     ''' <summary>
     ''' Which patterns hold segments (segment 1's PNO_SEG_TIME is not 65535, the unused mark);
-    ''' SegNum gets the number of flags (PNO_PRG_PTN_MAX).
+    ''' SegNum gets the number of flags (PNO_PRG_PTN_MAX), PatternCount the number of patterns in use.
     ''' </summary>
-    Public Function GetPTN_USE(ByVal DLLVersion As String, Optional ByRef SegNum As String = "", Optional ByVal PatternCount As Integer = 0) As Boolean() Implements IL5A_Host.GetPTN_USE
+    Public Function GetPTN_USE(ByVal DLLVersion As String, Optional ByRef SegNum As Integer = 0, Optional ByRef PatternCount As Integer = 0) As Boolean() Implements IL5A_Host.GetPTN_USE
         Dim pno As Integer
         Dim data As String = String.Empty
         Dim maxPattern As Integer = 0
@@ -531,7 +531,8 @@ Partial Public Class Host
                 used(p - 1) = PTN_GetParameter(timePno, time, DLLVersion, IL5A_Host.DLLType.None, p, 1) AndAlso time.Trim() <> "65535"
             Next
         End If
-        SegNum = used.Length.ToString()
+        SegNum = used.Length
+        PatternCount = used.Count(Function(u) u)
         Return used
     End Function
 
