@@ -626,7 +626,9 @@ Partial Public Class MDIParent
         ' Assumes the preview's second control is its ToolStrip; DirectCast throws if it is not.
         ' The first button is replaced by one with the same image that raises print_click, and
         ' Insert(0) puts it back in the first slot.
-        Dim tstrip As ToolStrip = DirectCast(ppDialog.Controls(1), ToolStrip)
+        Dim tstrip As ToolStrip = TryCast(ppDialog.Controls(1), ToolStrip)
+        ' Mono's preview has an older tool bar instead, whose own print button prints.
+        If tstrip Is Nothing Then Return
         Dim timageBtn As System.Drawing.Image = tstrip.Items(0).Image
         tstrip.Items.RemoveAt(0)
         Dim tVs As ToolStripItem
