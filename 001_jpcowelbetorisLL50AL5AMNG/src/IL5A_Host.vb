@@ -64,12 +64,14 @@ Partial Public Interface IL5A_Host
     ''' <summary>パターン選択ダイアログを開く(IL5A_STPのダイアログへ渡す)</summary>
     Function ShowPatternSelectDialog(ByVal ToolBaseParameter As IL5A_STP.BaseParameter, ByVal tempBaseParameter As IL5A_STP.BaseParameter, ByVal ToolSegData() As IL5A_STP.PatternSelectData, ByVal TempSegData() As IL5A_STP.PatternSelectData, ByVal PatternSelectOpenType As IL5A_STP.L5A_DataStep.PatternSelectType, ByRef ToolPtn As List(Of Boolean), ByRef TempPtn As List(Of Boolean), Optional ByVal NokoriSeg As Integer = -1) As DialogResult
     ''' <summary>
-    ''' 表示形式(0-31)に従い値を表示文字列に変換する。
+    ''' 表示形式(0-31)に従い表示の値を書込む値に変換する。
     ''' </summary>
     ''' <param name="DispStyle">表示形式</param>
-    ''' <param name="Value">値(変換結果で置き換える)</param>
-    ''' <param name="Result">変換結果</param>
-    Sub ProcessingDivision(ByVal DispStyle As Integer, ByRef Value As String, ByRef Result As String, Optional ByVal DLLVersion As String = "", Optional ByVal IsInput As Boolean = False, Optional ByVal IsNoLimit As Boolean = False)
+    ''' <param name="Value">表示の値(表示形式に整えた文字列で置き換える)</param>
+    ''' <param name="Result">書込む値</param>
+    ''' <param name="InputError">変換できない値の時 True を返す</param>
+    ''' <param name="IsNoLimit">値が変わっていない(範囲を調べない)</param>
+    Sub ProcessingDivision(ByVal DispStyle As Integer, ByRef Value As String, ByRef Result As String, Optional ByVal DLLVersion As String = "", Optional ByRef InputError As Boolean = False, Optional ByVal IsNoLimit As Boolean = False)
     ''' <summary>各パターンの使用有無(SegNum に配列の長さ=最大パターン数、PatternCount に使用中のパターン数を返す)</summary>
     Function GetPTN_USE(ByVal DLLVersion As String, Optional ByRef SegNum As Integer = 0, Optional ByRef PatternCount As Integer = 0) As Boolean()
 #End Region

@@ -495,21 +495,21 @@ Partial Public Class Host
     End Function
 
     ''' <summary>
-    ''' Display style 3 is hexadecimal: input (IsInput) "1A" gives Result "26"; output turns Value
-    ''' "26" into "1A". Other styles pass the value through.
+    ''' Display value -> value to write: style 3 is hexadecimal ("1A" gives "26", InputError when it
+    ''' is not hexadecimal), the time styles go through TimeFormatChange, other styles pass the value.
     ''' </summary>
-    Public Sub ProcessingDivision(ByVal DispStyle As Integer, ByRef Value As String, ByRef Result As String, Optional ByVal DLLVersion As String = "", Optional ByVal IsInput As Boolean = False, Optional ByVal IsNoLimit As Boolean = False) Implements IL5A_Host.ProcessingDivision
+    Public Sub ProcessingDivision(ByVal DispStyle As Integer, ByRef Value As String, ByRef Result As String, Optional ByVal DLLVersion As String = "", Optional ByRef InputError As Boolean = False, Optional ByVal IsNoLimit As Boolean = False) Implements IL5A_Host.ProcessingDivision
         Dim text As String = If(Value, String.Empty).Trim()
+        InputError = False
         If DispStyle = 3 AndAlso text.Length > 0 Then
             Dim number As Integer
-            If IsInput Then
-                If Integer.TryParse(text, Globalization.NumberStyles.HexNumber, Nothing, number) Then Result = number.ToString()
-                Return
-            ElseIf Integer.TryParse(text, number) Then
-                Value = Hex(number And &HFFFF)
-            End If
+            InputError = Not Integer.TryParse(text, Globalization.NumberStyles.HexNumber, Nothing, number)
+            Result = If(InputError, Value, number.ToString())
+        ElseIf IsTimeFormat(DispStyle) Then
+            TimeFormatChange(DispStyle, Value, Result, True)
+        Else
+            Result = Value
         End If
-        Result = Value
     End Sub
 
     ''' <summary>
