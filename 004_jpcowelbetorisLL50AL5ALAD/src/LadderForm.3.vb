@@ -321,16 +321,14 @@ Private Function GetCmdPaletteCursol(ByVal CommandNo As Integer) As Cursor
 
         Dim filePath As String = IO.Path.Combine(IO.Path.Combine(folderInfo.CommonAppDataFolder, "Ladder"), cursolFile)
 
-        ' A zero handle means the file could not be loaded. That case, and any exception,
-        ' falls back to the default cursor, so a missing cursor file never stops the palette
-        ' from working.
-        Dim hCursor As Integer = LoadImage(0, filePath, 2, 0, 0, 32784)
-        If hCursor = 0 Then
+        ' A missing file, and any exception, falls back to the default cursor, so a missing
+        ' cursor file never stops the palette from working.
+        If Not IO.File.Exists(filePath) Then
             cursol = New Cursor(Cursors.Default.Handle)
         Else
-            Dim cusorHandle As System.IntPtr = New System.IntPtr(hCursor)
-            cursol = New Cursor(cusorHandle)
+            cursol = New Cursor(filePath)
         End If
+
     Catch ex As Exception
         cursol = New Cursor(Cursors.Default.Handle)
     End Try

@@ -288,6 +288,10 @@ Partial Public Class LadderForm
         MouseSelectedCell.Remove(selectedKey)
         MouseSelectedCell.Add(selectedKey, GridLadder.CurrentCell)
 
+        GridLadder.Parent = MdiTab
+        selectedKey = GridLadder.Parent.Name
+
+        ' The cell saved for the tab being opened is restored.
         rowIndex = 0
         colIndex = 0
         If MouseSelectedCell.ContainsKey(selectedKey) Then
@@ -295,8 +299,6 @@ Partial Public Class LadderForm
             colIndex = DirectCast(MouseSelectedCell(selectedKey), DataGridViewCell).ColumnIndex
         End If
 
-        GridLadder.Parent = MdiTab
-        selectedKey = GridLadder.Parent.Name
 
         ' 選択中セル解除
         CellSelect(rowIndex, rowIndex, colIndex, colIndex)

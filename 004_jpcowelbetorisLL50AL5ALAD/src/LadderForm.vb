@@ -131,8 +131,8 @@ Partial Public Class LadderForm
     ''' keeps all four digits.
     ''' </summary>
     Private Const ROW_HEADER_FORMAT As String = "000"
-    Private CELL_BORDER_COLOR As System.Drawing.Color
-    Private CELL_SELECTION_BACKCOLOR As System.Drawing.Color
+    Private CELL_BORDER_COLOR As System.Drawing.Color = System.Drawing.Color.Gainsboro
+    Private CELL_SELECTION_BACKCOLOR As System.Drawing.Color = System.Drawing.Color.LightSkyBlue
     Public Const GRID_EDGE_WIDTH As Integer = 3
     Private Const BLANK_TOP_REGISTER As Integer = 5
     ''' <summary>
@@ -141,16 +141,16 @@ Partial Public Class LadderForm
     ''' </summary>
     Private Const POST_DRAW_MONITOR_Y As Integer = 70
 
-    Private CommandFont As System.Drawing.Font
-    Private CommandBrush As System.Drawing.Brush
-    Private RegisterFont As System.Drawing.Font
-    Private RegisterBrush As System.Drawing.Brush
-    Private CommentFont As System.Drawing.Font
-    Private CommentBrush As System.Drawing.Brush
-    Private MonitorFont As System.Drawing.Font
-    Private MonitorBrush As System.Drawing.Brush
-    Private OptionFont As System.Drawing.Font
-    Private OptionBrush As System.Drawing.Brush
+    Private CommandFont As System.Drawing.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 8.0F)
+    Private CommandBrush As System.Drawing.Brush = System.Drawing.Brushes.Black
+    Private RegisterFont As System.Drawing.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 8.0F)
+    Private RegisterBrush As System.Drawing.Brush = System.Drawing.Brushes.Navy
+    Private CommentFont As System.Drawing.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 9.0F)
+    Private CommentBrush As System.Drawing.Brush = System.Drawing.Brushes.DarkGreen
+    Private MonitorFont As System.Drawing.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 8.0F)
+    Private MonitorBrush As System.Drawing.Brush = System.Drawing.Brushes.Red
+    Private OptionFont As System.Drawing.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 6.0F)
+    Private OptionBrush As System.Drawing.Brush = System.Drawing.Brushes.DarkOrange
 
     Private lblEditMode_lbl As System.Windows.Forms.ToolStripStatusLabel
     Private lblEditMode As System.Windows.Forms.ToolStripStatusLabel
@@ -196,12 +196,12 @@ Partial Public Class LadderForm
     Private lblOpeState_lbl As System.Windows.Forms.ToolStripLabel
     Private cboLadderMode As System.Windows.Forms.ToolStripComboBox
     Private btn1Scan As ToolStripBaseBotton
-    Private cboRunList As DataTable
-    Private cboStopList As DataTable
+    Private cboRunList As DataTable = New DataTable
+    Private cboStopList As DataTable = New DataTable
     Private _LadderModeValue As ModeLadder
     Private lblLadderPErr As ToolStripBaseLabel
     Private lblLadderOver As ToolStripBaseLabel
-    Private _CommExecType() As IL5A_Host.CommExecType
+    Private _CommExecType() As IL5A_Host.CommExecType = New IL5A_Host.CommExecType([Enum].GetNames(GetType(CommType)).Length - 1) {}
     Private CommRequest As IL5A_Host.uCommRequest
     Private Const CommKbn_DIFFERENCE As Integer = 50
     ''' <summary>The connect line that fills open cells of a row</summary>

@@ -47,18 +47,20 @@ Partial Public Class Base
         '　機能：該当する有効なビットを保持しているレジスタ一覧を返す
         '　引数：EnabledBit     ：レジスタ種別によって返す配列が異なる
         '-----------------------------------------------------------------------------
-        Dim RetList() As String = Nothing, flg As Integer = 0
+        Dim RetList() As String = New String() {}, flg As Integer = 0
+
         If IsNothing(nept) = True Then
             Return Nothing
         End If
 
         For i As Integer = 0 To nept.Items.Count - 1
             Select Case EnabledBit
-                Case IL5A_Host.RegisterEnabledBit.LadderLD
+                Case IL5A_Host.RegisterEnabledBit.LadderLD, IL5A_Host.RegisterEnabledBit.LRegisterEnabledBit
                     flg = nept.Items(i).IsVisibleTree_LadderLD
-                Case IL5A_Host.RegisterEnabledBit.LadderST
+                Case IL5A_Host.RegisterEnabledBit.LadderST, IL5A_Host.RegisterEnabledBit.SRegisterEnabledBit
                     flg = nept.Items(i).IsVisibleTree_LadderST
-                Case IL5A_Host.RegisterEnabledBit.Monitor
+                Case IL5A_Host.RegisterEnabledBit.Monitor, IL5A_Host.RegisterEnabledBit.APPRegisterEnabledBit
+
                     flg = nept.Items(i).IsVisibleTree_Monitor
                 Case Else
                     ' An unhandled EnabledBit ends the scan, so the result is Nothing.

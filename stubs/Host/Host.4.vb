@@ -133,7 +133,24 @@ Partial Public Class Host
         End Using
     End Function
 
+    ''' <summary>
+    ''' The registers the ladder editor offers: the table's registers (GetALLRegister), I relays as
+    ''' contacts (LD) and, when writable, coils (ST); D registers for application commands.
+    ''' </summary>
+    Public Function LadderRegisters() As IL5A_Host.NeptuneResource
+        Dim resource As IL5A_Host.NeptuneResource = GetALLRegister(PARA_VER)
+        For Each item As IL5A_Host.NeptuneResource.Item In resource.Items
+            If item.IRelayAddress <> -1 Then
+                item.IsVisibleTree_LadderLD = 1
+                item.IsVisibleTree_LadderST = item.CanWriteDRegister
+            End If
+            item.IsVisibleTree_Monitor = If(item.DRegisterAddress <> -1, 1, 0)
+        Next
+        Return resource
+    End Function
+
     Public ReadOnly Property SUBJECTID_LADDER As Integer Implements IL5A_Host.SUBJECTID_LADDER
+
         Get
             Return IL5A_Host.CommSourceIDType.LADDER
         End Get

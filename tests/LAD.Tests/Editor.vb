@@ -1,0 +1,169 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports jp.co.welbetor.[is].LL50A.L5A_MNG
+
+''' <summary>
+''' The ladder editor (part 004) as the stand-in host opens it for its argument LAD, on the
+''' stand-in parameter table in a temporary LL50A_DATA holding the editor's data files. The
+''' user's clicks and typing reach the editor's own handlers.
+''' </summary>
+Public Class Editor
+    Implements IDisposable
+
+    Public ReadOnly Data As String = Path.Combine(Path.GetTempPath(), "lad_" & Guid.NewGuid().ToString("N"))
+    Public Host As LL50AHost.Host
+    Public Form As Form
+    ''' <summary>Texts of the message boxes closed while CloseMessageBoxes runs</summary>
+    Public ReadOnly Messages As New List(Of String)
+    Private _closer As Timer
+
+    Public Sub New(Optional ByVal argument As String = "LAD")
+        Environment.SetEnvironmentVariable("LL50A_DATA", Data)
+        Dim ladder As String = Path.Combine(Data, "Ladder")
+        Directory.CreateDirectory(ladder)
+        For Each f As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Ladder"))
+            File.Copy(f, Path.Combine(ladder, Path.GetFileName(f)))
+        Next
+        CloseMessageBoxes()
+        Host = New LL50AHost.Host(argument)
+        Host.Show()
+        For i As Integer = 1 To 200
+            Application.DoEvents()
+            Form = Host.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = "LadderForm" AndAlso f.Visible)
+            If Form IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(20)
+        Next
+        If Form Is Nothing Then Throw New TimeoutException(argument & ": " & String.Join(" | ", Messages))
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _closer.Stop()
+        Host.Dispose()
+        Environment.SetEnvironmentVariable("LL50A_DATA", Nothing)
+        Try
+            Directory.Delete(Data, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ''' <summary>The plug-in the host loaded (its IL5A_LAD)</summary>
+    Public ReadOnly Property Lad As IL5A_LAD
+        Get
+            Return DirectCast(GetType(LL50AHost.Host).GetProperty("_lad", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Host), IL5A_LAD)
+
+        End Get
+    End Property
+
+    Public ReadOnly Property Grid As DataGridView
+        Get
+            Return DirectCast(Form.Controls.Find("GridLadder", True).Single(), DataGridView)
+        End Get
+    End Property
+
+    ''' <summary>The sheet shown (0 input, 1 output, 2 user)</summary>
+    Public ReadOnly Property Sheet As IL5A_LAD.LadderClass
+        Get
+            Dim sheets As IL5A_LAD.LadderClass() = DirectCast(Field("LadderCampasData"), IL5A_LAD.LadderClass())
+            Return sheets(CInt(Field("SelectSheetType")))
+        End Get
+    End Property
+
+    Public Function Field(ByVal name As String) As Object
+        Dim t As Type = Form.GetType()
+        Dim f As FieldInfo = t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+        If f IsNot Nothing Then Return f.GetValue(Form)
+        Return t.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Form)
+    End Function
+
+    Public Function [Call](ByVal name As String, ParamArray args As Object()) As Object
+        Dim m As MethodInfo = Form.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).First(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
+        Return m.Invoke(Form, args)
+    End Function
+
+    ''' <summary>Opens a sheet's tab (0 input, 1 output, 2 user) as the user does</summary>
+    Public Sub OpenSheet(ByVal index As Integer)
+        DirectCast(Form.Controls.Find("TabLadder", True).Single(), TabControl).SelectedIndex = index
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks a palette button (by its command number) and then the cell, as the user does.</summary>
+    Public Sub Place(ByVal commandNo As Integer, ByVal row As Integer, ByVal column As Integer)
+        Dim strip As ToolStrip = DirectCast(Field("LadderProgramForm_ToolStrip"), ToolStrip)
+        strip.Items(commandNo.ToString()).PerformClick()
+        Dim args As New DataGridViewCellMouseEventArgs(column, row, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Grid.CurrentCell = Grid(column, row)
+        [Call]("GridLadder_CellMouseDown", Grid, args)
+        [Call]("GridLadder_CellMouseUp", Grid, args)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types a register into the open input box and presses Enter; False when no box is open.</summary>
+    Public Function TypeText(ByVal text As String) As Boolean
+        Dim box As TextBox = Form.Controls.OfType(Of TextBox)().FirstOrDefault(Function(b) b.Visible)
+        If box Is Nothing Then box = Grid.Controls.OfType(Of TextBox)().FirstOrDefault(Function(b) b.Visible)
+        If box Is Nothing Then Return False
+        box.Text = text
+        [Call]("txtInput_KeyDown", box, New KeyEventArgs(Keys.Enter))
+        Application.DoEvents()
+        Return True
+    End Function
+
+    ''' <summary>Runs a timer that closes modal windows (message boxes), keeping their texts.</summary>
+    Private Sub CloseMessageBoxes()
+        _closer = New Timer With {.Interval = 100}
+        AddHandler _closer.Tick, Sub()
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                         If f.Modal AndAlso Not HandledDialog(f) Then
+                                             Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                             Messages.Add(If(text IsNot Nothing, CStr(text.GetValue(f)), f.Text))
+                                             Dim button As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
+                                             If button IsNot Nothing Then button.PerformClick() Else f.Close()
+                                         End If
+                                     Next
+                                 End Sub
+        _closer.Start()
+    End Sub
+
+    ''' <summary>The button the closer clicks in a message box ("Yes", "No", "OK" ...)</summary>
+    Public Answer As String = "Yes"
+
+    ''' <summary>Clicks a menu item of the editor (its name in the designer)</summary>
+    Public Sub Menu(ByVal name As String)
+        DirectCast(Field(name), ToolStripMenuItem).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Selects cells as the user does (first and last row, first and last column)</summary>
+    Public Sub SelectCells(ByVal row1 As Integer, ByVal row2 As Integer, ByVal col1 As Integer, ByVal col2 As Integer)
+        Grid.ClearSelection()
+        Grid.CurrentCell = Grid(col1, row1)
+        For r As Integer = row1 To row2
+            For c As Integer = col1 To col2
+                Grid(c, r).Selected = True
+            Next
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The command numbers and register names of a row: "50:AT 1: ... 54:A1"</summary>
+    Public Function Row(ByVal index As Integer) As String
+        Dim s As IL5A_LAD.LadderClass = Sheet
+        Return String.Join(" ", Enumerable.Range(0, 11).Select(Function(c) s.CellInfo(index, c).commandNo & ":" & s.CellInfo(index, c).regesterName))
+    End Function
+
+    ''' <summary>A test fills these dialogs itself (by name) instead of closing them</summary>
+    Public HandledDialogs As New List(Of String)
+
+    Private Function HandledDialog(ByVal f As Form) As Boolean
+        Return HandledDialogs.Contains(f.Name) OrElse HandledDialogs.Contains(f.GetType().Name)
+    End Function
+
+    Public Sub Dump(ByVal c As Control, Optional ByVal indent As String = "")
+        Console.WriteLine("{0}{1} {2} {3} vis={4} dock={5}", indent, c.GetType().Name, c.Name, c.Bounds, c.Visible, c.Dock)
+        For Each child As Control In c.Controls
+            Dump(child, indent & "  ")
+        Next
+    End Sub
+End Class

@@ -1,0 +1,94 @@
+Imports jp.co.welbetor.[is].LL50A.L5A_MNG
+Imports Xunit
+
+''' <summary>The editing jobs of the ladder editor, as a user runs them in the host (argument LAD).</summary>
+Public Class EditorTests
+    Private Const CONTACT_ROW As String = "50:AT 1: 1: 1: 1: 1: 1: 1: 1: 1: 54:A1"
+
+    ''' <summary>A contact and a coil placed from the palette, their registers typed</summary>
+    Private Shared Sub ContactAndCoil(ByVal ed As Editor, ByVal row As Integer)
+        ed.Place(50, row, 0)
+        Assert.True(ed.TypeText("AT"))
+        ed.Place(54, row, 5)
+        Assert.True(ed.TypeText("A1"))
+    End Sub
+
+    <Fact>
+    Public Sub OpensOnTheInputOutputAndUserSheets()
+        Using ed As New Editor()
+            For Each index As Integer In New Integer() {0, 1, 2}
+                ed.OpenSheet(index)
+                Assert.Equal(index, CInt(ed.Field("SelectSheetType")))
+                Assert.Same(ed.Lad.LadderData.LadderCampasData(index), ed.Sheet)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PlacesContactAndCoilWithTheirRegisters()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ContactAndCoil(ed, 0)
+            Assert.Equal(CONTACT_ROW, ed.Row(0))
+            Assert.Equal(IL5A_LAD.InputRegisterType.BitInput, ed.Sheet.CellInfo(0, 0).RegType)
+            Assert.Equal(IL5A_LAD.InputRegisterType.BitOutput, ed.Sheet.CellInfo(0, 10).RegType)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RefusesARegisterNameNotOfTheTable()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ed.Place(50, 0, 0)
+            ed.TypeText("NOSUCH")
+            Assert.Contains(ed.Messages, Function(m) m.Contains("cannot be used here"))
+            Assert.True(String.IsNullOrEmpty(ed.Sheet.CellInfo(0, 0).regesterName))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InsertsAndDeletesRows()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ContactAndCoil(ed, 0)
+            ed.SelectCells(0, 1, 0, 10)
+            ed.Menu("InsertRowToolStripMenuItem")
+            Assert.Equal(CONTACT_ROW, ed.Row(2))
+            Assert.Equal(0, ed.Sheet.CellInfo(0, 0).commandNo)
+            ed.SelectCells(0, 0, 0, 10)
+            ed.Menu("DeleteRowToolStripMenuItem")
+            Assert.Equal(CONTACT_ROW, ed.Row(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UndoesAndRedoesAnEdit()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ContactAndCoil(ed, 0)
+            ed.SelectCells(0, 0, 0, 10)
+            ed.Menu("DeleteToolStripMenuItem")
+            Assert.Equal(0, ed.Sheet.CellInfo(0, 0).commandNo)
+            ed.Menu("UndoToolStripMenuItem")
+            Assert.Equal(CONTACT_ROW, ed.Row(0))
+            ed.Menu("RedoToolStripMenuItem")
+            Assert.Equal(0, ed.Sheet.CellInfo(0, 0).commandNo)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopiesAndPastesARow()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ContactAndCoil(ed, 0)
+            ed.SelectCells(0, 0, 0, 10)
+            ed.Menu("CopyToolStripMenuItem")
+            ed.SelectCells(3, 3, 0, 0)
+            ed.Menu("PasteToolStripMenuItem")
+            Assert.Equal(CONTACT_ROW, ed.Row(3))
+            ed.SelectCells(3, 3, 0, 10)
+            ed.Menu("CutToolStripMenuItem")
+            Assert.Equal(0, ed.Sheet.CellInfo(3, 10).commandNo)
+        End Using
+    End Sub
+End Class
