@@ -200,6 +200,7 @@ Public Class ParameterForm
         If _spMode Then
             MyOwner.SPPTNDataGridViewSetting(DataGridView1, menuPara, sheetNo, _menu)
             _rowInfo = Nothing
+            DataGridView1.ClearSelection()
         Else
             MyOwner.DataGridViewDefaultSetting(DataGridView1)
             MyOwner.DataGridViewSetting(menuPara.paraInfo, sheetNo, _menu, GroupNum, DataGridView1, _keys)
@@ -317,14 +318,17 @@ Public Class ParameterForm
     End Sub
 
     ''' <summary>SEGの表の1行目(空行)にSP-PTNグラフを描く</summary>
-    Private Sub DataGridView1_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles DataGridView1.Paint
-        If Not _spMode OrElse MyOwner.SPPTNDataGridViewColWidths Is Nothing OrElse DataGridView1.FirstDisplayedScrollingColumnIndex < 0 Then Return
+    Private Sub DataGridView1_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs) Handles DataGridView1.RowPostPaint
+        If e.RowIndex <> 0 OrElse Not _spMode OrElse MyOwner.SPPTNDataGridViewColWidths Is Nothing OrElse DataGridView1.FirstDisplayedScrollingColumnIndex < 0 Then Return
         Dim displayed(DataGridView1.Columns.Count) As Boolean
         For c As Integer = 0 To DataGridView1.Columns.Count - 1
             displayed(c) = DataGridView1.Columns(c).Displayed
         Next
+        ' the frozen columns (name, unit) are not scrolling columns
+        Dim frozen As Integer = DataGridView1.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Frozen).Select(Function(c) c.Index + 1).DefaultIfEmpty(0).Max()
+        Dim first As Integer = Math.Max(DataGridView1.FirstDisplayedScrollingColumnIndex, frozen)
         Using pen1 As New Pen(If(SPPTNLP1Color.A = 0, Color.Red, SPPTNLP1Color), 2), pen2 As New Pen(If(SPPTNLP2Color.A = 0, Color.Blue, SPPTNLP2Color), 2)
-            MyOwner.DrawSPGraph(MyOwner._SPGraphData, e.Graphics, pen1, pen2, DataGridView1.Font, DataGridView1.FirstDisplayedScrollingColumnIndex,
+            MyOwner.DrawSPGraph(MyOwner._SPGraphData, e.Graphics, pen1, pen2, DataGridView1.Font, first,
                                 DataGridView1.FirstDisplayedScrollingColumnHiddenWidth, Point.Empty, MyOwner.SPPTNDataGridViewColWidths, displayed)
         End Using
     End Sub
