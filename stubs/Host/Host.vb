@@ -2,7 +2,7 @@
 ' plug-ins 002-006 (their Base classes, by reflection from the dlls next to this exe), hands
 ' itself in as their IL5A_Host, forwards PAR_*/PTN_* to part 005's IL5A_LLP and answers their
 ' communication requests from the stand-in controller's register bank (stubs/Device).
-' Start: Host.exe STP|PAR|PARCUSTOM|LAD|LADMONITOR|LADDEBUG|TUNING|REGISTER
+' Start: Host.exe STP|PAR|PARCUSTOM|LAD|LADMONITOR|LADDEBUG|TUNING|REGISTER [register file]
 ' Other developers add the IL5A_Host members of their parts in Host.N.vb pieces of this class;
 ' this core holds the members of IL5A_Host.vb and the window registry (VisibleWindow ...) and
 ' SaveProperty.
@@ -20,8 +20,9 @@ Partial Public Class Host
     Private WithEvents _par As IL5A_PAR
     Private WithEvents _lad As IL5A_LAD
     Private WithEvents _mnt As IL5A_MNT
-    ''' <summary>Registers of the stand-in controller, answered to the plug-ins' requests</summary>
-    Private ReadOnly _bank As New LL50ADevice.RegisterBank
+    ''' <summary>The stand-in controller (its register bank answers the plug-ins' requests; not started as a server)</summary>
+    Private ReadOnly _device As New LL50ADevice.DeviceServer
+    Private ReadOnly _bank As LL50ADevice.RegisterBank = _device.Bank
     Private _pendingComm As Integer
     ''' <summary>Requests and replies are written to the console when LL50A_HOST_TRACE is set</summary>
     Private ReadOnly _trace As Boolean = Not String.IsNullOrEmpty(Environment.GetEnvironmentVariable("LL50A_HOST_TRACE"))
@@ -38,6 +39,8 @@ Partial Public Class Host
         Application.SetCompatibleTextRenderingDefault(False)
         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
         Dim window As New Host(If(args.Length > 0, args(0), "PAR"))
+        ' register values to start with, in the stand-in controller's register file format
+        If args.Length > 1 Then window._device.LoadRegisters(args(1))
         ' a plug-in's fault is reported and leaves the host running
         AddHandler Application.ThreadException,
             Sub(sender As Object, e As Threading.ThreadExceptionEventArgs)
