@@ -371,6 +371,9 @@ Partial Public Class StepForm
         DataGridViewSEG.Columns(1).Visible = Not IsALLSEG_Display
 
         If IsALLSEG_Display Then
+            ' Mono refuses Fill while any column is frozen, hidden ones included.
+            DataGridViewSEG.Columns(1).Frozen = False
+            DataGridViewSEG.Columns(0).Frozen = False
             DataGridViewSEG.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
         Else
             DataGridViewSEG.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None

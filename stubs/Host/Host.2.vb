@@ -16,6 +16,20 @@ Partial Public Class Host
         For i As Integer = 0 To items.Length - 1
             FileMenu.DropDownItems.Insert(i, items(i))
         Next
+        ' The editor's "All segments" item merges only onto a host item of the same text (MatchOnly).
+        ViewMenu.DropDownItems.Insert(0, New ToolStripMenuItem("&All segments", Nothing, AddressOf ForwardToEditor_Click) With {.Name = "AllSegmentToolStripMenuItem"})
+    End Sub
+
+    ''' <summary>Clicks the active editor's menu item of the same name (its Click handler does the work).</summary>
+    Private Sub ForwardToEditor_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim mine As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
+        If ActiveMdiChild Is Nothing Then Return
+        ' the form's designer field (the merge has taken the item off the form's own menu strip)
+        Dim field As Reflection.PropertyInfo = ActiveMdiChild.GetType().GetProperty(mine.Name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim found As ToolStripMenuItem = If(field Is Nothing, Nothing, TryCast(field.GetValue(ActiveMdiChild, Nothing), ToolStripMenuItem))
+        If found Is Nothing Then Return
+        found.PerformClick()
+        mine.Checked = found.Checked
     End Sub
 
     ''' <summary>Writes &lt;STP&gt; holding the plug-in's step data (IXmlSerializable.WriteXml).</summary>
