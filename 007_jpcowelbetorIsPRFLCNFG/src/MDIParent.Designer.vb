@@ -265,6 +265,9 @@ Partial Class MDIParent
         '
         Me.StatusStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabel, Me.ToolStripProgressBar})
         Me.StatusStrip.Name = "StatusStrip"
+        ' Its labels start hidden; the strip keeps its height.
+        Me.StatusStrip.AutoSize = False
+        Me.StatusStrip.Size = New System.Drawing.Size(1024, 22)
         Me.ToolStripStatusLabel.Name = "ToolStripStatusLabel"
         Me.ToolStripProgressBar.Name = "ToolStripProgressBar"
         Me.ToolStripPanelTop.Name = "ToolStripPanelTop"
