@@ -49,3 +49,23 @@ Public Class ProfileFormTests
         End Try
     End Sub
 End Class
+
+''' <summary>Help - Table list: the files of the program's Table folder with their icons.</summary>
+Public Class TableListTests
+    <Fact>
+    Public Sub TableList_ListsEveryTableFile()
+        TestTables.Install()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "Table")
+        Dim dialog As New TableListDialog()
+        Try
+            dialog.Show()
+            Application.DoEvents()
+            Dim names As List(Of String) = dialog.ListViewTableInfo.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToList()
+            Assert.Equal(IO.Directory.GetFiles(folder).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(n) n), names.OrderBy(Function(n) n))
+            Assert.Contains("Neptune_R1.03.01.txt", names)
+            Assert.Equal(names.Count, dialog.ListViewTableInfo.SmallImageList.Images.Count)
+        Finally
+            dialog.Dispose()
+        End Try
+    End Sub
+End Class
