@@ -143,6 +143,7 @@ static const Param P[] = {
  {"PNO_MENU_ALARM", "ALRM", "Alarm parameters", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
  {"PNO_MENU_SETUP", "SETUP", "Setup parameters", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
  {"PNO_MENU_PROG", "PROG", "Program pattern (setpoints)", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
+ {"PNO_MENU_PID_L2", "PID2", "PID groups (loop 2)", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
  {"PNO_MENU_CUSTOM_DISPLAY1_TOOL", "CD1", "Custom display 1", "", T_STR, A_PAR, 2, 0, 0, 0, 0, "", 0, 0, 0, RO, NULL, 0, 0, 0, 0},
  {"PNO_LEVL_PARAMETER", "LEVL", "Input level", "", T_SEL, A_PAR, 2, 0, 0, 1, 3, "3", 0, 0, 0, 0, "EASY|Easy setting;STD|Standard setting;PRO|Professional setting", 0, 0, 0, 0},
  {"PNO_UT_PTN_TSP0_L1", "SSP_SEG0", "Starting target setpoint", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "2000", 0, 1, 0, 0, NULL, 2, 0, 1, 0},
@@ -160,6 +161,15 @@ static const Param P[] = {
  {"PNO_UT_PTN_TSP4_L1", "TSP_SEG4", "Target setpoint", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "0", 0, 1, 0, 0, NULL, 2, 0, 5, 0},
  {"PNO_UT_PTN_TSP4_L2", "TSP2_SEG4", "Target setpoint (loop 2)", "", T_NUM, A_PAR, 2, 1, 1, 0, 10000, "0", 0, 2, 0, 0, NULL, 2, 0, 5, 0},
  {"PNO_UT_PTN_TIME_SEG4", "TIME_SEG4", "Segment time", "min", T_NUM, A_PAR, 2, 0, 0, -1, 5999, "-1", 0, 1, 0, 0, NULL, 2, 0, 5, 0},
+ {"PNO_P_L2_P1", "P", "Proportional band (loop 2)", "%", T_NUM, A_PAR, 2, 1, 0, 1, 9999, "500", 0, 2, 0, 0, NULL, 1, 3, 1, 0},
+ {"PNO_I_L2_P1", "I", "Integral time (loop 2)", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "240", 0, 2, 0, 0, NULL, 1, 3, 1, 0},
+ {"PNO_D_L2_P1", "D", "Derivative time (loop 2)", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "60", 0, 2, 0, 0, NULL, 1, 3, 1, 0},
+ {"PNO_P_L2_P2", "P", "Proportional band (loop 2)", "%", T_NUM, A_PAR, 2, 1, 0, 1, 9999, "800", 0, 2, 0, 0, NULL, 1, 3, 2, 0},
+ {"PNO_I_L2_P2", "I", "Integral time (loop 2)", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "120", 0, 2, 0, 0, NULL, 1, 3, 2, 0},
+ {"PNO_D_L2_P2", "D", "Derivative time (loop 2)", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "30", 0, 2, 0, 0, NULL, 1, 3, 2, 0},
+ {"PNO_P_L2_P3", "P", "Proportional band (loop 2)", "%", T_NUM, A_PAR, 2, 1, 0, 1, 9999, "1000", 0, 2, 0, 0, NULL, 1, 3, 3, 0},
+ {"PNO_I_L2_P3", "I", "Integral time (loop 2)", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "300", 0, 2, 0, 0, NULL, 1, 3, 3, 0},
+ {"PNO_D_L2_P3", "D", "Derivative time (loop 2)", "s", T_NUM, A_PAR, 2, 0, 0, 0, 6000, "0", 0, 2, 0, 0, NULL, 1, 3, 3, 0},
  {"PNO_PVDISP_DREG_CD1", "PV.D", "PV display D register", "", 12, A_PAR, 2, 0, 0, 0, 9999, "2004", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
  {"PNO_DATADISP_DREG_CD1", "DT.D", "Data display D register", "", 12, A_PAR, 2, 0, 0, 0, 9999, "2005", 0, 0, 0, 0, NULL, 3, 0, 1, 0},
  {"PNO_BARUPDISP_SEL_CD1", "BARU.S", "Upper bar display", "", T_SEL, A_PAR, 2, 0, 0, 0, 3, "1", 0, 0, 0, 0, "OFF|Off;PV|PV;SP|Setpoint;OUT|Output", 3, 0, 1, 0},
@@ -184,7 +194,7 @@ static const Menu M[] = {
     {"PNO_MENU_OPE", 1, 0, 0}, {"PNO_MENU_ALARM", 1, 1, 0}, {"PNO_MENU_SETUP", 1, 2, 0}, {"PNO_MENU_PROG", 2, 1, 1},
     {"PNO_MENU_PROG_SEG", 2, 2, 1},
     /* parameter window (003): program pattern of setpoints (START, SEG1..4) and custom display 1 */
-    {"PNO_MENU_PROG", 2, 0, 0}, {"PNO_MENU_CUSTOM_DISPLAY1_TOOL", 3, 0, 0},
+    {"PNO_MENU_PROG", 2, 0, 0}, {"PNO_MENU_PID_L2", 1, 3, 0}, {"PNO_MENU_CUSTOM_DISPLAY1_TOOL", 3, 0, 0},
 };
 #define NMENU ((int)(sizeof(M) / sizeof(M[0])))
 
