@@ -83,6 +83,8 @@ Partial Public Class StepForm
         Dim tp As TabPage
 
         TabPattern.SuspendLayout()
+        ' Mono re-enters the emptied tab control when the focused control goes with its page.
+        TabPattern.Focus()
         TabPattern.TabPages.Clear()
 
 
