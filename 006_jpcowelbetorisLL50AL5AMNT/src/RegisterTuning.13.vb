@@ -107,6 +107,20 @@ Partial Public Class RegisterTuning
     End Class
 #End Region
 
+#Region "破棄"
+    ''' <summary>フォームの部品(通信タイマーなど)を破棄し、アイドル時の処理を外す</summary>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing Then
+                RemoveHandler Application.Idle, AddressOf Application_Idle
+                If components IsNot Nothing Then components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+#End Region
+
 #Region "トレンド描画"
     ''' <summary>
     ''' トレンドを描く。True は最新の1区間を描き足し、False は表示範囲(DataLeftCount 以降)を全て描き直す。

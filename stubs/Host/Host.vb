@@ -433,6 +433,10 @@ Partial Public Class Host
                 list(i).PNo = pno
                 Dim dp As Integer
                 If PAR_GetDPReal(pno, dp, DLLVersion, dllType) Then list(i).DP = dp
+                Dim type As Integer
+                If PAR_GetType(pno, type, DLLVersion, dllType) Then list(i).DataType = CType(type, IL5A_Host.TE_PARA_TYPE)
+                Dim dpType As IL5A_Host.TE_PARA_DP
+                If _llp IsNot Nothing AndAlso _llp.PAR_GetDp(pno, dpType, DLLVersion, dllType) Then list(i).TE_PARA_DP = dpType
                 Dim regStart, regEnd, visible, isRead, isWrite, isFloat As Integer
                 If PAR_DRegNo(pno, regStart, regEnd, DLLVersion, dllType) AndAlso PAR_GetParaNoByDregNo(regStart, pno, visible, isRead, isWrite, isFloat, DLLVersion) Then
                     list(i).IsFloat = isFloat <> 0
