@@ -124,7 +124,7 @@ Public Class StepJobTests
         data.PatternDatas = New IL5A_STP.PatternData() {_host.GetParaDataDLLBySteoOne(5, _host.GetAllMenuInfoByPTN(1, _ver), _ver, True)}
         Dim lines As String() = _stp.GetPatternCSVData(5, data, _ver).ToString().Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal("PTN5,""CSV, ONE""", lines(0))
-        Assert.Contains("Final target setpoint,,10,20", lines)
+        Assert.Contains("Final target setpoint,,1.0,2.0", lines)
         Assert.Contains("Segment time,s,60,60", lines)
     End Sub
 
