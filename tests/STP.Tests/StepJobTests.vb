@@ -82,6 +82,63 @@ Public Class StepJobTests
         form.Close()
     End Sub
 
+    ''' <summary>Shows the editor on the host and returns it with its segment tab selected.</summary>
+    Private Function ShowSegments() As StepForm
+        _host.Show()
+        _stp.PatternSetting = New IL5A_STP.PatternSettings
+        _stp.Show()
+        Dim form As StepForm = DirectCast(_host.MdiChildren.Single(), StepForm)
+        form.TabMenu.SelectedTab = form.TabPage3
+        Application.DoEvents()
+        Return form
+    End Function
+
+    ''' <summary>Types a value into segment seg's row for key, as a user leaves the cell.</summary>
+    Private Sub TypeSegmentValue(ByVal form As StepForm, ByVal key As String, ByVal seg As Integer, ByVal text As String)
+        Dim grid As DataGridView = form.DataGridViewSEG
+        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) key.Equals(r.Tag))
+        grid.CurrentCell = grid(seg + 1, row.Index)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        grid.CurrentCell = grid(seg + 1, row.Index - 1)
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub EditSegmentValue_StoresInRange_RefusesOutOfRange()
+        Dim form As StepForm = ShowSegments()
+        TypeSegmentValue(form, "PNO_SEG_TIME", 1, "90")
+        TypeSegmentValue(form, "PNO_SEG_TSP", 1, "250.5")
+        Assert.Equal("90", SegValue("PNO_SEG_TIME", 1, 1))
+        Assert.Equal("2505", SegValue("PNO_SEG_TSP", 1, 1))
+        Assert.Equal(1, _host.GetPTN_USE_SEG(_ver, 1))
+        Assert.Empty(_host.Messages)
+
+        TypeSegmentValue(form, "PNO_SEG_TSP", 1, "1000.1")
+        Assert.Equal("2505", SegValue("PNO_SEG_TSP", 1, 1))
+        Assert.Equal(Global.jp.co.welbetor.is.LL50A.L5A_STP.My.Resources.MSG_E_INPUT, _host.Messages.Single())
+        Assert.Equal("Range: 0.0 to 1000.0", form.lblSettingZoon.Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub InsertThenDeleteSegment_ShiftsTheSegments()
+        MakePattern(1, "P", 100, 200)
+        Dim form As StepForm = ShowSegments()
+        form._ptnInfo.CurrentSegment = 2
+        form.InsertSegmentToolStripMenuItem.PerformClick()
+        Assert.Equal(3, _host.GetPTN_USE_SEG(_ver, 1))
+        Assert.Equal("0", SegValue("PNO_SEG_TSP", 1, 2))
+        Assert.Equal("200", SegValue("PNO_SEG_TSP", 1, 3))
+
+        form._ptnInfo.CurrentSegment = 1
+        form.DeleteSegmentToolStripMenuItem.PerformClick()
+        Assert.Equal(2, _host.GetPTN_USE_SEG(_ver, 1))
+        Assert.Equal("0", SegValue("PNO_SEG_TSP", 1, 1))
+        Assert.Equal("200", SegValue("PNO_SEG_TSP", 1, 2))
+        form.Close()
+    End Sub
+
     <Fact>
     Public Sub CopyThenDeletePattern_MovesSegmentsInTheTable()
         MakePattern(1, "SOURCE", 100, 200, 300)
