@@ -341,6 +341,8 @@ Partial Public Class Host
             Case Else
                 Return True
         End Select
+        ' a closed host (or one without a window yet) has no communication to offer
+        If IsDisposed OrElse Not IsHandleCreated Then Return False
         _pendingComm += 1
         BeginInvoke(New MethodInvoker(
             Sub()
