@@ -15,7 +15,7 @@ Public Class JobTests
     Private ReadOnly _data As String = Path.Combine(Path.GetTempPath(), "par_" & Guid.NewGuid().ToString("N"))
     Private _host As LL50AHost.Host
     ''' <summary>Texts of the message boxes closed by CloseMessageBoxes</summary>
-    Private ReadOnly _messages As New List(Of String)
+    Friend ReadOnly _messages As New List(Of String)
 
     Public Sub New()
         Environment.SetEnvironmentVariable("LL50A_DATA", _data)
@@ -31,7 +31,7 @@ Public Class JobTests
     End Sub
 
     ''' <summary>Starts the host with its command-line argument and returns the window it opens.</summary>
-    Private Function Start(Of T As Form)(ByVal argument As String) As T
+    Friend Function Start(Of T As Form)(ByVal argument As String) As T
         _host = New LL50AHost.Host(argument)
         _host.Show()
         For i As Integer = 1 To 100
@@ -43,11 +43,15 @@ Public Class JobTests
         Throw New TimeoutException(argument)
     End Function
 
-    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+    Friend Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return DirectCast(parent.Controls.Find(name, True).Single(), T)
     End Function
 
-    Private Function HostValue(ByVal key As String) As String
+    Friend Sub HostPar(ByVal key As String, ByRef pno As Integer)
+        _host.PAR_GetParameterNoByName(key, pno, _host.PARA_VER)
+    End Sub
+
+    Friend Function HostValue(ByVal key As String) As String
         Dim pno As Integer, value As String = String.Empty
         _host.PAR_GetParameterNoByName(key, pno, _host.PARA_VER)
         _host.PAR_GetParameter(pno, value, _host.PARA_VER)
@@ -55,16 +59,18 @@ Public Class JobTests
     End Function
 
     ''' <summary>Types a value into a grid cell as the user does: enter the cell, edit, leave it.</summary>
-    Private Shared Sub TypeInto(ByVal grid As DataGridView, ByVal row As Integer, ByVal text As String)
-        grid.CurrentCell = grid(1, row)
+    Friend Shared Sub TypeInto(ByVal grid As DataGridView, ByVal row As Integer, ByVal text As String, Optional ByVal col As Integer = 1, Optional ByVal leaveTo As Integer = -1)
+        grid.CurrentCell = grid(col, row)
         grid.BeginEdit(True)
         grid.EditingControl.Text = text
-        grid.CurrentCell = grid(1, If(row = 0, 1, 0))
+        grid.CurrentCell = grid(col, If(leaveTo >= 0, leaveTo, If(row = 0, 1, 0)))
+        Application.DoEvents()
+        Threading.Thread.Sleep(100)
         Application.DoEvents()
     End Sub
 
     ''' <summary>Closes the message boxes that open while the returned timer runs, keeping their texts.</summary>
-    Private Function CloseMessageBoxes() As Timer
+    Friend Function CloseMessageBoxes() As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -78,11 +84,19 @@ Public Class JobTests
         Return timer
     End Function
 
+    ''' <summary>Selects a menu of the parameter window's tree by its text.</summary>
+    Friend Shared Sub SelectMenu(ByVal form As ParameterForm, ByVal text As String)
+        Dim tree As TreeView = Find(Of TreeView)(form, "TreeViewMenu")
+        tree.SelectedNode = tree.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).Single(Function(n) n.Text = text)
+        Application.DoEvents()
+    End Sub
+
     <Fact>
     Public Sub EditParameter_ValueStoredThroughHost_OutOfRangeRefusedWithRangeShown()
         Dim form As ParameterForm = Start(Of ParameterForm)("PAR")
-        Dim tree As TreeView = Find(Of TreeView)(form, "TreeViewMenu")
-        tree.SelectedNode = tree.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).Single(Function(n) n.Text = "Operation parameters")
+        Assert.Equal({"セットアップパラメータ", "オペレーティングパラメータ"}, Find(Of TreeView)(form, "TreeViewMenu").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+        SelectMenu(form, "Operation parameters")
+        Assert.Equal({"Group1", "Group2"}, Find(Of TabControl)(form, "TabGroup").TabPages.Cast(Of TabPage)().Select(Function(t) t.Text))
         Dim grid As DataGridView = Find(Of DataGridView)(form, "DataGridView1")
         Assert.Equal("SP", grid.Rows(0).HeaderCell.Value)
 
@@ -100,6 +114,104 @@ Public Class JobTests
         Assert.Single(_messages)
         Assert.Equal("1234", HostValue("PNO_CSP_L1"))
         Assert.Equal("123.4", CStr(grid(1, 0).Value))
+    End Sub
+
+    <Fact>
+    Public Sub CustomDisplay_ItemsFollowRows_RelaySignDraggedAndStored()
+        Dim form As CustomDisp = Start(Of CustomDisp)("PARCUSTOM")
+        Dim owner As Base = form.MyOwner
+        Dim grid As DataGridView = Find(Of DataGridView)(form, "DataGridView1")
+        Assert.Equal("EV3.I", grid.Rows(8).HeaderCell.Value)
+        Assert.Equal("OFF", CStr(grid(1, 8).Value))
+        Assert.False(owner.GetCustomDispONOFF({"PNO_EVENT3_RERAY_CD"}, 0))
+
+        ' the host's I relay A1 (number 3) may be dropped on the event lamp's row, a D register may not
+        Dim relayNo, lampNo As Integer
+        _host.PAR_GetParameterNoByName("PNO_A1_L1", relayNo, _host.PARA_VER)
+        _host.PAR_GetParameterNoByName("PNO_EVENT3_RERAY_CD1", lampNo, _host.PARA_VER)
+        Dim rows As IL5A_PAR.ParameterInfomation() = Enumerable.Range(0, 9).Select(Function(r) New IL5A_PAR.ParameterInfomation With {.paraKeyName = "row" & r}).ToArray()
+        rows(8) = New IL5A_PAR.ParameterInfomation With {.paraKeyName = "PNO_EVENT3_RERAY_CD1", .paramNo = lampNo}
+        Dim relay As New IL5A_Host.DRegisterInfo With {.pNo = relayNo, .sDRegMark = "A1", .fromDRegTree = False,
+                                                       .RegisterEnabledBit = IL5A_Host.RegisterEnabledBit.APPRegisterEnabledBit}
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(1, 8, False)
+        Dim target As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
+        Dim over As New DragEventArgs(New DataObject(relay), 0, target.X, target.Y, DragDropEffects.Copy, DragDropEffects.None)
+        owner.DataGridView_DragOver(grid, over, rows, 3, 0, 1)
+        Assert.Equal(DragDropEffects.Copy, over.Effect)
+        relay.fromDRegTree = True
+        over = New DragEventArgs(New DataObject(relay), 0, target.X, target.Y, DragDropEffects.Copy, DragDropEffects.None)
+        owner.DataGridView_DragOver(grid, over, rows, 3, 0, 1)
+        Assert.Equal(DragDropEffects.None, over.Effect)
+
+        ' the sign as the drop puts it into the cell: stored as the relay number, shown as the sign, the lamp is on
+        TypeInto(grid, 8, "A1")
+        Assert.Equal("3", HostValue("PNO_EVENT3_RERAY_CD1"))
+        Assert.Equal("A1", CStr(grid(1, 8).Value))
+        Assert.True(owner.GetCustomDispONOFF({"PNO_EVENT3_RERAY_CD"}, 0))
+    End Sub
+
+    <Fact>
+    Public Sub ProgramPattern_SegmentGridTimesAndGraph_EndOfPatternLocksLaterSegments()
+        Dim form As ParameterForm = Start(Of ParameterForm)("PAR")
+        SelectMenu(form, "Program pattern (setpoints)")
+        Find(Of TabControl)(form, "TabGroup").SelectedIndex = 1
+        Application.DoEvents()
+        Dim grid As DataGridView = Find(Of DataGridView)(form, "DataGridView1")
+        ' columns name, unit, SEG1..SEG4; rows graph, cumulative time, TSP, TSP2, TIME
+        Assert.Equal({"SEG1", "SEG2", "SEG3", "SEG4"}, grid.Columns.Cast(Of DataGridViewColumn)().Skip(2).Select(Function(c) c.HeaderText))
+        Assert.Equal({"60", "90", "180"}, {grid(2, 1).Value, grid(3, 1).Value, grid(4, 1).Value})
+        Assert.Equal({"500.0", "800.0", "300.0"}, {grid(2, 2).Value, grid(3, 2).Value, grid(4, 2).Value})
+        Assert.Equal({2000, 5000, 8000, 3000, 0}, form.MyOwner._SPGraphData.TSP1)
+
+        ' SEG2 ends the pattern: stored, the graph's time follows, SEG3 is cleared and locked
+        TypeInto(grid, 4, "-1", 3, 2)
+        Assert.Equal("-1", HostValue("PNO_UT_PTN_TIME_SEG2"))
+        Assert.Equal(-1, form.MyOwner._SPGraphData.TIME(2))
+        Assert.Equal("", CStr(grid(4, 2).Value))
+        Assert.True(grid(4, 2).ReadOnly)
+    End Sub
+
+    <Fact>
+    Public Sub Print_PagesFollowOnWithoutRepeatingTheSystemData()
+        Dim form As ParameterForm = Start(Of ParameterForm)("PAR")
+        Dim owner As Base = form.MyOwner
+        ' as the host prints a group: level, title, system data (more than one page of it), then the pages
+        owner.PRINT_LEVL_PARA = IL5A_Host.LEVL_PARAMETER.CONF_LEVL_ADVANCE
+        owner.PRINT_TITLE = "System data"
+        owner.PRINT_SYSTEMDATA = Enumerable.Range(1, 30).Select(Function(i) New IL5A_PAR.SystemDataInformation With {.Name = "Item " & i, .Value = i.ToString()}).ToArray()
+        Dim group As New List(Of IL5A_PAR.ParameterInfomation) From {New IL5A_PAR.ParameterInfomation With {.paraKeyName = "PNO_MENU_OPE", .ParaData = "1"}}
+        owner.Print_Init()
+        Dim pages As Integer = 0
+        Using page As New Drawing.Bitmap(850, 1100), g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
+            Dim more As Boolean = True
+            While more AndAlso pages < 10
+                Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(100, 100, 650, 500), New Drawing.Rectangle(0, 0, 850, 1100), New Drawing.Printing.PageSettings)
+                owner.GetPrintPage(owner.DataParameter, e, 130, 560, group)
+                more = e.HasMorePages
+                pages += 1
+            End While
+        End Using
+        ' 30 system rows and the group's 5 rows at 20 units a row, 21 rows a page: each page goes on
+        ' where the last one stopped, so the job ends after a few pages
+        Assert.InRange(pages, 2, 3)
+    End Sub
+
+    <Fact>
+    Public Sub CopyGroup_ValuesOfTheSourceGroupGoToTheTargetGroup()
+        Dim form As ParameterForm = Start(Of ParameterForm)("PAR")
+        SelectMenu(form, "PID groups (loop 2)")
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog As CopyDialog = Application.OpenForms.OfType(Of CopyDialog)().FirstOrDefault()
+                                   If dialog Is Nothing OrElse Not dialog.Visible Then Return
+                                   Find(Of ListView)(dialog, "ListViewDestination").Items(2).Checked = True
+                                   Find(Of Button)(dialog, "OK_Button").PerformClick()
+                               End Sub
+        timer.Start()
+        Find(Of ToolStrip)(form, "ToolStrip1").Items("ToolStripButtonCopy").PerformClick()
+        timer.Stop()
+        Assert.Equal({"500", "240", "60"}, {HostValue("PNO_P_L2_P3"), HostValue("PNO_I_L2_P3"), HostValue("PNO_D_L2_P3")})
+        Assert.Equal("800", HostValue("PNO_P_L2_P2"))
     End Sub
 
 End Class
