@@ -99,8 +99,8 @@ Partial Public Class Host
 
 #Region "Register list (drag source)"
     ''' <summary>
-    ''' A tree of the D registers and I relays docked at the left; an item dragged onto the
-    ''' parameter grid carries its IL5A_Host.DRegisterInfo.
+    ''' A tree of the D registers (D number = register address + 1) and I relays docked at the left;
+    ''' an item dragged onto the parameter grid carries its IL5A_Host.DRegisterInfo.
     ''' </summary>
     Private Sub ShowRegisterTree()
         If _registerTree IsNot Nothing Then Return
@@ -109,7 +109,7 @@ Partial Public Class Host
         Dim relays As TreeNode = _registerTree.Nodes.Add("I relay")
         For Each item As IL5A_Host.NeptuneResource.Item In GetALLRegister(PARA_VER).Items
             If item.DRegisterAddress <> -1 Then
-                dregs.Nodes.Add(New TreeNode(String.Format("D{0:0000} {1} {2}", item.DRegisterAddress, item.Mark, item.Name)) With {.Tag = RegisterInfo(item, True)})
+                dregs.Nodes.Add(New TreeNode(String.Format("D{0:0000} {1} {2}", item.DRegisterAddress + 1, item.Mark, item.Name)) With {.Tag = RegisterInfo(item, True)})
             End If
             If item.IRelayAddress <> -1 Then
                 relays.Nodes.Add(New TreeNode(String.Format("I{0:0000} {1} {2}", item.IRelayAddress, item.Mark, item.Name)) With {.Tag = RegisterInfo(item, False)})

@@ -440,7 +440,7 @@ Partial Public Class Host
                 Dim dpType As IL5A_Host.TE_PARA_DP
                 If _llp IsNot Nothing AndAlso _llp.PAR_GetDp(pno, dpType, DLLVersion, dllType) Then list(i).TE_PARA_DP = dpType
                 Dim regStart, regEnd, visible, isRead, isWrite, isFloat As Integer
-                If PAR_DRegNo(pno, regStart, regEnd, DLLVersion, dllType) AndAlso PAR_GetParaNoByDregNo(regStart, pno, visible, isRead, isWrite, isFloat, DLLVersion) Then
+                If PAR_DRegNo(pno, regStart, regEnd, DLLVersion, dllType) AndAlso PAR_GetParaNoByDregNo(regStart + 1, pno, visible, isRead, isWrite, isFloat, DLLVersion) Then
                     list(i).IsFloat = isFloat <> 0
                 End If
             Next

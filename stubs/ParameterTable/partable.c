@@ -451,12 +451,14 @@ API PAR_GetParaNoByIRelayNo(int r, int *pno, int *rd, int *wr, int *bit)
     return 1;
 }
 
+/* d is the D-register number, one more than the register address PAR_GetDRegNo gives
+   (the parameter window writes and looks up PAR_GetDRegNo + 1) */
 API PAR_GetParaNoByDRegNo(int d, int *pno, int *vis, int *rd, int *wr, int *fl)
 {
     if (!inited) init_values();
     *pno = 65535;
     for (int i = 0; i < NPAR; i++)
-        if (P[i].dreg && P[i].dreg == d) {
+        if (P[i].dreg && P[i].dreg + 1 == d) {
             *pno = i + 1; *vis = 1; *rd = 1; *wr = !(P[i].flags & RO); *fl = 0;
             return 0;
         }
