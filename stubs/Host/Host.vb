@@ -3,6 +3,7 @@
 ' itself in as their IL5A_Host, forwards PAR_*/PTN_* to part 005's IL5A_LLP and answers their
 ' communication requests from the stand-in controller's register bank (stubs/Device).
 ' Start: Host.exe STP|PAR|PARCUSTOM|LAD|LADMONITOR|LADDEBUG|TUNING|REGISTER [register file]
+' (without a register file, registers.txt next to the exe gives the controller's first values)
 ' Other developers add the IL5A_Host members of their parts in Host.N.vb pieces of this class;
 ' this core holds the members of IL5A_Host.vb and the window registry (VisibleWindow ...) and
 ' SaveProperty.
@@ -40,7 +41,8 @@ Partial Public Class Host
         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
         Dim window As New Host(If(args.Length > 0, args(0), "PAR"))
         ' register values to start with, in the stand-in controller's register file format
-        If args.Length > 1 Then window._device.LoadRegisters(args(1))
+        Dim registers As String = If(args.Length > 1, args(1), IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registers.txt"))
+        If IO.File.Exists(registers) Then window._device.LoadRegisters(registers)
         ' a plug-in's fault is reported and leaves the host running
         AddHandler Application.ThreadException,
             Sub(sender As Object, e As Threading.ThreadExceptionEventArgs)
