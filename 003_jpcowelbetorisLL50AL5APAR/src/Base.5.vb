@@ -233,6 +233,8 @@ Partial Public Class Base
                         ' below.
                         .ParaData = Trim(.ParaData)
                         Host.ProcessingDivision(moji, .ParaData, "", _dllVersion, False, False)
+                        ' The stored value is shown with its decimal point, as on the screen.
+                        .ParaData = ChangeDecimalPoint(.paramNo, .ParaData, True)
                         Dim isTime As Boolean = Host.IsTimeFormat(moji)
                         If isTime = True Then
                             strDivPara_PrintData(0) = Host.ExGlobalNumberToPeriodNumber(.ParaData)
