@@ -404,18 +404,18 @@ Partial Public Interface IL5A_Host
 
     ''' <summary>パラメータの型</summary>
     Enum TE_PARA_TYPE
-        ' 選択(0)・数値(1)・文字列(8)はパラメータ表の型(PAR_GetType)の値
+        ' 選択(0)・浮動小数点(1)・数値(5)・2進表示(7)・文字列(8)はパラメータ表の型(PAR_GetType)の値
         INT_STR_TYPE = 8
         INT_SEL_TYPE = 0
         REAL_TYPE = 1
         VarSTRING = 8
         TYPE_ADDR = 4
-        DP_DATA
-        DP_HEX_VALUE
-        DP_INSTSTUS
-        DP_INSTSTUS_4_SET
-        PARA_TYPE_PARAM
-        PARA_TYPE_KOTEI
+        DP_DATA = 0
+        DP_HEX_VALUE = 6
+        DP_INSTSTUS = 7
+        DP_INSTSTUS_4_SET = 8
+        PARA_TYPE_PARAM = 9
+        PARA_TYPE_KOTEI = 10
     End Enum
 
     ''' <summary>パラメータ表示レベル</summary>

@@ -180,9 +180,8 @@ Public Class DataSetWindow
     Private Sub ButtonOK_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim result As String
         If ComboBoxValue.Visible Then
-            ' 選択型は選択肢の値を書く
             If ComboBoxValue.SelectedIndex < 0 Then Exit Sub
-            result = _comboString(ComboBoxValue.SelectedIndex).Value.ToString
+            result = ComboBoxValue.SelectedItem.ToString
         Else
             result = TextBoxValue.Text
             If SetspecialValue <> 0 Then result = MyOwner.GetBeforeValue(SetspecialValue, result)

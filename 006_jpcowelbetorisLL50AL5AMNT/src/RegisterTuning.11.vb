@@ -731,6 +731,7 @@ Partial Public Class RegisterTuning
 
 			' The display string stored above is what gets copied into the trend grid. When k is
 			' below 0 the key has no grid column and nothing is stored.
+			KoteiGrid_UP.KoteiGrid_UTUP.ParaName = AdrList.KeyName
 			If (UPFlag = True) Then
 				'上位生成
 

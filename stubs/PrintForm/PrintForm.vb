@@ -1,7 +1,7 @@
 ' Stand-in, not part of the product: the PrintForm component of the Visual Basic Power Packs,
-' with the members the monitor (part 006) calls. It takes the image of a form (whole window or
-' client area) and prints it, fitted into the page margins, through a PrintDocument: to the
-' printer, to a print preview, or to the file PrintFileName.
+' with the members the monitor (part 006) calls. It takes the image of a form as shown on the
+' screen (whole window or client area) and prints it, fitted into the page margins, through a
+' PrintDocument: to the printer, to a print preview, or to the file PrintFileName.
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Drawing.Printing
@@ -57,17 +57,21 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing
 
         ''' <summary>Prints the image of the form, the whole window or its client area.</summary>
         Public Sub Print(ByVal printForm As Form, ByVal printFormOption As PrintOption)
-            Dim full As New Bitmap(printForm.Width, printForm.Height)
-            printForm.DrawToBitmap(full, New Rectangle(0, 0, printForm.Width, printForm.Height))
-            If printFormOption = PrintOption.ClientAreaOnly OrElse printFormOption = PrintOption.CompatibleModeClientAreaOnly Then
-                Dim origin As Point = printForm.PointToScreen(Point.Empty)
-                Dim area As New Rectangle(origin.X - printForm.Left, origin.Y - printForm.Top, printForm.ClientSize.Width, printForm.ClientSize.Height)
-                area.Intersect(New Rectangle(0, 0, full.Width, full.Height))
-                _image = full.Clone(area, full.PixelFormat)
-                full.Dispose()
-            Else
-                _image = full
+            ' the image of the form as it is on the screen (its child controls included), once a
+            ' dialog just closed over it is gone
+            For i As Integer = 1 To 10
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Next
+            printForm.Refresh()
+            Dim area As Rectangle = printForm.RectangleToScreen(printForm.ClientRectangle)
+            If printFormOption <> PrintOption.ClientAreaOnly AndAlso printFormOption <> PrintOption.CompatibleModeClientAreaOnly Then
+                area = If(printForm.Parent Is Nothing, printForm.Bounds, printForm.Parent.RectangleToScreen(printForm.Bounds))
             End If
+            _image = New Bitmap(Math.Max(area.Width, 1), Math.Max(area.Height, 1))
+            Using g As Graphics = Graphics.FromImage(_image)
+                g.CopyFromScreen(area.Location, Point.Empty, area.Size)
+            End Using
 
             Using doc As New PrintDocument()
                 doc.DocumentName = DocumentName
