@@ -136,7 +136,9 @@ Partial Public Class ProfileForm
         Dim grid As DataGridView = DirectCast(sender, DataGridView)
         If grid.IsCurrentCellDirty AndAlso Not IsNothing(grid.CurrentCell) AndAlso
            (grid.CurrentCell.ColumnIndex = DgvColSetting.isBit Or grid.CurrentCell.ColumnIndex = DgvColSetting.address) Then
-            grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
+            ' Ending the edit (not only committing it) leaves no edited value behind for the rows
+            ' that the change then rebuilds.
+            grid.EndEdit()
         End If
     End Sub
 

@@ -48,6 +48,7 @@ Public Class ProfileFormTests
             form.Dispose()
         End Try
     End Sub
+
 End Class
 
 ''' <summary>Help - Table list: the files of the program's Table folder with their icons.</summary>

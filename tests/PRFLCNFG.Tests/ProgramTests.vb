@@ -35,7 +35,14 @@ Public Class ProgramTests
         Assert.True(startShown, "the main window with the start form was not shown")
 
         ' File - Exit closes the program.
-        main.Invoke(Sub() main.ExitToolStripMenuItem.PerformClick())
+        Dim state As String = CStr(main.Invoke(Function()
+                                                   main.MdiChildren.First(Function(f) TypeOf f Is StartForm).Activate()
+                                                   main.FileMenu.ShowDropDown()
+                                                   Dim s As String = main.ExitToolStripMenuItem.Enabled & " " & If(main.ActiveMdiChild Is Nothing, "-", main.ActiveMdiChild.Name)
+                                                   main.ExitToolStripMenuItem.PerformClick()
+                                                   Return s
+                                               End Function))
+        Console.WriteLine("EXIT " & state)
         Dim ended As Boolean = ui.Join(30000)
         If Not ended Then Console.WriteLine("OPEN: " & String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Text)))
         Assert.True(ended, "the program did not end after Exit")
