@@ -517,7 +517,7 @@ Partial Public Class RegisterTuning
                     plus = .ScaleMax(i) - .ScaleMin(i)
 
                     If c <> 0 Then
-                        plus = plus \ 10 * c
+                        plus = plus * c \ 10
                     Else
                         plus = 0
                     End If
