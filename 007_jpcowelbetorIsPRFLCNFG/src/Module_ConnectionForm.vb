@@ -263,8 +263,9 @@ Module Module_ConnectionForm
          My.Resources.COLHEADER_CTLMD, _
          My.Resources.COLHEADER_WORDORDER}
 
-        dgv.Columns.Clear()
+        ' Rows first: Mono's DataGridView fails clearing the columns of a grid that still has rows.
         dgv.Rows.Clear()
+        dgv.Columns.Clear()
 
         For index As Integer = 0 To ColumnHeaderNames.Length - 1
             Dim dgvc As New DataGridViewColumn

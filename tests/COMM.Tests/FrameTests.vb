@@ -6,6 +6,8 @@ Imports jp.co.welbetor.Is.PRFLCNFG
 Imports LL50ADevice
 Imports Xunit
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Part 007's Communication class on its own (TCP frames), as MDIParent drives it: a request is
 ''' queued with setRSCommand and its result comes back through Com_End.
