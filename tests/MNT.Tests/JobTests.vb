@@ -19,8 +19,8 @@ Public Class JobTests
 
     ''' <summary>D registers of the stand-in table</summary>
     Private Const PV_L1 As Integer = 2003, CSP_L1 As Integer = 2004, OUT_L1 As Integer = 2005, A_M_L1 As Integer = 2101, AT_L1 As Integer = 2102
-    Private Const S_R As Integer = 2103, R_L_L1 As Integer = 2105, A1_L1 As Integer = 4002, PV_RH_L1 As Integer = 5201, PV_DP_L1 As Integer = 5203, CTLMD As Integer = 5101
-    Private Const SPNO_L1 As Integer = 2301, PIDNO_L1 As Integer = 2302
+    Private Const S_R As Integer = 2103, R_L_L1 As Integer = 2105, A1_L1 As Integer = 4002, PV_RH_L1 As Integer = 5201, PV_DP_L1 As Integer = 5203, CTLMD As Integer = 5101, AL1_SEL_L1 As Integer = 4001
+    Private Const SPNO_L1 As Integer = 2301, PIDNO_L1 As Integer = 2302, PV_UNI_L1 As Integer = 5204
 
     Public Sub New()
         Environment.SetEnvironmentVariable("LL50A_DATA", _data)
@@ -35,12 +35,12 @@ Public Class JobTests
         End Try
     End Sub
 
-    ''' <summary>Starts the host with a controller holding PV 123.4, SP 150.0, OUT 45.6 % (one decimal place) and returns the monitor once shown.</summary>
+    ''' <summary>Starts the host with a controller holding PV 123.4 C, SP 150.0 C (one decimal place), OUT 456 and returns the monitor once shown.</summary>
     Private Function Start(ByVal argument As String) As RegisterTuning
         _host = New LL50AHost.Host(argument)
         Dim bank As LL50ADevice.RegisterBank = _host.RegisterBank
         bank(PV_L1) = 1234 : bank(CSP_L1) = 1500 : bank(OUT_L1) = 456
-        bank(PV_RH_L1) = 2000 : bank(PV_DP_L1) = 1 : bank(CTLMD) = 1 : bank(R_L_L1) = 1 : bank(SPNO_L1) = 1 : bank(PIDNO_L1) = 1
+        bank(PV_RH_L1) = 2000 : bank(PV_DP_L1) = 1 : bank(CTLMD) = 1 : bank(R_L_L1) = 1 : bank(SPNO_L1) = 1 : bank(PIDNO_L1) = 1 : bank(PV_UNI_L1) = 1
         _host.Show()
         Dim monitor As RegisterTuning = Nothing
         Pump(5, Function()
@@ -92,19 +92,50 @@ Public Class JobTests
         Run(monitor, "DataGridView_Kahen_DragDrop", grid, e)
     End Sub
 
-    ''' <summary>Closes the modal windows (message boxes) that open while the returned timer runs, keeping their texts.</summary>
-    Private Function CloseMessageBoxes() As Timer
+    ''' <summary>
+    ''' Answers the message boxes that open while the returned timer runs (with the button of that text
+    ''' if there is one, else by closing them), keeping their texts.
+    ''' </summary>
+    Private Function AnswerMessageBoxes(Optional ByVal button As String = "No") As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If f.Modal AndAlso Not TypeOf f Is DataSetWindow Then
-                                           _messages.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                           f.Close()
+                                       If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
+                                           Dim texts As New List(Of String)
+                                           Dim choice As Button = Nothing
+                                           For Each c As Control In f.Controls
+                                               texts.Add(c.Text)
+                                               If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = button Then choice = DirectCast(c, Button)
+                                           Next
+                                           _messages.Add(String.Join(" ", texts))
+                                           If choice IsNot Nothing Then choice.PerformClick() Else f.Close()
                                        End If
                                    Next
                                End Sub
         timer.Start()
         Return timer
+    End Function
+
+    ''' <summary>Runs the steps, one a tick, on the modal window of type T while it is open (each step waits until the step before it is done).</summary>
+    Private Shared Function OnModal(Of T As Form)(ByVal ready As Func(Of T, Boolean), ParamArray steps As Action(Of T)()) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        Dim index As Integer = 0
+        AddHandler timer.Tick, Sub()
+                                   Dim window As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If window Is Nothing OrElse index >= steps.Length OrElse Not window.Visible OrElse Not ready(window) Then Return
+                                   index += 1
+                                   steps(index - 1)(window)
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    Private Shared Function MenuItem(ByVal monitor As RegisterTuning, ByVal name As String) As ToolStripMenuItem
+        Return DirectCast(GetType(RegisterTuning).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(monitor), ToolStripMenuItem)
+    End Function
+
+    Private Function Plugin() As Base
+        Return DirectCast(GetType(LL50AHost.Host).GetProperty("_mnt", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_host), Base)
     End Function
 
     <Fact>
@@ -144,5 +175,131 @@ Public Class JobTests
         Assert.Equal("MAN", autoMan.Text)
         Assert.Equal("REM", remote.Text)
         Assert.Equal("ON", tuning.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RegisterMonitorShowsADroppedRegisterUntilItIsRemoved()
+        Dim monitor As RegisterTuning = Start("REGISTER")
+        Dim grid As DataGridView = Find(Of DataGridView)(monitor, "DataGridView_Kahen")
+        _host.RegisterBank(A1_L1) = 1234
+        DropRegister(monitor, "PNO_A1_L1", 0, 0)
+        DropRegister(monitor, "PNO_AL1_SEL_L1", 2, 0)
+        _host.RegisterBank(AL1_SEL_L1) = 2
+        Assert.True(Pump(4, Function() "123.4".Equals(grid(1, 0).Value) AndAlso "PL".Equals(grid(3, 0).Value)))
+        Assert.Equal("A1", grid(0, 0).Value)
+        Assert.Equal("AL1", grid(2, 0).Value)
+
+        grid.ClearSelection()
+        grid(0, 0).Selected = True
+        Run(monitor, "DeleteRegisterToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        Assert.Null(grid(0, 0).Value)
+        _host.RegisterBank(A1_L1) = 999
+        _host.RegisterBank(AL1_SEL_L1) = 1
+        Assert.True(Pump(4, Function() "PH".Equals(grid(3, 0).Value)))
+        Assert.Null(grid(1, 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub DataSetWindowStoresAValueInRangeAndRefusesOneOutOfRange()
+        Dim monitor As RegisterTuning = Start("REGISTER")
+        Dim grid As DataGridView = Find(Of DataGridView)(monitor, "DataGridView_Kahen")
+        DropRegister(monitor, "PNO_A1_L1", 0, 0)
+        Assert.True(Pump(4, Function() "0.0".Equals(grid(1, 0).Value)))
+        Dim value As Func(Of DataSetWindow, TextBox) = Function(w) w.Controls.OfType(Of TextBox)().First()
+        Dim ok As Func(Of DataSetWindow, Button) = Function(w) DirectCast(w.AcceptButton, Button)
+        Using boxes As Timer = AnswerMessageBoxes("OK"), window As Timer = OnModal(Of DataSetWindow)(
+                Function(w) ok(w).Enabled AndAlso _messages.Count = If(value(w).Text = "3000.1", 1, 0),
+                Sub(w)
+                    value(w).Text = "3000.1"
+                    ok(w).PerformClick()
+                End Sub,
+                Sub(w)
+                    value(w).Text = "-12.5"
+                    ok(w).PerformClick()
+                End Sub)
+            grid.CurrentCell = grid(1, 0)
+            Run(monitor, "DataGridView_CellDoubleClick", grid, New DataGridViewCellEventArgs(1, 0))
+        End Using
+        ' 3000.1 is above the upper limit 3000.0: refused with a message, nothing written
+        Assert.Single(_messages)
+        Assert.True(Pump(4, Function() _host.RegisterBank(A1_L1) = &H10000 - 125))
+        Assert.True(Pump(4, Function() "-12.5".Equals(grid(1, 0).Value)))
+    End Sub
+
+    <Fact>
+    Public Sub HexDisplayShowsAndTakesRegisterValuesInHex()
+        Dim monitor As RegisterTuning = Start("REGISTER")
+        Dim grid As DataGridView = Find(Of DataGridView)(monitor, "DataGridView_Kahen")
+        _host.RegisterBank(A1_L1) = 1234
+        DropRegister(monitor, "PNO_A1_L1", 0, 0)
+        MenuItem(monitor, "FormatHexToolStripMenuItem").PerformClick()
+        Assert.False(MenuItem(monitor, "FormatDecimalToolStripMenuItem").Checked)
+        Assert.True(Pump(4, Function() "0x4D2".Equals(grid(1, 0).Value)))
+        Dim value As Func(Of DataSetWindow, TextBox) = Function(w) w.Controls.OfType(Of TextBox)().First()
+        Using window As Timer = OnModal(Of DataSetWindow)(Function(w) w.AcceptButton IsNot Nothing AndAlso DirectCast(w.AcceptButton, Button).Enabled,
+                                                            Sub(w)
+                                                                value(w).Text = "0x1F"
+                                                                DirectCast(w.AcceptButton, Button).PerformClick()
+                                                            End Sub)
+            grid.CurrentCell = grid(1, 0)
+            Run(monitor, "DataGridView_CellDoubleClick", grid, New DataGridViewCellEventArgs(1, 0))
+        End Using
+        Assert.True(Pump(4, Function() _host.RegisterBank(A1_L1) = 31 AndAlso "0x1F".Equals(grid(1, 0).Value)))
+    End Sub
+
+    <Fact>
+    Public Sub TrendDataIsSavedAsCsv()
+        Dim monitor As RegisterTuning = Start("TUNING")
+        _host.RegisterBank(2311) = 1500 ' SP 1 of loop 1
+        _host.RegisterBank(3001) = 50 ' P of PID group 1
+        Assert.True(Pump(6, Function() Find(Of Label)(monitor, "LabelLoopPVValue").Text = "123.4"))
+        Pump(2)
+        Dim file As String = Path.Combine(_data, "trend.csv")
+        Run(monitor, "FileSave", file)
+        Dim lines As String() = IO.File.ReadAllLines(file)
+        Assert.Equal("Trend,Loop,Data,Decimal point,Unit,Color,Scale min,Scale max", lines(6))
+        Assert.StartsWith("Trend2,LOOP1,PV,1,C,Blue,""0"",""2000""", lines(8))
+        Dim data As String() = lines.Last().Split(","c)
+        Assert.Equal("""150.0""", data(2))
+        Assert.Equal("""123.4""", data(3))
+        ' fixed registers: SPNO 1, SP1 150.0, PIDNO 1, P 50
+        Assert.True(lines.Last().Contains("""1"",""150.0"","""",""1"",""50"""), lines.Last())
+    End Sub
+
+    <Fact>
+    Public Sub SamplingIntervalAndRegistersAreKeptInTheMonitorSettings()
+        Dim monitor As RegisterTuning = Start("TUNING")
+        DropRegister(monitor, "PNO_A1_L1", 2, 1)
+        Dim status As StatusStripMonitor = Find(Of StatusStripMonitor)(monitor, "StatusStripMonitor1")
+        Using dialog As Timer = OnModal(Of StatusStripMonitor.SMPDialog)(Function(d) True,
+                                   Sub(d)
+                                       Find(Of TextBox)(d, "TextBoxSecond").Text = "5"
+                                       Find(Of Button)(d, "OK_Button").PerformClick()
+                                   End Sub)
+            status.ShowSamplingDialog()
+        End Using
+        Assert.Equal(5, status.CommunicationInterval)
+        Using boxes As Timer = AnswerMessageBoxes("No")
+            monitor.Close()
+            Assert.True(Pump(3, Function() monitor.IsDisposed OrElse Not monitor.Visible))
+        End Using
+        Dim setting As IL5A_MNT.MonitorSettings = Plugin().MonitorSetting
+        Assert.Equal(5, setting.TuningSetting.Standard.SamplingInterval)
+        Assert.Equal("PNO_A1_L1", setting.TuningSetting.Standard.RegisterKeyName(5))
+
+        ' kept through the plug-in's XML (the host's settings)
+        Dim xml As New Text.StringBuilder
+        Using writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(xml)
+            writer.WriteStartElement("Monitor")
+            Plugin().WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        Dim other As New Base
+        Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New StringReader(xml.ToString()))
+            reader.MoveToContent()
+            other.ReadXml(reader)
+        End Using
+        Assert.Equal(5, other.MonitorSetting.TuningSetting.Standard.SamplingInterval)
+        Assert.Equal("PNO_A1_L1", other.MonitorSetting.TuningSetting.Standard.RegisterKeyName(5))
     End Sub
 End Class
