@@ -155,8 +155,6 @@ Partial Public Class StepForm
         If DataGridViewSEG.ColumnCount <= DataGridViewSEGCol.COL_VALUE Then Exit Sub
 
         DrawScale(e, 0)
-        ' DrawGraph reads the values left of the first scrolling column (index 2 or more)
-        If DataGridViewSEG.FirstDisplayedScrollingColumnIndex < DataGridViewSEGCol.COL_VALUE Then Exit Sub
         DrawGraph(GraphDataCol, e, System.Drawing.Color.FromArgb(PatternSetting.Line1Color), 2, Drawing2D.DashStyle.Solid)
         If _ptnInfo.PRG_PTN2_TRA > 0 Then
             DrawGraph(GraphDataCol2, e, System.Drawing.Color.FromArgb(PatternSetting.Line2Color), 2, Drawing2D.DashStyle.Dash)
@@ -179,6 +177,16 @@ Partial Public Class StepForm
             Next
         Next
     End Sub
+
+    ''' <summary>
+    ''' The first segment column on screen: Mono does not freeze the name and unit columns, so its
+    ''' FirstDisplayedScrollingColumnIndex starts at 0 where the drawing expects the first SEG column.
+    ''' </summary>
+    Private ReadOnly Property FirstScrollingColumnIndex() As Integer
+        Get
+            Return Math.Max(DataGridViewSEG.FirstDisplayedScrollingColumnIndex, DataGridViewSEGCol.COL_VALUE)
+        End Get
+    End Property
 
     Private Function GetSegmentValue(ByVal keyName As String, ByVal seg As Integer) As Single
         Dim pno As Integer = 0

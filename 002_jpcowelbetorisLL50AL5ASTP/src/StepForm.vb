@@ -365,7 +365,7 @@ Partial Public Class StepForm
             Exit Sub
         End If
 
-        Dim LastTmpIndex As Integer = DataGridViewSEG.FirstDisplayedScrollingColumnIndex   '元の開始インデックス
+        Dim LastTmpIndex As Integer = FirstScrollingColumnIndex   '元の開始インデックス
 
         '現時点より前のデータがない場合、処理終了
         If cGraphData.Count <= LastTmpIndex - 1 Then
@@ -460,20 +460,21 @@ Partial Public Class StepForm
             e.Graphics.DrawLine(myPen, x, y - beforeVal, DataGridViewSEG(LastTmpIndex, 0).Size.Width + x - DataGridViewSEG.FirstDisplayedScrollingColumnHiddenWidth, MaxP - ZeroP * CSng(cGraphData(LastTmpIndex - 1) - iPvRl))
             ' x keeps the unscrolled position; the hidden width is subtracted only when each
             ' line is drawn, so it must not also be subtracted here.
-            x = DataGridViewSEG(DataGridViewSEG.FirstDisplayedScrollingColumnIndex, 0).Size.Width + x
+            x = DataGridViewSEG(FirstScrollingColumnIndex, 0).Size.Width + x
             y = MaxP - ZeroP * CSng(cGraphData(LastTmpIndex - 1) - iPvRl)
 
             Pnt_Count = 1
             ' Stops at the first column that is not on screen, or when the data runs out. Any
             ' exception, including an index past the last column, is swallowed by the empty
             ' Catch and ends the drawing there.
-            While DataGridViewSEG(LastTmpIndex + Pnt_Count, 0).Displayed
+            ' The column's Displayed is asked: Mono does not keep it for cells.
+            While DataGridViewSEG.Columns(LastTmpIndex + Pnt_Count).Displayed
                 If cGraphData.Count <= LastTmpIndex + Pnt_Count - 1 Then
                     Exit While
                 End If
                 'Row0 Col i+1 に描画する
                 e.Graphics.DrawLine(myPen, x - DataGridViewSEG.FirstDisplayedScrollingColumnHiddenWidth, y, DataGridViewSEG(LastTmpIndex + Pnt_Count, 0).Size.Width + x - DataGridViewSEG.FirstDisplayedScrollingColumnHiddenWidth, MaxP - ZeroP * CSng(cGraphData(LastTmpIndex + Pnt_Count - 1) - iPvRl))
-                x = DataGridViewSEG(DataGridViewSEG.FirstDisplayedScrollingColumnIndex + Pnt_Count, 0).Size.Width + x
+                x = DataGridViewSEG(FirstScrollingColumnIndex + Pnt_Count, 0).Size.Width + x
                 y = MaxP - ZeroP * CSng(cGraphData(LastTmpIndex + Pnt_Count - 1) - iPvRl)
                 Pnt_Count += 1
             End While
@@ -506,7 +507,7 @@ Partial Public Class StepForm
         Dim col_st_x As Single ''カラム開始座標
         Dim col_st_y As Single ''カラム開始座標
 
-        Dim LastTmpIndex As Integer = DataGridViewSEG.FirstDisplayedScrollingColumnIndex   '元の開始インデックス
+        Dim LastTmpIndex As Integer = FirstScrollingColumnIndex   '元の開始インデックス
 
         ''表示されていないカラムなら処理をせずに終了
         If Not DataGridViewSEG.Columns(iSegNo + 1).Displayed Then
@@ -527,7 +528,7 @@ Partial Public Class StepForm
         ' The loop runs once per visible column left of column iSegNo + 1, but reads the width
         ' of the column one to the right. The sum still comes out right because every SEG
         ' column is SEG_COLWIDTH wide.
-        For i As Integer = DataGridViewSEG.FirstDisplayedScrollingColumnIndex To iSegNo
+        For i As Integer = FirstScrollingColumnIndex To iSegNo
             col_st_x += DataGridViewSEG(i + 1, 0).Size.Width
         Next
 
