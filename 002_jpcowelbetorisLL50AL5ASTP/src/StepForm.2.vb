@@ -126,7 +126,7 @@ Partial Public Class StepForm
 			End If
 
 
-		Catch ex As Exception : Console.Error.WriteLine("DBG " & ex.ToString)
+		Catch ex As Exception
 		Finally
 			If Not IsNothing(_editParam) Then
 				' _editParam is kept only when it is the last entry of _paramSEG; any other
@@ -407,7 +407,7 @@ Partial Public Class StepForm
 				End If
 
 			End With
-		Catch ex As Exception : Console.Error.WriteLine("DBG2 " & ex.ToString)
+		Catch ex As Exception
 		End Try
 	End Sub
 
