@@ -130,6 +130,7 @@ Partial Public Class MDIParent
         Catch ex As ArgumentNullException
             ' Mono throws here when nothing was merged yet; .NET does nothing then.
         End Try
+        RevertChildMenu()
 
         If IsNothing(Me.ActiveMdiChild) Then
             Exit Sub
@@ -146,6 +147,7 @@ Partial Public Class MDIParent
             End If
 
         Next
+        If Not IsNothing(Me.ActiveMdiChild.MainMenuStrip) Then MergeChildMenu(Me.ActiveMdiChild.MainMenuStrip.Items, MenuStrip.Items)
 
     End Sub
 

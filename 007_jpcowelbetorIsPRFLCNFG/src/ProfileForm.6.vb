@@ -34,6 +34,7 @@ Partial Public Class ProfileForm
 
     Private Sub ProfileForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         RaiseEvent ProfileForm_InitializeToolBar()
+        Me.MainMenuStrip = Me.MenuStrip
         If IsNothing(_prfstatus) Then _prfstatus = New PRFStatus()
         If IsNothing(_prfproperty) Then _prfproperty = New PRFProperty()
 
