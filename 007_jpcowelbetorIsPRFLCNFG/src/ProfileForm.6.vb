@@ -230,4 +230,22 @@ Partial Public Class ProfileForm
         DataGridViewCCLinkINWord.DataError, DataGridViewCCLinkOUTBit.DataError, DataGridViewCCLinkOUTWord.DataError
         e.ThrowException = False
     End Sub
+
+    ''' <summary>
+    ''' Mono's combo box cell shows its value, not the DisplayMember of its list: the address
+    ''' column shows the text of the address table ("-" for &amp;H40, "01" ...).
+    ''' </summary>
+    Private Sub dgvCmdArea_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles _
+        dgvReadArea.CellFormatting, dgvWriteArea.CellFormatting, DataGridViewCCLinkINBit.CellFormatting,
+        DataGridViewCCLinkINWord.CellFormatting, DataGridViewCCLinkOUTBit.CellFormatting, DataGridViewCCLinkOUTWord.CellFormatting
+
+        Dim column As DataGridViewComboBoxColumn = TryCast(DirectCast(sender, DataGridView).Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+        Dim table As DataTable = If(IsNothing(column), Nothing, TryCast(column.DataSource, DataTable))
+        If IsNothing(table) OrElse IsNothing(e.Value) OrElse IsDBNull(e.Value) Then Return
+        Dim row As DataRow = table.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) r(column.ValueMember).ToString() = e.Value.ToString())
+        If Not IsNothing(row) Then
+            e.Value = row(column.DisplayMember)
+            e.FormattingApplied = True
+        End If
+    End Sub
 End Class
