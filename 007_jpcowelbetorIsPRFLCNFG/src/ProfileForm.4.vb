@@ -103,7 +103,8 @@ Partial Public Class ProfileForm
                 End If
             Else
                 'コマンドデータのコピー
-                Clipboard.SetDataObject(GetSelectedData(cmdAreaTblPg(targetAreaId), targetGrid.SelectedRows, _ccLinkBitRowCount))
+                ' Named by its type, as .NET names a bare object (Mono's SetDataObject gives it no format).
+                Clipboard.SetDataObject(New DataObject(GetType(List(Of CommandDefinitionTable)).FullName, GetSelectedData(cmdAreaTblPg(targetAreaId), targetGrid.SelectedRows, _ccLinkBitRowCount)))
 
             End If
 
