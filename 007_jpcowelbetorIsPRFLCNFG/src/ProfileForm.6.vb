@@ -112,7 +112,7 @@ Partial Public Class ProfileForm
         DataGridViewCCLinkINWord.CellValidating, DataGridViewCCLinkOUTBit.CellValidating, DataGridViewCCLinkOUTWord.CellValidating
 
         Dim grid As DataGridView = DirectCast(sender, DataGridView)
-        If Not grid.IsCurrentCellDirty OrElse Not (e.ColumnIndex = 4 Or e.ColumnIndex = 7 Or e.ColumnIndex = 8) Then
+        If Not (grid.IsCurrentCellDirty OrElse grid.IsCurrentCellInEditMode) OrElse Not (e.ColumnIndex = 4 Or e.ColumnIndex = 7 Or e.ColumnIndex = 8) Then
             gridEnterKeyFlg = False
             Return
         End If
