@@ -270,21 +270,28 @@ Partial Public Class Host
     End Sub
 
     ''' <summary>
+    ''' The items of the host's menus below their top level: its own (Exit) and the placeholders.
+    ''' They are put back after a merge is reverted (Mono's RevertMerge drops the replaced ones).
+    ''' </summary>
+    Private ReadOnly _menuItems As New List(Of KeyValuePair(Of ToolStripMenuItem, ToolStripItem))
+
+    ''' <summary>
     ''' Gives the host's menus what the child's items merge into, matched by Name: the child's text,
     ''' and for a Replace item that finds nothing a disabled item of its text (a placeholder that
     ''' stays when the child is gone).
     ''' </summary>
-    Private Shared Sub PrepareMerge(ByVal source As ToolStripItemCollection, ByVal target As ToolStripItemCollection)
+    Private Sub PrepareMerge(ByVal source As ToolStripItemCollection, ByVal target As ToolStripItemCollection, ByVal owner As ToolStripMenuItem)
         For Each item As ToolStripItem In source
             If String.IsNullOrEmpty(item.Name) Then Continue For
             Dim mine As ToolStripItem = target(item.Name)
             If mine IsNot Nothing AndAlso Not String.IsNullOrEmpty(item.Text) Then mine.Text = item.Text
-            If mine Is Nothing AndAlso item.MergeAction = MergeAction.Replace AndAlso TypeOf item Is ToolStripMenuItem Then
+            If mine Is Nothing AndAlso owner IsNot Nothing AndAlso item.MergeAction = MergeAction.Replace AndAlso TypeOf item Is ToolStripMenuItem Then
                 mine = New ToolStripMenuItem(item.Text) With {.Name = item.Name, .Enabled = False}
                 target.Add(mine)
+                _menuItems.Add(New KeyValuePair(Of ToolStripMenuItem, ToolStripItem)(owner, mine))
             End If
-            If item.MergeAction = MergeAction.MatchOnly AndAlso TypeOf item Is ToolStripDropDownItem AndAlso TypeOf mine Is ToolStripDropDownItem Then
-                PrepareMerge(DirectCast(item, ToolStripDropDownItem).DropDownItems, DirectCast(mine, ToolStripDropDownItem).DropDownItems)
+            If item.MergeAction = MergeAction.MatchOnly AndAlso TypeOf item Is ToolStripDropDownItem AndAlso TypeOf mine Is ToolStripMenuItem Then
+                PrepareMerge(DirectCast(item, ToolStripDropDownItem).DropDownItems, DirectCast(mine, ToolStripMenuItem).DropDownItems, DirectCast(mine, ToolStripMenuItem))
             End If
         Next
     End Sub
@@ -299,18 +306,25 @@ Partial Public Class Host
     ''' </summary>
     Protected Overrides Sub OnMdiChildActivate(ByVal e As EventArgs)
         If _mergedMenus.Count > 0 Then
-            ToolStripManager.RevertMerge(MainMenu)
+            Try
+                ToolStripManager.RevertMerge(MainMenu)
+            Catch ex As ArgumentNullException
+                ' nothing merged any more: Windows Forms reverted it when it activated the other child
+            End Try
             For Each strip As MenuStrip In _mergedMenus
                 If Not strip.IsDisposed Then strip.Visible = True
             Next
             _mergedMenus.Clear()
+            For Each own As KeyValuePair(Of ToolStripMenuItem, ToolStripItem) In _menuItems
+                If Not own.Key.DropDownItems.Contains(own.Value) Then own.Key.DropDownItems.Add(own.Value)
+            Next
         End If
         Dim child As Form = ActiveMdiChild
         If child IsNot Nothing Then
             Dim strips As List(Of MenuStrip) = If(child.MainMenuStrip IsNot Nothing, New List(Of MenuStrip) From {child.MainMenuStrip},
                                                   child.Controls.OfType(Of MenuStrip)().Where(Function(m) m.AllowMerge).ToList())
             For Each strip As MenuStrip In strips
-                PrepareMerge(strip.Items, MainMenu.Items)
+                PrepareMerge(strip.Items, MainMenu.Items, Nothing)
                 If strip.Items.Count = 0 Then Continue For
                 ToolStripManager.Merge(strip, MainMenu)
                 strip.Visible = False
