@@ -68,16 +68,16 @@ Partial Public Class LadderForm
                     '　・収納タイマーカウンターBIT,収納タイマーカウンター-------TIM1_BIT_BK, COUNTER1_CNT_BK・・・
                     If sLadSig.CellInfo(i, j).RegType = 6 Then
                         sTimeCountName = getTimeNameByCommName(DregName)
-                        sTimeCountName = GetParaSignByName(sTimeCountName, "", L5A_MNG.IL5A_Host.DLLType.None)
+                        sTimeCountName = GetParaSignByName(sTimeCountName, _paraVer, L5A_MNG.IL5A_Host.DLLType.None)
                     ElseIf sLadSig.CellInfo(i, j).RegType = 7 Then
                         sTimeCountName = getCntNameByCommName(DregName)
-                        sTimeCountName = GetParaSignByName(sTimeCountName, "", L5A_MNG.IL5A_Host.DLLType.None)
+                        sTimeCountName = GetParaSignByName(sTimeCountName, _paraVer, L5A_MNG.IL5A_Host.DLLType.None)
                     ElseIf sLadSig.CellInfo(i, j).RegType = 8 Then
                         sTimeCountName = getTimeBKNameByCommName(DregName)
-                        sTimeCountName = GetParaSignByName(sTimeCountName, "", L5A_MNG.IL5A_Host.DLLType.None)
+                        sTimeCountName = GetParaSignByName(sTimeCountName, _paraVer, L5A_MNG.IL5A_Host.DLLType.None)
                     ElseIf sLadSig.CellInfo(i, j).RegType = 9 Then
                         sTimeCountName = getCntBKNameByCommName(DregName)
-                        sTimeCountName = GetParaSignByName(sTimeCountName, "", L5A_MNG.IL5A_Host.DLLType.None)
+                        sTimeCountName = GetParaSignByName(sTimeCountName, _paraVer, L5A_MNG.IL5A_Host.DLLType.None)
                     Else
                         sTimeCountName = sMasterRegister
                     End If

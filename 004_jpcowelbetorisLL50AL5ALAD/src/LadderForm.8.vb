@@ -359,8 +359,8 @@ Partial Public Class LadderForm
 
     Private Sub CommandWindowToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandWindowToolStripMenuItem.Click
         Dim CommandWindowVisible As Boolean
-        CommandWindowVisible = _host.VisibleWindow(IL5A_Host.TypeSubWindow.enumLibraryWindow)
-        _host.VisibleWindow(IL5A_Host.TypeSubWindow.enumLibraryWindow) = Not CommandWindowVisible
+        CommandWindowVisible = _host.VisibleWindow(IL5A_Host.TypeSubWindow.CmdInput)
+        _host.VisibleWindow(IL5A_Host.TypeSubWindow.CmdInput) = Not CommandWindowVisible
     End Sub
     Private Sub RegisterWindowToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim RegisterWindowVisible As Boolean

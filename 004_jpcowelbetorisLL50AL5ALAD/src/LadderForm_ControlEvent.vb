@@ -36,7 +36,7 @@ Partial Public Class LadderForm
             End If
             '表示項目
             If Me.CommandWindowToolStripMenuItem.Checked Then
-                _host.VisibleWindow(IL5A_Host.TypeSubWindow.EditWin) = True
+                _host.VisibleWindow(IL5A_Host.TypeSubWindow.CmdInput) = True
             End If
             If _host.GetRegisterMenuChecked Then
                 _host.VisibleWindow(IL5A_Host.TypeSubWindow.SearchWin) = True
@@ -59,7 +59,7 @@ Partial Public Class LadderForm
 
         If FormType = ShowFormType.LadderProgramForm Then
             LadderProgramForm_ToolStrip.Visible = False
-            _host.VisibleWindow(IL5A_Host.TypeSubWindow.EditWin) = False
+            _host.VisibleWindow(IL5A_Host.TypeSubWindow.CmdInput) = False
 
         ElseIf FormType = ShowFormType.LadderMonitor Then
             LadderMonitor_ToolStrip.Visible = False
@@ -123,7 +123,7 @@ Partial Public Class LadderForm
             ' Each form type disposes only the toolbar it uses. Only the program form removes the
             ' edit window from the host.
             LadderProgramForm_ToolStrip.Dispose()
-            _host.RemoveWindow(IL5A_Host.TypeSubWindow.EditWin)
+            _host.RemoveWindow(IL5A_Host.TypeSubWindow.CmdInput)
         ElseIf FormType = ShowFormType.LadderMonitor Then
             LadderMonitor_ToolStrip.Dispose()
         End If

@@ -31,7 +31,9 @@ Public Class OptionSetDialog
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         SetOptionData()
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
+
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -3,6 +3,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
 
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The ladder editor (part 004) as the stand-in host opens it for its argument LAD, on the
 ''' stand-in parameter table in a temporary LL50A_DATA holding the editor's data files. The
@@ -17,6 +19,7 @@ Public Class Editor
     ''' <summary>Texts of the message boxes closed while CloseMessageBoxes runs</summary>
     Public ReadOnly Messages As New List(Of String)
     Private _closer As Timer
+    Private _actor As Timer
 
     Public Sub New(Optional ByVal argument As String = "LAD")
         Environment.SetEnvironmentVariable("LL50A_DATA", Data)
@@ -40,6 +43,7 @@ Public Class Editor
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _closer.Stop()
+        _actor.Stop()
         Host.Dispose()
         Environment.SetEnvironmentVariable("LL50A_DATA", Nothing)
         Try
@@ -110,20 +114,37 @@ Public Class Editor
         Return True
     End Function
 
-    ''' <summary>Runs a timer that closes modal windows (message boxes), keeping their texts.</summary>
+    ''' <summary>
+    ''' Two timers: one answers message boxes (keeping their texts), one runs what the user does in
+    ''' the dialogs of OnDialog. They are separate so a message box opened inside a dialog action is
+    ''' answered while that action waits; a dialog still open 5 s after its action is closed.
+    ''' </summary>
     Private Sub CloseMessageBoxes()
         _closer = New Timer With {.Interval = 100}
         AddHandler _closer.Tick, Sub()
                                      For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                         If f.Modal AndAlso Not HandledDialog(f) Then
+                                         If f.Modal AndAlso Not OnDialog.ContainsKey(f.GetType().Name) Then
                                              Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                              Messages.Add(If(text IsNot Nothing, CStr(text.GetValue(f)), f.Text))
                                              Dim button As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
                                              If button IsNot Nothing Then button.PerformClick() Else f.Close()
+                                         ElseIf f.Modal AndAlso _acted.ContainsKey(f) AndAlso (Now - _acted(f)).TotalSeconds > 5 Then
+                                             f.Close()
                                          End If
                                      Next
                                  End Sub
         _closer.Start()
+        _actor = New Timer With {.Interval = 150}
+        AddHandler _actor.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        Dim act As Action(Of Form) = Nothing
+                                        If f.Modal AndAlso Not _acted.ContainsKey(f) AndAlso OnDialog.TryGetValue(f.GetType().Name, act) Then
+                                            _acted(f) = Now
+                                            act(f)
+                                        End If
+                                    Next
+                                End Sub
+        _actor.Start()
     End Sub
 
     ''' <summary>The button the closer clicks in a message box ("Yes", "No", "OK" ...)</summary>
@@ -153,11 +174,12 @@ Public Class Editor
         Return String.Join(" ", Enumerable.Range(0, 11).Select(Function(c) s.CellInfo(index, c).commandNo & ":" & s.CellInfo(index, c).regesterName))
     End Function
 
-    ''' <summary>A test fills these dialogs itself (by name) instead of closing them</summary>
-    Public HandledDialogs As New List(Of String)
+    ''' <summary>What the user does in a dialog (by its class name) when it opens</summary>
+    Public ReadOnly OnDialog As New Dictionary(Of String, Action(Of Form))
+    Private ReadOnly _acted As New Dictionary(Of Form, Date)
 
-    Private Function HandledDialog(ByVal f As Form) As Boolean
-        Return HandledDialogs.Contains(f.Name) OrElse HandledDialogs.Contains(f.GetType().Name)
+    Public Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return DirectCast(parent.Controls.Find(name, True).Single(), T)
     End Function
 
     Public Sub Dump(ByVal c As Control, Optional ByVal indent As String = "")

@@ -1,0 +1,130 @@
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports System.IO
+Imports System.Windows.Forms
+Imports jp.co.welbetor.[is].LL50A.L5A_MNG
+Imports Xunit
+
+''' <summary>The editor's dialogs (Tools and Edit menus), print and saving, as a user runs them.</summary>
+Public Class DialogTests
+
+    Private Shared Sub ContactAndCoil(ByVal ed As Editor, ByVal row As Integer)
+        ed.OpenSheet(0)
+        ed.Place(50, row, 0)
+        ed.TypeText("AT")
+        ed.Place(54, row, 5)
+        ed.TypeText("A1")
+    End Sub
+
+    <Fact>
+    Public Sub ProgramNameRefusesAWrongNameAndTakesARightOne()
+        Using ed As New Editor()
+            Dim accepted As String = Nothing
+            ed.OnDialog("ProgramNameSetDialog") = Sub(f)
+                                                      Dim box As TextBox = Editor.Find(Of TextBox)(f, "txtLadderName")
+                                                      Dim ok As Button = Editor.Find(Of Button)(f, "btnOK")
+                                                      box.Text = "NINECHARS"
+                                                      ok.PerformClick()
+                                                      Assert.True(f.Visible)
+                                                      box.Text = "LAD 01"
+                                                      ok.PerformClick()
+                                                      accepted = CStr(f.GetType().GetProperty("ProgramName").GetValue(f))
+                                                  End Sub
+            ed.Menu("LadderProgramNameToolStripMenuItem")
+            Assert.Contains(ed.Messages, Function(m) m.Contains("1 to 8 characters"))
+            Assert.Equal("LAD 01", accepted)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OptionsSetTheDoubleCoilCheck()
+        Using ed As New Editor()
+            ed.OnDialog("OptionSetDialog") = Sub(f)
+                                                 Editor.Find(Of RadioButton)(f, "RadioCoilWorning").Checked = True
+                                                 Editor.Find(Of Button)(f, "btnOK").PerformClick()
+                                             End Sub
+            Assert.Equal(DialogResult.OK, ed.Lad.ShowOptionSetDialog())
+            Assert.Equal(CInt(IL5A_LAD.LadderOptionType.LadderOptions.IsWarning), ed.Lad.LadderSetting.LadderOption.DoubleCoil)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BurnoutKeepsTheCheckedTerminals()
+        Using ed As New Editor()
+            Dim before As Integer = ed.Lad.LadderData.BurnOutData(0)
+            ed.OnDialog("BurnOutInfoForm") = Sub(f)
+                                                 Dim box As CheckBox = Editor.Find(Of CheckBox)(f, "chkLoop1PV_IN3")
+                                                 box.Checked = Not box.Checked
+                                                 Editor.Find(Of Button)(f, "btnOK").PerformClick()
+                                             End Sub
+            ed.Menu("BurnoutToolStripMenuItem")
+            Assert.NotEqual(before, ed.Lad.LadderData.BurnOutData(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FindsARegister()
+        Using ed As New Editor()
+            ContactAndCoil(ed, 2)
+            Dim found As Integer = -1
+            ed.OnDialog("RetrievalDialog") = Sub(f)
+                                                 Editor.Find(Of RadioButton)(f, "rdoInputSheet").Checked = True
+                                                 Editor.Find(Of TextBox)(f, "txtRtrvlString").Text = "A1"
+                                                 Editor.Find(Of Button)(f, "btnRetrieval").PerformClick()
+                                                 found = Editor.Find(Of ListView)(f, "lstResult").Items.Count
+                                                 f.Close()
+                                             End Sub
+            ed.Menu("FindToolStripMenuItem")
+            Assert.Equal(1, found)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReplacesARegister()
+        Using ed As New Editor()
+            ContactAndCoil(ed, 0)
+            ed.OnDialog("ReplacementDialog") = Sub(f)
+                                                   Editor.Find(Of RadioButton)(f, "rdoInputSheet").Checked = True
+                                                   Editor.Find(Of TextBox)(f, "txtConditionString").Text = "AT"
+                                                   Editor.Find(Of TextBox)(f, "txtReplaceString").Text = "A/M"
+                                                   Editor.Find(Of Button)(f, "btnReplaceAll").PerformClick()
+                                                   f.Close()
+                                               End Sub
+            ed.Menu("ReplaceToolStripMenuItem")
+            Assert.Equal("A/M", ed.Sheet.CellInfo(0, 0).regesterName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTheLadder()
+        Using ed As New Editor()
+            ContactAndCoil(ed, 0)
+            Using page As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(page)
+                g.Clear(Color.White)
+                Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), New PageSettings())
+                ed.Lad.Print_Init()
+                ed.Lad.GetPrintPage(DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder), e, 100, 1000)
+                Dim inked As Integer = 0
+                For y As Integer = 100 To 999 Step 3
+                    For x As Integer = 50 To 799 Step 3
+                        If page.GetPixel(x, y).R < 128 Then inked += 1
+                    Next
+                Next
+                Assert.True(inked > 20, "printed pixels: " & inked)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavesAndReloadsTheLadder()
+        Using ed As New Editor()
+            ContactAndCoil(ed, 0)
+            ed.Host.ForceSaveData(False)
+            Dim saved As String = Path.Combine(ed.Data, "Ladder.xml")
+            Dim loaded As New IL5A_LAD.L5A_DataLadder
+            Assert.True(loaded.Load(saved))
+            Assert.Equal("AT", loaded.LadderCampasData(0).CellInfo(0, 0).regesterName)
+            Assert.Equal(54, loaded.LadderCampasData(0).CellInfo(0, 10).commandNo)
+        End Using
+    End Sub
+End Class
