@@ -44,6 +44,12 @@ Public Class Editor
     Public Sub Dispose() Implements IDisposable.Dispose
         _closer.Stop()
         _actor.Stop()
+        ' The plug-in keeps its dialogs after they close; they are disposed before their owner.
+        Dim plugin As Object = Lad
+        For Each f As FieldInfo In plugin.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim dialog As Form = TryCast(f.GetValue(plugin), Form)
+            If dialog IsNot Nothing AndAlso Not dialog.IsDisposed Then dialog.Dispose()
+        Next
         Host.Dispose()
         Environment.SetEnvironmentVariable("LL50A_DATA", Nothing)
         Try
@@ -100,6 +106,17 @@ Public Class Editor
         Grid.CurrentCell = Grid(column, row)
         [Call]("GridLadder_CellMouseDown", Grid, args)
         [Call]("GridLadder_CellMouseUp", Grid, args)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Drags a command of the command window (an application command) onto a cell.</summary>
+    Public Sub Drop(ByVal commandNo As Integer, ByVal row As Integer, ByVal column As Integer)
+        Dim command As IL5A_LAD.TS_LADDER_COMMAND = Lad.GetCommandInfo(commandNo).Value
+        Dim data As New DataObject()
+        data.SetData(GetType(IL5A_LAD.TS_LADDER_COMMAND), command)
+        Dim cell As Drawing.Rectangle = Grid.GetCellDisplayRectangle(column, row, False)
+        Dim p As Drawing.Point = Grid.PointToScreen(New Drawing.Point(cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2))
+        [Call]("GridLadder_DragDrop", Grid, New DragEventArgs(data, 0, p.X, p.Y, DragDropEffects.All, DragDropEffects.Copy))
         Application.DoEvents()
     End Sub
 
