@@ -112,7 +112,7 @@ Public Class CustomLadderCommand
         result = False
         ' XMLデータの復号.
         Try
-            EncryptDecrypt.DecryptFile(Path, destPath, "ENCRYPTION_KEY")
+            EncryptDecrypt.DecryptFile(Path, destPath, EncryptDecrypt.DefaultKey)
             ' データのデシリアライズ.
             deserailizer = New XmlSerializer(GetType(CustomLadderCommand))
             reader = New StreamReader(destPath)
@@ -168,7 +168,7 @@ Public Class CustomLadderCommand
             ' The writer is closed before encryption so the full XML is on disk and the file
             ' is no longer held open.
             sw.Close()
-            EncryptDecrypt.EncryptFile(destPath, Path, "ENCRYPTION_KEY")
+            EncryptDecrypt.EncryptFile(destPath, Path, EncryptDecrypt.DefaultKey)
             ' The temp XML is removed only after encryption succeeded.
             My.Computer.FileSystem.DeleteFile(destPath)
             result = True

@@ -140,7 +140,7 @@ Public Class Editor
         _closer = New Timer With {.Interval = 100}
         AddHandler _closer.Tick, Sub()
                                      For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                         If f.Modal AndAlso Not OnDialog.ContainsKey(f.GetType().Name) Then
+                                         If f.Modal AndAlso Not OnDialog.ContainsKey(f.GetType().Name) AndAlso Not OnDialog.ContainsKey(f.Name) Then
                                              Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                              Messages.Add(If(text IsNot Nothing, CStr(text.GetValue(f)), f.Text))
                                              Dim button As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
@@ -155,7 +155,7 @@ Public Class Editor
         AddHandler _actor.Tick, Sub()
                                     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                         Dim act As Action(Of Form) = Nothing
-                                        If f.Modal AndAlso Not _acted.ContainsKey(f) AndAlso OnDialog.TryGetValue(f.GetType().Name, act) Then
+                                        If f.Modal AndAlso Not _acted.ContainsKey(f) AndAlso (OnDialog.TryGetValue(f.GetType().Name, act) OrElse OnDialog.TryGetValue(f.Name, act)) Then
                                             _acted(f) = Now
                                             act(f)
                                         End If
