@@ -2177,13 +2177,17 @@ Public Interface IL5A_LAD
         Both
         ' The names the ladder plug-in (004) uses.
         NO_IO = none
-        InputData = input
         InputCmd = input
         InputOnly = input
-        OutputData = output
         OutputCmd = output
+
         OutPutOnly = output
+        ''' <summary>入力シートの添字(LadderCampasData)</summary>
+        InputData = SheetType.inputSheet
+        ''' <summary>出力シートの添字(LadderCampasData)</summary>
+        OutputData = SheetType.outputSheet
     End Enum
+
 
 
     ''' <summary>

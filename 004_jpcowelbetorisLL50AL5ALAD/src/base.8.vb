@@ -347,12 +347,16 @@ Partial Public Class Base
             FilePath = ofd.FileName
             Dim ExportedFiles As New List(Of String)
             Dim isComplete As Boolean = False
+            ' The file is read into a copy of the sheet, which replaces the sheet only once every
+            ' check has passed.
+            Dim importSheet As LadderClass = CType(LadderData.LadderCampasData(InputOrOutPut.InputData).Clone(), LadderClass)
             If _host.UnZipFile(ofd.FileName, ExportedFiles) Then
                 If ExportedFiles.Count > 0 Then
                     ' Only the first extracted file is imported.
-                    isComplete = LadderData.LadderCampasData(InputOrOutPut.InputData).Import(ExportedFiles(0))
+                    isComplete = importSheet.Import(ExportedFiles(0))
                 End If
             End If
+
             '解凍ファイル削除
             For Each ExportedFile As String In ExportedFiles
                 If System.IO.File.Exists(ExportedFile) Then
@@ -365,17 +369,21 @@ Partial Public Class Base
                 _host.NeptuneMsgBox(msg, MsgBoxStyle.Information)
                 Return False
             End If
-            If Not Me.CheckUserLadderImport_CommandList(LadderData.LadderCampasData(InputOrOutPut.InputData)) Then
+            If Not Me.CheckUserLadderImport_CommandList(importSheet) Then
                 _host.NeptuneMsgBox(My.Resources.MSG_E_DONTIMPORT_USERLADDER, MsgBoxStyle.Exclamation)
                 Return False
             End If
             ' This step never rejects. It blanks register names that are not in the list for their
             ' register type.
-            Me.CheckUserLadderImport_Register(LadderData.LadderCampasData(InputOrOutPut.InputData))
+            Me.CheckUserLadderImport_Register(importSheet)
+            Dim previousSheet As LadderClass = LadderData.LadderCampasData(InputOrOutPut.InputData)
+            LadderData.LadderCampasData(InputOrOutPut.InputData) = importSheet
             ' A cancelled step-over prompt makes the whole import return False.
             If Not CheckUserLadderImport_MAXSTEP(LadderData) Then
+                LadderData.LadderCampasData(InputOrOutPut.InputData) = previousSheet
                 Return False
             Else
+
                 UserLadderImport = True
             End If
         End If
@@ -419,9 +427,10 @@ Partial Public Class Base
                             System.IO.File.Delete(ExportedFile)
                         End If
                     Next
+                    UserLadderExport = True
                 End If
-                UserLadderExport = True
             End If
+
         End If
     End Function
 
@@ -552,8 +561,8 @@ Partial Public Class Base
         End If
         ErrorCount = 0
         ' ErrorCount is shared by both calls and reset once before them.
-        CheckLadderData.LadderCampasData(InputOrOutPut.InputData).StepNum = GetStepNumByNimonicc(Nimonicc, InputOrOutPut.InputData, ErrorCount)
-        CheckLadderData.LadderCampasData(InputOrOutPut.OutputData).StepNum = GetStepNumByNimonicc(Nimonicc, InputOrOutPut.OutputData, ErrorCount)
+        CheckLadderData.LadderCampasData(InputOrOutPut.InputData).StepNum = GetStepNumByNimonicc(Nimonicc, InputOrOutPut.Input, ErrorCount)
+        CheckLadderData.LadderCampasData(InputOrOutPut.OutputData).StepNum = GetStepNumByNimonicc(Nimonicc, InputOrOutPut.Output, ErrorCount)
         ' The extra 1 counts the END row. For example, input 300 plus output 200 gives 501 steps,
         ' which exceeds a MaxStepCnt of 500. The user may still accept the overflow with OK.
         If (CheckLadderData.LadderCampasData(InputOrOutPut.InputData).StepNum + CheckLadderData.LadderCampasData(InputOrOutPut.OutputData).StepNum + 1) > CheckLadderData.MaxStepCnt Then

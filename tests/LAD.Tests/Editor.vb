@@ -120,6 +120,16 @@ Public Class Editor
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Answers the next open / save file dialog with a path, as the user types it and clicks the button.</summary>
+    Public Sub AnswerFileDialog(ByVal path As String)
+        OnDialog("DialogForm") = Sub(f)
+                                     Dim owner As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                                     Dim fields As Type = GetType(FileDialog)
+                                     DirectCast(fields.GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), ComboBox).Text = path
+                                     DirectCast(fields.GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), Button).PerformClick()
+                                 End Sub
+    End Sub
+
     ''' <summary>Types a register into the open input box and presses Enter; False when no box is open.</summary>
     Public Function TypeText(ByVal text As String) As Boolean
         Dim box As TextBox = Form.Controls.OfType(Of TextBox)().FirstOrDefault(Function(b) b.Visible)
