@@ -120,7 +120,7 @@ Partial Public Interface IL5A_Host
         RegistSR_ShiftTrans_MULTI
     End Enum
 
-    ''' <summary>通信の種類(要求テーブルの添字)</summary>
+    ''' <summary>通信の種類(CommExecType.Type、応答の SourceId_Kbn)</summary>
     Enum CommunicationTypes
         ' 値は応答の SourceId_Kbn に返り、モニタ(006)は要求テーブルの添字 + 5 として受け取る
         TuningWindowOpen = 5
