@@ -2180,7 +2180,6 @@ Public Interface IL5A_LAD
         InputCmd = input
         InputOnly = input
         OutputCmd = output
-
         OutPutOnly = output
         ''' <summary>入力シートの添字(LadderCampasData)</summary>
         InputData = SheetType.inputSheet

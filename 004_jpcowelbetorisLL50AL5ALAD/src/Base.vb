@@ -548,9 +548,10 @@ Partial Public Class Base
     ''' </summary>
     Private Sub LadderMoniter_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
         _ladderMonitorForm = Nothing
-        'ヘルプ用
-        _laddercommandhelps = Nothing
+        'ヘルプ用 (the editor, when open, keeps using the same command help)
+        If IsNothing(_ladderForm) Then _laddercommandhelps = Nothing
         _ismonitorexecute = False
+
         RaiseEvent ClosedMonitor(monitorStatus.ExecluteFromOpening)
         RaiseEvent ClosedLadder(_l5AStatus.LadderState)
     End Sub
