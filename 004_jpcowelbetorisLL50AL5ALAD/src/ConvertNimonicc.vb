@@ -47,6 +47,9 @@ Public Class ConvertNimonicc
 
     Private dllType As IL5A_Host.DLLType = -1
 
+    ''' <summary>The table version being converted for (ConvNimoniccData's ParaVer)</summary>
+    Private _targetParaVer As String = String.Empty
+
     Public Sub New(ByVal setDllType As IL5A_Host.DLLType)
         Me.dllType = setDllType
     End Sub
@@ -73,6 +76,7 @@ Public Class ConvertNimonicc
     ''' <remarks></remarks>
     Public Function ConvNimoniccData(ByRef NimoniccData() As String, ByRef errNimonicc() As Base.Nimonicc_ERROR_DATA, _
                                      ByVal LadderCampasData() As LadderClass, ByVal ParaVer As String) As Boolean
+        _targetParaVer = ParaVer
 
         ' A marker is written after each sheet: INENDL after sheet 0, USER_START after sheet
         ' 1, OUTENDL after sheet 2. LadderCampasData may hold at most three sheets, or
@@ -204,7 +208,7 @@ Public Class ConvertNimonicc
         ' columns.
         Do While UBound(LadCampasData.CellInfo, 2) >= ConvElement.ColNo And UBound(LadCampasData.CellInfo, 1) >= ConvElement.RowNo
 
-            NimoniccCMD = substanceOwner.GetCoreCommandInfo(LadCampasData, ConvElement.RowNo, ConvElement.ColNo, 0, "", CType(-1, IL5A_Host.DLLType))
+            NimoniccCMD = substanceOwner.GetCoreCommandInfo(LadCampasData, ConvElement.RowNo, ConvElement.ColNo, 0, _targetParaVer, dllType)
             ' FLAGState is passed ByRef. A table entry that converts to AND switches the flag
             ' for the elements that follow.
             NimoniccString = GetCommandNimonicc(LadCampasData, ConvElement.RowNo, ConvElement.ColNo, ConvElement.FLAGState, NimoniccCMD, ParaVer)
@@ -306,7 +310,7 @@ Public Class ConvertNimonicc
 
                 ' The cell right after the element decides whether the lower row begins a new
                 ' start row.
-                Dim nextCMD As TS_LADDER_COMMAND? = substanceOwner.GetCoreCommandInfo(LadCampasData, ConvElement.RowNo, ConvElement.ColNo, 0, "", CType(-1, IL5A_Host.DLLType))
+                Dim nextCMD As TS_LADDER_COMMAND? = substanceOwner.GetCoreCommandInfo(LadCampasData, ConvElement.RowNo, ConvElement.ColNo, 0, _targetParaVer, dllType)
                 '2nd引数コマンドの場合、出力コマンドの前に置く（連続回路にしない）
                 If Base.IsSecondArgCmd(nextCMD.Value.CmdNo) = True Then
                     ' Setting -1 makes SearchElementStartColIndex take the next row as a new
@@ -376,7 +380,7 @@ Public Class ConvertNimonicc
                     Return PushState.ErrorPush
                 End If
             Else
-                CommandData = substanceOwner.GetCoreCommandInfo(LadCampasData, rowNo, colNo, 0, "", CType(-1, IL5A_Host.DLLType))
+                CommandData = substanceOwner.GetCoreCommandInfo(LadCampasData, rowNo, colNo, 0, _targetParaVer, dllType)
                 '要素が入力コマンドの場合
                 If CommandData.Value.CmdPutType = InputOrOutPut.Input Then
 
@@ -499,7 +503,7 @@ Public Class ConvertNimonicc
             ConvElement.ColNo = ConvElement.ColNo - 1
 
             '要素検索
-            CommandData = substanceOwner.GetCoreCommandInfo(LadCampasData, ConvElement.RowNo, ConvElement.ColNo, 0, "", CType(-1, IL5A_Host.DLLType))
+            CommandData = substanceOwner.GetCoreCommandInfo(LadCampasData, ConvElement.RowNo, ConvElement.ColNo, 0, _targetParaVer, dllType)
 
             Select Case CommandData.Value.CmdNo
                 ' An empty cell at the first step means the branch is only a vertical line,
@@ -985,7 +989,7 @@ Public Class ConvertNimonicc
                 If ConvElement.FLAGState <> Base.FlagList.AND_FLG Then
                     Return True
                 End If
-                Dim CommandData As TS_LADDER_COMMAND? = substanceOwner.GetCoreCommandInfo(LadCampasData, rowNo, colNo, 0, "", CType(-1, IL5A_Host.DLLType))
+                Dim CommandData As TS_LADDER_COMMAND? = substanceOwner.GetCoreCommandInfo(LadCampasData, rowNo, colNo, 0, _targetParaVer, dllType)
 
                 '出力要素ならセル用の行を使わない
                 If CommandData.Value.CmdPutType = InputOrOutPut.Output Then
