@@ -28,6 +28,28 @@ Public Class CustomLadderTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ExportsAndImportsACustomLadderFile()
+        Using ed As New Editor()
+            Dim path As String = SaveCustomLadder(ed, String.Empty)
+            Dim exported As String = IO.Path.Combine(ed.Data, "ADD2.lcf")
+            ed.OnDialog("CustomLadderSelectDialog") = Sub(f)
+                                                          Editor.Find(Of ListView)(f, "ListViewCustomList").Items(0).Selected = True
+                                                          Editor.Find(Of Button)(f, "ButtonExport").PerformClick()
+                                                      End Sub
+            ed.AnswerFileDialog(exported)
+            Assert.True(ed.Lad.CustomLadderExport(True, ed.Data, New List(Of String)))
+            Assert.True(IO.File.Exists(exported))
+            IO.File.Delete(path)
+            ed.OnDialog.Remove("CustomLadderSelectDialog")
+            ed.AnswerFileDialog(exported)
+            Dim sheets As IL5A_LAD.LadderClass() = ed.Lad.LadderData.LadderCampasData
+            Assert.True(ed.Lad.CustomLadderImport(True, ed.Data, sheets))
+            Assert.Contains(path, ed.Lad.GetListpathCustomLadderFiles(False))
+            Assert.Contains(ed.Messages, Function(m) m.Contains("were imported"))
+        End Using
+    End Sub
+
     ''' <summary>Edit of a custom ladder with a password: the select dialog, then the host's password dialog.</summary>
     Private Shared Function EditWithPassword(ByVal entered As String, ByRef editorOpened As Boolean) As Boolean
         Using ed As New Editor()
