@@ -167,7 +167,10 @@ Public Class Editor
                                         Dim act As Action(Of Form) = Nothing
                                         If f.Modal AndAlso Not _acted.ContainsKey(f) AndAlso (OnDialog.TryGetValue(f.GetType().Name, act) OrElse OnDialog.TryGetValue(f.Name, act)) Then
                                             _acted(f) = Now
-                                            act(f)
+                                            ' Run from the message loop, not inside this tick, so the message box
+                                            ' timer keeps ticking while the action waits in a nested loop.
+                                            Dim target As Form = f, todo As Action(Of Form) = act
+                                            f.BeginInvoke(New MethodInvoker(Sub() todo(target)))
                                         End If
                                     Next
                                 End Sub
