@@ -212,10 +212,4 @@ Public Class Editor
         Return DirectCast(parent.Controls.Find(name, True).Single(), T)
     End Function
 
-    Public Sub Dump(ByVal c As Control, Optional ByVal indent As String = "")
-        Console.WriteLine("{0}{1} {2} {3} vis={4} dock={5}", indent, c.GetType().Name, c.Name, c.Bounds, c.Visible, c.Dock)
-        For Each child As Control In c.Controls
-            Dump(child, indent & "  ")
-        Next
-    End Sub
 End Class

@@ -77,6 +77,24 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub UndoKeepsTheLastFiveEdits()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ContactAndCoil(ed, 0)
+            For i As Integer = 1 To 6
+                ed.SelectCells(0, 0, 0, 10)
+                ed.Menu("InsertRowToolStripMenuItem")
+            Next
+            Assert.Equal(CONTACT_ROW, ed.Row(6))
+            For i As Integer = 1 To 5
+                ed.Menu("UndoToolStripMenuItem")
+            Next
+            Assert.Equal(CONTACT_ROW, ed.Row(1))
+            Assert.False(DirectCast(ed.Field("UndoToolStripMenuItem"), Windows.Forms.ToolStripMenuItem).Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CopiesAndPastesARow()
         Using ed As New Editor()
             ed.OpenSheet(0)
