@@ -420,7 +420,8 @@ API PAR_GetType(int pno, int *t) { int p = idx(pno); if (p < 0) return 1; *t = P
 API PAR_GetArea(int pno, int *a) { int p = idx(pno); *a = p < 0 ? 0 : P[p].area; return p < 0; }
 API PAR_GetSize(int pno, int *s) { int p = idx(pno); *s = p < 0 ? 0 : P[p].size; return p < 0; }
 API PAR_GetLoop(int pno, int *l) { int p = idx(pno); if (p < 0) return 1; *l = P[p].loop; return 0; }
-API PAR_GetDp(int pno, int *t) { int p = idx(pno); if (p < 0) return 1; *t = P[p].dpsrc; return 0; }
+/* decimal point type: 0..4 a fixed number of decimals, 5 the decimal point follows a source parameter */
+API PAR_GetDp(int pno, int *t) { int p = idx(pno); if (p < 0) return 1; *t = P[p].dpsrc ? 5 : P[p].dp; return 0; }
 API PAR_GetDPReal(int pno, int *dp) { int p = idx(pno); if (p < 0) return 1; *dp = dp_of(p); return 0; }
 
 API PAR_GetDRegNo(int pno, int *s, int *e)
@@ -553,13 +554,13 @@ API PAR_GetResorceInfo(int type, int index, wchar16 *v)
     return 0;
 }
 
-/* decimal point sources: index 0 is PNO_PV_DP_L1 (dp type 1 takes its value from source 1) */
+/* decimal point sources: index 0 is PNO_PV_DP_L1 (dp type 5 takes its value from source 1) */
 API PAR_GetDpSourceInfo(int i, int *pno, int *dreg, int *t, int *s1, int *s2, int *s3, int *s4, int *s5,
                         int *s6, int *s7, int *s8, int *s9, int *s10)
 {
     int p = find_by("PNO_PV_DP_L1", 0);
     if (i != 0) return 1;
-    *pno = p + 1; *dreg = P[p].dreg; *t = 1;
+    *pno = p + 1; *dreg = P[p].dreg; *t = 5;
     *s1 = p + 1; *s2 = *s3 = *s4 = *s5 = *s6 = *s7 = *s8 = *s9 = *s10 = 0;
     return 0;
 }
@@ -567,8 +568,8 @@ API PAR_GetDpSourceInfo(int i, int *pno, int *dreg, int *t, int *s1, int *s2, in
 API PAR_GetDpRealWithSource(int t, int s1, int s2, int s3, int s4, int s5, int s6, int s7, int s8, int s9, int s10, int *dp)
 {
     (void)s2; (void)s3; (void)s4; (void)s5; (void)s6; (void)s7; (void)s8; (void)s9; (void)s10;
-    if (t == 0) { *dp = 0; return 0; }
-    if (t != 1) return 1;
+    if (t >= 0 && t < 5) { *dp = t; return 0; }
+    if (t != 5) return 1;
     *dp = s1;
     return 0;
 }

@@ -35,7 +35,7 @@ Public Class JobTests
         End Try
     End Sub
 
-    ''' <summary>Starts the host with a controller holding PV 123.4 C, SP 150.0 C (one decimal place), OUT 456 (no decimal point type for OUT in the table) and returns the monitor once shown.</summary>
+    ''' <summary>Starts the host with a controller holding PV 123.4 C, SP 150.0 C (one decimal place), OUT 45.6 % and returns the monitor once shown.</summary>
     Private Function Start(ByVal argument As String) As RegisterTuning
         _host = New LL50AHost.Host(argument)
         Dim bank As LL50ADevice.RegisterBank = _host.RegisterBank
@@ -144,7 +144,7 @@ Public Class JobTests
         Dim pv As Label = Find(Of Label)(monitor, "LabelLoopPVValue")
         Assert.True(Pump(5, Function() pv.Text = "123.4"), pv.Text)
         Assert.Equal("150.0", Find(Of Label)(monitor, "LabelLoopSPValue").Text)
-        Assert.Equal("456", Find(Of Label)(monitor, "LabelLoopOut1Value").Text)
+        Assert.Equal("45.6", Find(Of Label)(monitor, "LabelLoopOut1Value").Text)
         Assert.Equal("150.0", Find(Of TrendData)(monitor, "TrendData1").TrendValue)
 
         _host.RegisterBank(PV_L1) = 1300
@@ -272,8 +272,8 @@ Public Class JobTests
         Dim data As String() = lines.Last().Split(","c)
         Assert.Equal("""150.0""", data(2))
         Assert.Equal("""123.4""", data(3))
-        ' fixed registers: SPNO 1, SP1 150.0, PIDNO 1, P 50
-        Assert.True(lines.Last().Contains("""1"",""150.0"","""",""1"",""50"""), lines.Last())
+        ' fixed registers: SPNO 1, SP1 150.0, PIDNO 1, P 5.0 (%, one decimal place)
+        Assert.True(lines.Last().Contains("""1"",""150.0"","""",""1"",""5.0"""), lines.Last())
     End Sub
 
     <Fact>
