@@ -12,12 +12,12 @@ Public Class CompileTests
     ''' host's ladder data allows 500 steps.</summary>
     Private Shared Sub MakeLadder(ByVal ed As Editor)
         ed.OpenSheet(0)
-        ed.Place(50, 0, 0) : ed.TypeText("AT")
-        ed.Place(54, 0, 5) : ed.TypeText("A1")
-        ed.Place(51, 1, 0) : ed.TypeText("A/M")
-        ed.Place(55, 1, 5) : ed.TypeText("AT")
-        ed.Drop(100, 2, 0) : ed.TypeText("PV") : ed.TypeText("SP")
-        ed.Place(54, 2, 6) : ed.TypeText("A/M")
+        ed.Place(50, 1, 0) : ed.TypeText("AT")
+        ed.Place(54, 1, 5) : ed.TypeText("A1")
+        ed.Place(51, 2, 0) : ed.TypeText("A/M")
+        ed.Place(55, 2, 5) : ed.TypeText("AT")
+        ed.Drop(100, 3, 0) : ed.TypeText("PV") : ed.TypeText("SP")
+        ed.Place(54, 3, 6) : ed.TypeText("A/M")
         ed.Lad.LadderData.MaxStepCnt = 500
     End Sub
 
@@ -38,7 +38,7 @@ Public Class CompileTests
                                                                 IL5A_Host.DLLType.UT5x, ed.Host.PARA_VER, IL5A_LAD.RvsCompileType.FileRead))
             For r As Integer = 0 To Rows.Length - 1
                 Assert.Equal(Rows(r), RowOf(back(0), r))
-                Assert.Equal(Rows(r), RowOf(ed.Lad.LadderData.LadderCampasData(0), r))
+                Assert.Equal(Rows(r), RowOf(ed.Lad.LadderData.LadderCampasData(0), r + 1))
             Next
         End Using
     End Sub
@@ -47,8 +47,8 @@ Public Class CompileTests
     Public Sub ReportsADoubleCoilOrNotAsTheOptionsSay()
         Using ed As New Editor()
             MakeLadder(ed)
-            ed.Place(50, 3, 0) : ed.TypeText("AT")
-            ed.Place(54, 3, 5) : ed.TypeText("A1")
+            ed.Place(50, 4, 0) : ed.TypeText("AT")
+            ed.Place(54, 4, 5) : ed.TypeText("A1")
             ed.Lad.LadderSetting.LadderOption.DoubleCoil = IL5A_LAD.LadderOptionType.LadderOptions.IsError
             Assert.False(ed.Lad.ProgramCheck(ed.Lad.LadderData, True))
             Assert.Contains(ed.Messages, Function(m) m.Contains("Double coil"))

@@ -33,6 +33,28 @@ Public Class DialogTests
             ed.Menu("LadderProgramNameToolStripMenuItem")
             Assert.Contains(ed.Messages, Function(m) m.Contains("1 to 8 characters"))
             Assert.Equal("LAD 01", accepted)
+            Assert.Equal("LAD 01", ed.Lad.LadderData.ProgramName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConstantsAreRangeChecked()
+        Using ed As New Editor()
+            ed.Menu("ConstantSettingToolStripMenuItem")
+            Dim form As Form = ed.Host.MdiChildren.Single(Function(f) f.GetType().Name = "ConstValueSetForm")
+            Dim grid As DataGridView = Editor.Find(Of DataGridView)(form, "GridConstValue")
+            Assert.Equal(30, grid.RowCount)
+            For Each value As String In New String() {"99999", "123"}
+                grid.CurrentCell = grid(0, 0)
+                grid.BeginEdit(True)
+                grid.EditingControl.Text = value
+                grid.CurrentCell = grid(0, 1)
+                Application.DoEvents()
+            Next
+            form.Close()
+            Application.DoEvents()
+            Assert.Contains(ed.Messages, Function(m) m.Contains("out of range"))
+            Assert.Equal(123.0, ed.Lad.LadderData.ConstRegister(0).Data)
         End Using
     End Sub
 
@@ -65,7 +87,7 @@ Public Class DialogTests
     <Fact>
     Public Sub FindsARegister()
         Using ed As New Editor()
-            ContactAndCoil(ed, 2)
+            ContactAndCoil(ed, 3)
             Dim found As Integer = -1
             ed.OnDialog("RetrievalDialog") = Sub(f)
                                                  Editor.Find(Of RadioButton)(f, "rdoInputSheet").Checked = True
@@ -82,7 +104,7 @@ Public Class DialogTests
     <Fact>
     Public Sub ReplacesARegister()
         Using ed As New Editor()
-            ContactAndCoil(ed, 0)
+            ContactAndCoil(ed, 1)
             ed.OnDialog("ReplacementDialog") = Sub(f)
                                                    Editor.Find(Of RadioButton)(f, "rdoInputSheet").Checked = True
                                                    Editor.Find(Of TextBox)(f, "txtConditionString").Text = "AT"
@@ -91,14 +113,14 @@ Public Class DialogTests
                                                    f.Close()
                                                End Sub
             ed.Menu("ReplaceToolStripMenuItem")
-            Assert.Equal("A/M", ed.Sheet.CellInfo(0, 0).regesterName)
+            Assert.Equal("A/M", ed.Sheet.CellInfo(1, 0).regesterName)
         End Using
     End Sub
 
     <Fact>
     Public Sub PrintsTheLadder()
         Using ed As New Editor()
-            ContactAndCoil(ed, 0)
+            ContactAndCoil(ed, 1)
             Using page As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(page)
                 g.Clear(Color.White)
                 Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), New PageSettings())
@@ -118,13 +140,13 @@ Public Class DialogTests
     <Fact>
     Public Sub SavesAndReloadsTheLadder()
         Using ed As New Editor()
-            ContactAndCoil(ed, 0)
+            ContactAndCoil(ed, 1)
             ed.Host.ForceSaveData(False)
             Dim saved As String = Path.Combine(ed.Data, "Ladder.xml")
             Dim loaded As New IL5A_LAD.L5A_DataLadder
             Assert.True(loaded.Load(saved))
-            Assert.Equal("AT", loaded.LadderCampasData(0).CellInfo(0, 0).regesterName)
-            Assert.Equal(54, loaded.LadderCampasData(0).CellInfo(0, 10).commandNo)
+            Assert.Equal("AT", loaded.LadderCampasData(0).CellInfo(1, 0).regesterName)
+            Assert.Equal(54, loaded.LadderCampasData(0).CellInfo(1, 10).commandNo)
         End Using
     End Sub
 End Class

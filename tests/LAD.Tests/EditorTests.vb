@@ -28,10 +28,10 @@ Public Class EditorTests
     Public Sub PlacesContactAndCoilWithTheirRegisters()
         Using ed As New Editor()
             ed.OpenSheet(0)
-            ContactAndCoil(ed, 0)
-            Assert.Equal(CONTACT_ROW, ed.Row(0))
-            Assert.Equal(IL5A_LAD.InputRegisterType.BitInput, ed.Sheet.CellInfo(0, 0).RegType)
-            Assert.Equal(IL5A_LAD.InputRegisterType.BitOutput, ed.Sheet.CellInfo(0, 10).RegType)
+            ContactAndCoil(ed, 1)
+            Assert.Equal(CONTACT_ROW, ed.Row(1))
+            Assert.Equal(IL5A_LAD.InputRegisterType.BitInput, ed.Sheet.CellInfo(1, 0).RegType)
+            Assert.Equal(IL5A_LAD.InputRegisterType.BitOutput, ed.Sheet.CellInfo(1, 10).RegType)
         End Using
     End Sub
 
@@ -39,10 +39,10 @@ Public Class EditorTests
     Public Sub RefusesARegisterNameNotOfTheTable()
         Using ed As New Editor()
             ed.OpenSheet(0)
-            ed.Place(50, 0, 0)
+            ed.Place(50, 1, 0)
             ed.TypeText("NOSUCH")
             Assert.Contains(ed.Messages, Function(m) m.Contains("cannot be used here"))
-            Assert.True(String.IsNullOrEmpty(ed.Sheet.CellInfo(0, 0).regesterName))
+            Assert.True(String.IsNullOrEmpty(ed.Sheet.CellInfo(1, 0).regesterName))
         End Using
     End Sub
 
@@ -50,14 +50,14 @@ Public Class EditorTests
     Public Sub InsertsAndDeletesRows()
         Using ed As New Editor()
             ed.OpenSheet(0)
-            ContactAndCoil(ed, 0)
-            ed.SelectCells(0, 1, 0, 10)
+            ContactAndCoil(ed, 1)
+            ed.SelectCells(1, 2, 0, 10)
             ed.Menu("InsertRowToolStripMenuItem")
-            Assert.Equal(CONTACT_ROW, ed.Row(2))
-            Assert.Equal(0, ed.Sheet.CellInfo(0, 0).commandNo)
-            ed.SelectCells(0, 0, 0, 10)
+            Assert.Equal(CONTACT_ROW, ed.Row(3))
+            Assert.Equal(0, ed.Sheet.CellInfo(1, 0).commandNo)
+            ed.SelectCells(1, 1, 0, 10)
             ed.Menu("DeleteRowToolStripMenuItem")
-            Assert.Equal(CONTACT_ROW, ed.Row(1))
+            Assert.Equal(CONTACT_ROW, ed.Row(2))
         End Using
     End Sub
 
@@ -65,14 +65,14 @@ Public Class EditorTests
     Public Sub UndoesAndRedoesAnEdit()
         Using ed As New Editor()
             ed.OpenSheet(0)
-            ContactAndCoil(ed, 0)
-            ed.SelectCells(0, 0, 0, 10)
+            ContactAndCoil(ed, 1)
+            ed.SelectCells(1, 1, 0, 10)
             ed.Menu("DeleteToolStripMenuItem")
-            Assert.Equal(0, ed.Sheet.CellInfo(0, 0).commandNo)
+            Assert.Equal(0, ed.Sheet.CellInfo(1, 0).commandNo)
             ed.Menu("UndoToolStripMenuItem")
-            Assert.Equal(CONTACT_ROW, ed.Row(0))
+            Assert.Equal(CONTACT_ROW, ed.Row(1))
             ed.Menu("RedoToolStripMenuItem")
-            Assert.Equal(0, ed.Sheet.CellInfo(0, 0).commandNo)
+            Assert.Equal(0, ed.Sheet.CellInfo(1, 0).commandNo)
         End Using
     End Sub
 
@@ -80,16 +80,16 @@ Public Class EditorTests
     Public Sub UndoKeepsTheLastFiveEdits()
         Using ed As New Editor()
             ed.OpenSheet(0)
-            ContactAndCoil(ed, 0)
+            ContactAndCoil(ed, 1)
             For i As Integer = 1 To 6
-                ed.SelectCells(0, 0, 0, 10)
+                ed.SelectCells(1, 1, 0, 10)
                 ed.Menu("InsertRowToolStripMenuItem")
             Next
-            Assert.Equal(CONTACT_ROW, ed.Row(6))
+            Assert.Equal(CONTACT_ROW, ed.Row(7))
             For i As Integer = 1 To 5
                 ed.Menu("UndoToolStripMenuItem")
             Next
-            Assert.Equal(CONTACT_ROW, ed.Row(1))
+            Assert.Equal(CONTACT_ROW, ed.Row(2))
             Assert.False(DirectCast(ed.Field("UndoToolStripMenuItem"), Windows.Forms.ToolStripMenuItem).Enabled)
         End Using
     End Sub
@@ -98,15 +98,15 @@ Public Class EditorTests
     Public Sub CopiesAndPastesARow()
         Using ed As New Editor()
             ed.OpenSheet(0)
-            ContactAndCoil(ed, 0)
-            ed.SelectCells(0, 0, 0, 10)
+            ContactAndCoil(ed, 1)
+            ed.SelectCells(1, 1, 0, 10)
             ed.Menu("CopyToolStripMenuItem")
-            ed.SelectCells(3, 3, 0, 0)
+            ed.SelectCells(4, 4, 0, 0)
             ed.Menu("PasteToolStripMenuItem")
-            Assert.Equal(CONTACT_ROW, ed.Row(3))
-            ed.SelectCells(3, 3, 0, 10)
+            Assert.Equal(CONTACT_ROW, ed.Row(4))
+            ed.SelectCells(4, 4, 0, 10)
             ed.Menu("CutToolStripMenuItem")
-            Assert.Equal(0, ed.Sheet.CellInfo(3, 10).commandNo)
+            Assert.Equal(0, ed.Sheet.CellInfo(4, 10).commandNo)
         End Using
     End Sub
 End Class

@@ -8,8 +8,8 @@ Public Class UserLadderTests
 
     Private Shared Function Export(ByVal ed As Editor) As String
         ed.OpenSheet(0)
-        ed.Place(50, 0, 0) : ed.TypeText("AT")
-        ed.Place(54, 0, 5) : ed.TypeText("A1")
+        ed.Place(50, 1, 0) : ed.TypeText("AT")
+        ed.Place(54, 1, 5) : ed.TypeText("A1")
         ed.Lad.LadderData.MaxStepCnt = 500
         Dim file As String = Path.Combine(ed.Data, "user.pld")
         ed.AnswerFileDialog(file)
@@ -25,21 +25,21 @@ Public Class UserLadderTests
             Dim data As New IL5A_LAD.L5A_DataLadder With {.MaxStepCnt = 500}
             ed.AnswerFileDialog(file)
             Assert.True(ed.Lad.UserLadderImport(ed.Data, data))
-            Assert.Equal(ROW0, String.Join(" ", Enumerable.Range(0, 11).Select(Function(c) data.LadderCampasData(0).CellInfo(0, c).commandNo & ":" & data.LadderCampasData(0).CellInfo(0, c).regesterName)))
+            Assert.Equal(ROW0, String.Join(" ", Enumerable.Range(0, 11).Select(Function(c) data.LadderCampasData(0).CellInfo(1, c).commandNo & ":" & data.LadderCampasData(0).CellInfo(1, c).regesterName)))
         End Using
     End Sub
 
     <Fact>
     Public Sub ARefusedFileLeavesTheLadderAsItWas()
         Using ed As New Editor()
-            ed.Lad.LadderData.LadderCampasData(0).CellInfo(1, 3).commandNo = 77
+            ed.Lad.LadderData.LadderCampasData(0).CellInfo(2, 3).commandNo = 77
             Dim file As String = Export(ed)
             Dim data As New IL5A_LAD.L5A_DataLadder With {.MaxStepCnt = 500}
             data.LadderCampasData(0).RowComment(5) = "kept"
             ed.AnswerFileDialog(file)
             Assert.False(ed.Lad.UserLadderImport(ed.Data, data))
             Assert.Contains(ed.Messages, Function(m) m.Contains("cannot be imported"))
-            Assert.Equal(0, data.LadderCampasData(0).CellInfo(0, 0).commandNo)
+            Assert.Equal(0, data.LadderCampasData(0).CellInfo(1, 0).commandNo)
             Assert.Equal("kept", data.LadderCampasData(0).RowComment(5))
         End Using
     End Sub

@@ -1,0 +1,31 @@
+Imports System.Windows.Forms
+Imports jp.co.welbetor.[is].LL50A.L5A_MNG
+Imports Xunit
+
+''' <summary>The ladder monitor: its requests go to the host, which answers from its register bank.</summary>
+Public Class MonitorJobTests
+    <Fact>
+    Public Sub ShowsTheRegisterValuesInTheCells()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ed.Place(50, 1, 0) : ed.TypeText("AT")
+            ed.Place(54, 1, 5) : ed.TypeText("A1")
+            Dim pno, first, last As Integer
+            Assert.True(ed.Host.PAR_GetParameterNoBySign("AT", pno, ed.Host.PARA_VER))
+            Assert.True(ed.Host.PAR_DRegNo(pno, first, last, ed.Host.PARA_VER))
+            ed.Host.RegisterBank.Write(New Integer() {first}, New Integer() {1})
+            ed.Lad.LadderMonitorData = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
+            ed.Lad.LadderMonitorData.CompileData = New Byte() {}
+            ed.Lad.ShowLadderMonitorForm(ed.Host.PARA_VER)
+            Dim cell As IL5A_LAD.CellInfomation = Nothing
+            For i As Integer = 1 To 200
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+                cell = ed.Lad.LadderMonitorData.LadderCampasData(0).CellInfo(1, 0)
+                If Not String.IsNullOrEmpty(cell.MonitorValue) Then Exit For
+            Next
+            Assert.Empty(ed.Messages.Where(Function(m) m.Contains("communication error")))
+            Assert.Equal("1", cell.MonitorValue)
+        End Using
+    End Sub
+End Class
