@@ -28,4 +28,29 @@ Public Class MonitorJobTests
             Assert.Equal("1", cell.MonitorValue)
         End Using
     End Sub
+
+    Private Shared Function Register(ByVal ed As Editor, ByVal key As String) As Integer
+        Dim pno, first, last As Integer
+        Assert.True(ed.Host.PAR_GetParameterNoByName(key, pno, ed.Host.PARA_VER))
+        Assert.True(ed.Host.PAR_DRegNo(pno, first, last, ed.Host.PARA_VER))
+        Return first
+    End Function
+
+    <Fact>
+    Public Sub StopsTheLadder()
+        Using ed As New Editor()
+            ed.Lad.LadderMonitorData = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
+            ed.Lad.LadderMonitorData.CompileData = New Byte() {}
+            ed.Lad.ShowLadderMonitorForm(ed.Host.PARA_VER)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim monitor As Form = DirectCast(ed.Lad.GetType().GetField("_ladderMonitorForm", flags).GetValue(ed.Lad), Form)
+            Dim mode As ToolStripComboBox = DirectCast(monitor.GetType().GetField("cboLadderMode", flags).GetValue(monitor), ToolStripComboBox)
+            For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+            mode.ComboBox.SelectedValue = 2
+            For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+            Assert.Equal(2US, ed.Host.RegisterBank.Read(New Integer() {Register(ed, "PNO_LADDER_MODE")})(0))
+            Assert.True(mode.Enabled)
+            Assert.Empty(ed.Messages.Where(Function(m) m.Contains("communication error")))
+        End Using
+    End Sub
 End Class
