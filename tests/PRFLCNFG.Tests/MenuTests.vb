@@ -1,0 +1,84 @@
+Imports System.Windows.Forms
+Imports Xunit
+Imports jp.co.welbetor.Is.PRFLCNFG
+
+''' <summary>The main window's Edit menu on the profile window that MDIParent opens.</summary>
+Public Class MenuTests
+
+    Private Shared Sub Pump(ByVal ms As Integer)
+        Dim limit As DateTime = Now.AddMilliseconds(ms)
+        Do While Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Private Shared Sub Click(ByVal main As MDIParent, ByVal text As String)
+        main.EditMenu.ShowDropDown()
+        Pump(100)
+        Dim item As ToolStripItem = main.EditMenu.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = text)
+        Assert.True(item.Enabled, text & " is disabled")
+        item.PerformClick()
+        main.EditMenu.HideDropDown()
+        Pump(300)
+    End Sub
+
+    <Fact>
+    Public Sub EditMenu_InsertsUndoesCopiesAndPastesProfileRows()
+        TestTables.Install()
+        Dim main As New MDIParent()
+        Try
+            main.Show()
+            Pump(500)
+            ' The profile as File - New leaves it, shown the way ShowProfileForm shows it.
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
+            ' (room left at the end, so inserting a row pushes out no entry)
+            sheet.ProfileInfo.UpdateAreaSize(CommandDefinitionTable.AreaTypes.ReadArea, 16)
+            GetType(MDIParent).GetField("_l5adevicesheet", flags).SetValue(main, sheet)
+            GetType(MDIParent).GetMethod("ShowProfileForm", flags).Invoke(main, Nothing)
+            Pump(800)
+            Dim form As ProfileForm = main.MdiChildren.OfType(Of ProfileForm)().Single()
+            Dim page = Function() form.ProfileData.ProfileInfo.RdPage(0).CommandTable
+            Dim grid As DataGridView = form.dgvReadArea
+            Dim row = Function(key As String) grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) key.Equals(r.Cells(4).Value)).Index
+            Dim cspWord As Byte = page().First(Function(c) c.KeyName = "PNO_CSP").WordPos
+
+            ' Insert rows: an empty word takes CSP's place, CSP moves one word on.
+            grid.Focus()
+            grid.CurrentCell = grid(1, row("CSP"))
+            Pump(200)
+            Click(main, "&Insert rows")
+            Assert.Equal(CByte(cspWord + 1), page().First(Function(c) c.KeyName = "PNO_CSP").WordPos)
+            Dim inserted As CommandDefinitionTable = page().First(Function(c) c.WordPos = cspWord)
+            Assert.Equal(CommandDefinitionTable.ADDRESS_NONE, inserted.Address)
+            Assert.Equal("-", grid(3, row("CSP") - 1).FormattedValue)
+
+            ' Undo brings the profile back.
+            Click(main, "&Undo")
+            Assert.Equal(cspWord, page().First(Function(c) c.KeyName = "PNO_CSP").WordPos)
+
+            ' Copy the CSP row and paste it over the PV row.
+            grid.Focus()
+            grid.CurrentCell = grid(1, row("CSP"))
+            Pump(200)
+            Click(main, "&Copy")
+            Dim pvWord As Byte = page().First(Function(c) c.KeyName = "PNO_PV").WordPos
+            grid.CurrentCell = grid(1, row("PV"))
+            Pump(200)
+            Click(main, "&Paste")
+            Assert.Equal(2, page().Where(Function(c) c.KeyName = "PNO_CSP").Count())
+            Assert.Equal("PNO_CSP", page().First(Function(c) c.WordPos = pvWord AndAlso Not c.IsFixed).KeyName)
+
+            ' Closed, the profile window takes its items back and the main menu has its own again.
+            ' (saved, so closing asks nothing)
+            DirectCast(GetType(MDIParent).GetField("_prfstatus", flags).GetValue(main), PRFStatus).Modified = False
+            form.Close()
+            Pump(500)
+            Assert.Same(main.UndoToolStripMenuItem, main.EditMenu.DropDownItems(0))
+        Finally
+            main.Dispose()
+        End Try
+    End Sub
+
+End Class
