@@ -36,6 +36,29 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub PlacesAnApplicationCommandChosenFromThePalette()
+        Using ed As New Editor()
+            ed.OnDialog("CommandInputDialog") = Sub(f)
+                                                    Dim tree As Windows.Forms.TreeView = Editor.Find(Of Windows.Forms.TreeView)(f, "TreeCommand")
+                                                    Dim all As New List(Of Windows.Forms.TreeNode)
+                                                    Dim walk As Action(Of Windows.Forms.TreeNodeCollection) = Sub(nodes)
+                                                                                                                  For Each n As Windows.Forms.TreeNode In nodes
+                                                                                                                      all.Add(n) : walk(n.Nodes)
+                                                                                                                  Next
+                                                                                                              End Sub
+                                                    walk(tree.Nodes)
+                                                    tree.SelectedNode = all.First(Function(n) "150".Equals(CStr(n.Tag)))
+                                                    Editor.Find(Of Windows.Forms.Button)(f, "btnOK").PerformClick()
+                                                End Sub
+            ed.OpenSheet(0)
+            ed.Place(5, 1, 0)
+            Assert.True(ed.TypeText("PV"))
+            Assert.True(ed.TypeText("SP1"))
+            Assert.Equal("1: 1: 1: 1: 1: 1: 1: 1: 150: 9:PV 9:SP1", ed.Row(1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RefusesARegisterNameNotOfTheTable()
         Using ed As New Editor()
             ed.OpenSheet(0)
