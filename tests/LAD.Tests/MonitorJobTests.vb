@@ -37,6 +37,30 @@ Public Class MonitorJobTests
     End Function
 
     <Fact>
+    Public Sub SamplingIntervalIsRangeChecked()
+        Using ed As New Editor()
+            ed.Lad.LadderMonitorData = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
+            ed.Lad.LadderMonitorData.CompileData = New Byte() {}
+            ed.Lad.ShowLadderMonitorForm(ed.Host.PARA_VER)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim monitor As Form = DirectCast(ed.Lad.GetType().GetField("_ladderMonitorForm", flags).GetValue(ed.Lad), Form)
+            Dim strip As Object = monitor.GetType().GetField("LadderMonitor_StatusStrip", flags).GetValue(monitor)
+            ed.OnDialog("SMPDialog") = Sub(f)
+                                           Dim box As TextBox = Editor.Find(Of TextBox)(f, "TextBoxSecond")
+                                           Dim ok As Button = Editor.Find(Of Button)(f, "OK_Button")
+                                           box.Text = "0"
+                                           ok.PerformClick()
+                                           Assert.True(f.Visible)
+                                           box.Text = "5"
+                                           ok.PerformClick()
+                                       End Sub
+            strip.GetType().GetMethod("ShowSamplingDialog").Invoke(strip, Nothing)
+            Assert.Contains(ed.Messages, Function(m) m.Contains("1 to 3600"))
+            Assert.Equal(5, CInt(strip.GetType().GetProperty("CommunicationInterval").GetValue(strip)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StopsTheLadder()
         Using ed As New Editor()
             ed.Lad.LadderMonitorData = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
