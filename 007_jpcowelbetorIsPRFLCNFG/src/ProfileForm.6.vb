@@ -154,6 +154,8 @@ Partial Public Class ProfileForm
         Dim areaIndex As CommandDefinitionTable.AreaTypes = getTargetAreaType(grid)
         Dim rowIndex As Integer = e.RowIndex + _ccLinkBitRowCount
         Dim cmdData As CommandDefinitionTable = cmdAreaTblPg(areaIndex).CommandTable(rowIndex)
+        ' Fixed rows are read-only: a change there is the grid's own refill (fixed data details).
+        If cmdData.IsFixed Then Return
 
         Select Case e.ColumnIndex
             Case DgvColSetting.isBit

@@ -49,6 +49,30 @@ Public Class ProfileFormTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub FixedDataDetails_ShowsFixedRows_AndHidingThemLeavesTheProfileAsItWas()
+        TestTables.Install()
+        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
+        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+        Try
+            form.Show()
+            Pump(300)
+            Dim rows = Function() form.ProfileData.ProfileInfo.RdPage(0).CommandTable.Select(Function(c) c.ExportToString()).ToList()
+            Dim before As List(Of String) = rows()
+            Dim shown As Integer = form.dgvReadArea.RowCount
+
+            form.KoteiDatadetailsToolStripMenuItem.PerformClick()
+            Pump(300)
+            Assert.Equal(before.Count, form.dgvReadArea.RowCount)
+            form.KoteiDatadetailsToolStripMenuItem.PerformClick()
+            Pump(300)
+            Assert.Equal(shown, form.dgvReadArea.RowCount)
+            Assert.Equal(before, rows())
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
 End Class
 
 ''' <summary>Help - Table list: the files of the program's Table folder with their icons.</summary>
