@@ -73,7 +73,77 @@ Public Class ProfileFormTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RegisterDroppedOnAnEmptyRow_TakesUnitAndRegister()
+        TestTables.Install()
+        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
+        sheet.ProfileInfo.UpdateAreaSize(CommandDefinitionTable.AreaTypes.WriteArea, sheet.ProfileInfo.WrAreaSize + 1)
+        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+        Try
+            form.Show()
+            Pump(300)
+            Dim grid As DataGridView = form.dgvWriteArea
+            Dim row As Integer = grid.RowCount - 1
+            Dim word As Byte = CByte(grid(1, row).Value)
+            ' What the register tree hands DoDragDrop for "P" of unit 01.
+            Dim registers As List(Of RegisterManager.DRegisterInfo) = RegisterManager.GetDRegisterList(Connection.Models.UT55A)
+            Dim item As New DragItemInfo With {.address = 1, .dregInfo = registers(RegisterManager.FindRegIndexByKeyName(registers, "PNO_P"))}
+            Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(ProfileForm.DgvColSetting.paraSign, row, False)
+            Dim target As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2))
+            Dim drop As New DragEventArgs(New DataObject(item), 0, target.X, target.Y, DragDropEffects.All, DragDropEffects.Copy)
+            GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {drop})
+            Pump(300)
+
+            Dim dropped As CommandDefinitionTable = form.ProfileData.ProfileInfo.WrPage(0).CommandTable.First(Function(c) c.WordPos = word)
+            Assert.Equal("PNO_P", dropped.KeyName)
+            Assert.Equal(CByte(1), dropped.Address)
+            Assert.Equal("P", grid(ProfileForm.DgvColSetting.paraSign, row).Value)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TypedUnknownSign_IsRefusedWithItsMessage_AndTheRowKeepsItsRegister()
+        TestTables.Install()
+        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
+        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+        ' The message box is answered as a user would; its title is kept.
+        Dim shownMessages As New List(Of String)
+        Dim answer As New Timer() With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Not TypeOf f Is ProfileForm).ToList()
+                                        shownMessages.Add(box.Text)
+                                        box.Close()
+                                    Next
+                                End Sub
+        Try
+            form.Show()
+            Pump(300)
+            Dim grid As DataGridView = form.dgvWriteArea
+            Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) "A1".Equals(r.Cells(4).Value)).Index
+            grid.Focus()
+            grid.CurrentCell = grid(ProfileForm.DgvColSetting.paraSign, row)
+            Pump(200)
+            ' (the grid edits on entering a cell)
+            If Not grid.IsCurrentCellInEditMode Then grid.BeginEdit(True)
+            grid.EditingControl.Text = "XYZ"
+            answer.Start()
+            Assert.False(grid.EndEdit())
+            answer.Stop()
+
+            Assert.Equal(New String() {jp.co.welbetor.Is.PRFLCNFG.My.Resources.MSGBOX_TITLE_E}, shownMessages)
+            Assert.Contains(form.ProfileData.ProfileInfo.WrPage(0).CommandTable, Function(c) c.KeyName = "PNO_A1")
+            Assert.DoesNotContain(form.ProfileData.ProfileInfo.WrPage(0).CommandTable, Function(c) c.KeyName.Contains("XYZ"))
+        Finally
+            answer.Dispose()
+            form.Dispose()
+        End Try
+    End Sub
+
 End Class
+
+
 
 ''' <summary>Help - Table list: the files of the program's Table folder with their icons.</summary>
 Public Class TableListTests
