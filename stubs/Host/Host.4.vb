@@ -149,6 +149,18 @@ Partial Public Class Host
         Return resource
     End Function
 
+    ''' <summary>
+    ''' The stand-in controller's 1-scan: the ladder mode 1 (1-scan, written by the monitor) runs one
+    ''' scan and goes back to 2 (stop) before the next read of the mode (PNO_LADDER_MODE) is answered.
+    ''' </summary>
+    Private Sub Lad_ScanOnce(ByVal request As IL5A_Host.uCommRequest, ByRef result As Boolean) Handles _lad.CommRequest
+        If request.FuncCode = IL5A_Host.CommFuncCode.Write OrElse request.FuncCode = IL5A_Host.CommFuncCode.TrendMsgWrite Then Return
+        Dim pno, modeRegister, regEnd As Integer
+        If Not PAR_GetParameterNoByName("PNO_LADDER_MODE", pno, PARA_VER) OrElse Not PAR_DRegNo(pno, modeRegister, regEnd, PARA_VER) Then Return
+        If Not If(request.DRegNo, New Integer() {}).Contains(modeRegister) Then Return
+        If _bank.Read(New Integer() {modeRegister})(0) = 1 Then _bank.Write(New Integer() {modeRegister}, New Integer() {2})
+    End Sub
+
     Public ReadOnly Property SUBJECTID_LADDER As Integer Implements IL5A_Host.SUBJECTID_LADDER
 
         Get
