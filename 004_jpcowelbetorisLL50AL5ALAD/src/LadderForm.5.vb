@@ -507,7 +507,8 @@ Partial Public Class LadderForm
             ' This centres the text vertically. For example, a row height of 66 and a text height
             ' of 14 put the text at Top + 26.
             Dim y2 As Single = e.RowBounds.Top + (e.RowBounds.Height - textSize.Height) / 2
-            Dim x3 As Single = GridLadder.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) - GridLadder.HorizontalScrollingOffset
+            ' The visible columns' widths are summed here: Mono's GetColumnsWidth(Visible) gives 0, which clipped the comment away.
+            Dim x3 As Single = GridLadder.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Sum(Function(c) c.Width) - GridLadder.HorizontalScrollingOffset
             Dim y3 As Single = e.RowBounds.Height
             Dim rect As New RectangleF(x2, y2, x3, y3)
             ' A rectangle for clipping only the affected area
