@@ -81,4 +81,35 @@ Public Class MenuTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Japanese_MainMenuInJapanese_AndTheProfileItemsStillMerge()
+        TestTables.Install()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+        ' Debug - Language - Japanese saves the language; the restarted program reads it.
+        Dim settings As New PRFProperty()
+        settings.Load()
+        Dim language As Integer = settings.Language
+        settings.Language = 1041
+        settings.Save()
+        Dim main As New MDIParent()
+        Try
+            main.Show()
+            Pump(500)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(MDIParent).GetField("_l5adevicesheet", flags).SetValue(main, ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP))
+            GetType(MDIParent).GetMethod("ShowProfileForm", flags).Invoke(main, Nothing)
+            Pump(800)
+            Dim form As ProfileForm = main.MdiChildren.OfType(Of ProfileForm)().Single()
+            Assert.Equal("ファイル(&F)", main.FileMenu.Text)
+            Assert.Equal("編集(&E)", main.EditMenu.Text)
+            Assert.Same(form.InsertRowToolStripMenuItem, main.EditMenu.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = "行の挿入(&I)"))
+            Assert.Same(form.WordSizeSettingToolStripMenuItem.OwnerItem, main.MenuStrip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "データ(&D)"))
+        Finally
+            main.Dispose()
+            settings.Language = language
+            settings.Save()
+            Threading.Thread.CurrentThread.CurrentUICulture = culture
+        End Try
+    End Sub
+
 End Class
