@@ -27,7 +27,13 @@ Public Class JobTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If _host IsNot Nothing Then _host.Dispose()
+        If _host IsNot Nothing Then
+            ' the monitor's data set window (owned, shown as a dialog) is not disposed by the monitor; under Mono its finalizer would reach the disposed monitor
+            For Each owned As Form In _host.MdiChildren.SelectMany(Function(child) child.OwnedForms).ToList()
+                owned.Dispose()
+            Next
+            _host.Dispose()
+        End If
         Environment.SetEnvironmentVariable("LL50A_DATA", Nothing)
         Try
             Directory.Delete(_data, True)
