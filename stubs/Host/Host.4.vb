@@ -150,6 +150,22 @@ Partial Public Class Host
     End Function
 
     ''' <summary>
+    ''' The registers a custom ladder's formula may load: the ladder's registers, the formula's
+    ''' arguments ARGU01 to ARGU08 and PLS1, which every formula's mnemonic ends with.
+    ''' </summary>
+    Public Function CustomLadderRegisterResource() As IL5A_Host.NeptuneResource
+        Dim resource As IL5A_Host.NeptuneResource = LadderRegisters()
+        Dim marks As New List(Of String) From {"PLS1"}
+        For argument As Integer = 1 To 8
+            marks.Add(String.Format("ARGU{0:D2}", argument))
+        Next
+        For Each mark As String In marks
+            resource.Items.Add(New IL5A_Host.NeptuneResource.Item With {.KeyName = mark, .Mark = mark, .Name = mark, .IsVisibleTree_Monitor = 1})
+        Next
+        Return resource
+    End Function
+
+    ''' <summary>
     ''' The stand-in controller's 1-scan: the ladder mode 1 (1-scan, written by the monitor) runs one
     ''' scan and goes back to 2 (stop) before the next read of the mode (PNO_LADDER_MODE) is answered.
     ''' </summary>

@@ -50,6 +50,26 @@ Public Class CustomLadderTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CreatesANewCustomLadderFromItsFormula()
+        Using ed As New Editor()
+            ed.OnDialog("CustomLadderSelectDialog") = Sub(f) Editor.Find(Of Button)(f, "ButtonNew").PerformClick()
+            ed.OnDialog("CustomLadderFormulaEditForm") = Sub(f)
+                                                             Editor.Find(Of TextBox)(f, "FormulaName").Text = "SUB2"
+                                                             Editor.Find(Of ComboBox)(f, "ArgumentComboBox").SelectedIndex = 2
+                                                             Editor.Find(Of TextBox)(f, "MathText").Text = "ARGU01 - ARGU02"
+                                                             Editor.Find(Of Button)(f, "OK_Button").PerformClick()
+                                                         End Sub
+            Dim sheets As IL5A_LAD.LadderClass() = ed.Lad.LadderData.LadderCampasData
+            Assert.True(ed.Lad.CustomLadderEdit(New List(Of String), sheets), String.Join(" | ", ed.Messages))
+            Dim loaded As New CustomLadderCommand
+            Assert.True(loaded.Load(ed.Lad.CreateCustomLadderFilePath("SUB2")))
+            Assert.Equal(2, loaded.ArgumentCount)
+            Assert.Equal("ARGU01-ARGU02", loaded.Expression)
+            Assert.Matches("LD ARGU01\s+LD ARGU02\s+MINUS\s+LD PLS1", loaded.Nimonicc)
+        End Using
+    End Sub
+
     ''' <summary>Edit of a custom ladder with a password: the select dialog, then the host's password dialog.</summary>
     Private Shared Function EditWithPassword(ByVal entered As String, ByRef editorOpened As Boolean) As Boolean
         Using ed As New Editor()
