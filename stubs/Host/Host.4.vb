@@ -150,6 +150,29 @@ Partial Public Class Host
     End Function
 
     ''' <summary>
+    ''' The host's Ladder menu: custom ladders (edit or create, export and import of .lcf files) and
+    ''' the user ladder of the input sheet (export and import of .pld files), from the data folder.
+    ''' </summary>
+    Private Sub AddLadderMenu()
+        Dim menu As New ToolStripMenuItem("&Ladder") With {.Name = "LadderMenu"}
+        Dim folder As String = _folderInfo.CommonAppDataFolder
+        Dim usingNames As Func(Of List(Of String)) = Function() _lad.GetCustomLadderHashTableFromCampassData(_lad.LadderData.LadderCampasData).Keys.Cast(Of String)().ToList()
+        Dim edited As Action(Of Boolean) = Sub(changed)
+                                               If Not changed Then Return
+                                               _lad.UpdateModified()
+                                               _lad.GridLadderRefresh()
+                                               _modified = True
+                                               ShowStatus()
+                                           End Sub
+        menu.DropDownItems.Add("&Custom ladder...", Nothing, Sub() edited(_lad.CustomLadderEdit(usingNames(), _lad.LadderData.LadderCampasData))).Name = "CustomLadderEditMenuItem"
+        menu.DropDownItems.Add("&Export custom ladder...", Nothing, Sub() _lad.CustomLadderExport(True, folder, usingNames())).Name = "CustomLadderExportMenuItem"
+        menu.DropDownItems.Add("&Import custom ladder...", Nothing, Sub() edited(_lad.CustomLadderImport(True, folder, _lad.LadderData.LadderCampasData))).Name = "CustomLadderImportMenuItem"
+        menu.DropDownItems.Add("E&xport user ladder...", Nothing, Sub() _lad.UserLadderExport(folder, _lad.LadderData.LadderCampasData(IL5A_LAD.InputOrOutPut.InputData))).Name = "UserLadderExportMenuItem"
+        menu.DropDownItems.Add("I&mport user ladder...", Nothing, Sub() edited(_lad.UserLadderImport(folder, _lad.LadderData))).Name = "UserLadderImportMenuItem"
+        MainMenu.Items.Insert(MainMenu.Items.IndexOf(ToolsMenu) + 1, menu)
+    End Sub
+
+    ''' <summary>
     ''' The registers a custom ladder's formula may load: the ladder's registers, the formula's
     ''' arguments ARGU01 to ARGU08 and PLS1, which every formula's mnemonic ends with.
     ''' </summary>

@@ -200,7 +200,9 @@ Partial Public Class Host
                 If monitor.CompileData Is Nothing Then monitor.CompileData = New Byte() {}
                 _lad.LadderMonitorData = monitor
                 Select Case _target
-                    Case "LAD" : _lad.ShowLadderForm()
+                    Case "LAD"
+                        AddLadderMenu()
+                        _lad.ShowLadderForm()
                     Case "LADMONITOR" : _lad.ShowLadderMonitorForm(PARA_VER)
                     Case Else : _lad.ShowLadderDebugForm()
                 End Select

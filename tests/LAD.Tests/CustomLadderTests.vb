@@ -60,8 +60,7 @@ Public Class CustomLadderTests
                                                              Editor.Find(Of TextBox)(f, "MathText").Text = "ARGU01 - ARGU02"
                                                              Editor.Find(Of Button)(f, "OK_Button").PerformClick()
                                                          End Sub
-            Dim sheets As IL5A_LAD.LadderClass() = ed.Lad.LadderData.LadderCampasData
-            Assert.True(ed.Lad.CustomLadderEdit(New List(Of String), sheets), String.Join(" | ", ed.Messages))
+            DirectCast(ed.Host.MainMenuStrip.Items("LadderMenu"), ToolStripMenuItem).DropDownItems("CustomLadderEditMenuItem").PerformClick()
             Dim loaded As New CustomLadderCommand
             Assert.True(loaded.Load(ed.Lad.CreateCustomLadderFilePath("SUB2")))
             Assert.Equal(2, loaded.ArgumentCount)
