@@ -204,7 +204,12 @@ Partial Public Class Host
                         AddLadderMenu()
                         _lad.ShowLadderForm()
                     Case "LADMONITOR" : _lad.ShowLadderMonitorForm(PARA_VER)
-                    Case Else : _lad.ShowLadderDebugForm()
+                    Case Else
+                        ' the debug view of a mnemonic file the user picks (cancel: the monitor data as it is)
+                        Using dialog As New OpenFileDialog With {.Title = "Mnemonic file", .Filter = "Mnemonic files (*.txt)|*.txt|All files (*.*)|*.*"}
+                            If dialog.ShowDialog(Me) = DialogResult.OK Then _lad.RvsNimoniccPath = dialog.FileName
+                        End Using
+                        _lad.ShowLadderDebugForm()
                 End Select
             Case "TUNING", "REGISTER"
                 _mnt = LoadPlugin(Of IL5A_MNT)("L5A_MNT")
