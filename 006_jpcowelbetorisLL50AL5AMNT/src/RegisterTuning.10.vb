@@ -207,8 +207,16 @@ Partial Public Class RegisterTuning
     End Sub
     Private Function SaveControlImage(ByVal c As Microsoft.VisualBasic.PowerPacks.Printing.PrintForm) As Bitmap
         Dim bmp As New Bitmap(c.Form.Width, c.Form.Height)
-        ' The bitmap takes the whole window at its outer size, borders and title bar included.
-        c.Form.DrawToBitmap(bmp, New Rectangle(0, 0, c.Form.Width, c.Form.Height))
+        ' The bitmap takes the whole window at its outer size, borders and title bar included, as
+        ' the screen shows it once repainted (Mono's DrawToBitmap paints no child controls); a part
+        ' off the screen stays blank.
+        c.Form.Refresh()
+        Application.DoEvents()
+        Dim origin As Point = If(c.Form.Parent Is Nothing, c.Form.Location, c.Form.Parent.PointToScreen(c.Form.Location))
+        Dim shown As Rectangle = Rectangle.Intersect(New Rectangle(origin, bmp.Size), Screen.FromControl(c.Form).Bounds)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            If Not shown.IsEmpty Then g.CopyFromScreen(shown.Location, shown.Location - New Size(origin), shown.Size)
+        End Using
         Return bmp
     End Function
 

@@ -264,6 +264,23 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub CopyPutsTheWindowWithItsValuesOnTheClipboard()
+        Dim monitor As RegisterTuning = Start("TUNING")
+        Dim pv As Label = Find(Of Label)(monitor, "LabelLoopPVValue")
+        Assert.True(Pump(6, Function() pv.Text = "123.4"))
+        MenuItem(monitor, "CopyClipboadToolStripMenuItem").PerformClick()
+        ' what Mono's X11 clipboard serves to other programs (as PIXMAP / BITMAP)
+        Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim clipboard As Object = x11.GetField("Clipboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim image As Drawing.Bitmap = DirectCast(clipboard.GetType().GetMethod("GetImage", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(clipboard, Nothing), Drawing.Bitmap)
+        Assert.Equal(monitor.Size, image.Size)
+        ' the PV panel's digits are in the image, where the panel is in the window
+        Dim at As Drawing.Point = pv.PointToScreen(Drawing.Point.Empty) - New Drawing.Size(monitor.Parent.PointToScreen(monitor.Location))
+        Dim near As Func(Of Drawing.Color, Boolean) = Function(c) Math.Abs(CInt(c.R) - pv.ForeColor.R) + Math.Abs(CInt(c.G) - pv.ForeColor.G) + Math.Abs(CInt(c.B) - pv.ForeColor.B) < 60
+        Assert.Contains(Enumerable.Range(0, pv.Width * pv.Height), Function(i) near(image.GetPixel(at.X + i Mod pv.Width, at.Y + i \ pv.Width)))
+    End Sub
+
+    <Fact>
     Public Sub TrendDataIsSavedAsCsv()
         Dim monitor As RegisterTuning = Start("TUNING")
         _host.RegisterBank(2311) = 1500 ' SP 1 of loop 1
