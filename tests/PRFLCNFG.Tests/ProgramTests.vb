@@ -35,9 +35,12 @@ Public Class ProgramTests
         Assert.True(startShown, "the main window with the start form was not shown")
 
         ' File - Exit closes the program.
+        main.Invoke(Sub()
+                        main.MdiChildren.First(Function(f) TypeOf f Is StartForm).Activate()
+                        main.FileMenu.ShowDropDown()
+                    End Sub)
+        Thread.Sleep(300)
         Dim state As String = CStr(main.Invoke(Function()
-                                                   main.MdiChildren.First(Function(f) TypeOf f Is StartForm).Activate()
-                                                   main.FileMenu.ShowDropDown()
                                                    Dim s As String = main.ExitToolStripMenuItem.Enabled & " " & If(main.ActiveMdiChild Is Nothing, "-", main.ActiveMdiChild.Name)
                                                    main.ExitToolStripMenuItem.PerformClick()
                                                    Return s
