@@ -173,11 +173,13 @@ Partial Public Class Host
     End Sub
 
     ''' <summary>
-    ''' The registers a custom ladder's formula may load: the ladder's registers, the formula's
-    ''' arguments ARGU01 to ARGU08 and PLS1, which every formula's mnemonic ends with.
+    ''' The registers a custom ladder's formula may load: the ladder's registers (a list of their
+    ''' own, the editor's stays as it is), the formula's arguments ARGU01 to ARGU08 and PLS1, which
+    ''' every formula's mnemonic ends with.
     ''' </summary>
-    Public Function CustomLadderRegisterResource() As IL5A_Host.NeptuneResource
-        Dim resource As IL5A_Host.NeptuneResource = LadderRegisters()
+    Public Function CustomLadderRegisterResource(ByVal ladderRegisters As IL5A_Host.NeptuneResource) As IL5A_Host.NeptuneResource
+        Dim resource As New IL5A_Host.NeptuneResource
+        resource.Items.AddRange(ladderRegisters.Items)
         Dim marks As New List(Of String) From {"PLS1"}
         For argument As Integer = 1 To 8
             marks.Add(String.Format("ARGU{0:D2}", argument))

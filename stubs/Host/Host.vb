@@ -188,7 +188,7 @@ Partial Public Class Host
                 settings.Initialize()
                 _lad.LadderSetting = settings
                 _lad.Nept = LadderRegisters()
-                _lad.CreateCustomLadderRegisters(CustomLadderRegisterResource())
+                _lad.CreateCustomLadderRegisters(CustomLadderRegisterResource(_lad.Nept))
                 Dim ladder As New IL5A_LAD.L5A_DataLadder
                 Try
                     ladder.Initialize(Me, IL5A_Host.DLLType.UT5x, PARA_VER)
