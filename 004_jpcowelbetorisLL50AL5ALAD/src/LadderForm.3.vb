@@ -494,7 +494,7 @@ Private Sub InitLadderMonitorToolStrip(ByRef ladMntToolStrip As ToolStrip)
     End With
     btn1Scan = New ToolStripBaseBotton()
     btn1Scan.Text = My.Resources.Exe1Scan_String
-    AddHandler btn1Scan.Click, AddressOf btn1Scan_Click
+    AddHandler btn1Scan.Control.Click, AddressOf btn1Scan_Click
 
     lblLadderPErr = GetInitLadderErrorLabel()
     lblLadderPErr.Text = My.Resources.LadderErrorState_P_ERR

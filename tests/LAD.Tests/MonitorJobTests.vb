@@ -88,10 +88,14 @@ Public Class MonitorJobTests
             Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             Dim monitor As Form = DirectCast(ed.Lad.GetType().GetField("_ladderMonitorForm", flags).GetValue(ed.Lad), Form)
             Dim mode As ToolStripComboBox = DirectCast(monitor.GetType().GetField("cboLadderMode", flags).GetValue(monitor), ToolStripComboBox)
-            Dim scan As ToolStripItem = DirectCast(monitor.GetType().GetField("btn1Scan", flags).GetValue(monitor), ToolStripItem)
+            Dim scan As Control = DirectCast(monitor.GetType().GetField("btn1Scan", flags).GetValue(monitor), ToolStripControlHost).Control
             For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
             Assert.True(scan.Enabled)
-            scan.PerformClick()
+            ' The mouse's button down and up reach the hosted button as the windowing system sends them.
+            Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", flags)
+            For Each msg As Integer In {&H201, &H202}
+                wndProc.Invoke(scan, New Object() {Message.Create(scan.Handle, msg, New IntPtr(msg And 1), New IntPtr(&H50005))})
+            Next
             Assert.False(mode.Enabled)
             For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
             Assert.True(mode.Enabled)
