@@ -440,7 +440,6 @@ Partial Public Class Base
             'ラダーコマンド入力補助をオープンしておく
             _commandWindowForm = New CommandWindowForm()
             _commandWindowForm.myOwner = Me
-            _commandWindowForm.MdiParent = Host
             ' This runs after myOwner is set, and before the window is docked.
             Me.RefleshLadderCommandNode()
 

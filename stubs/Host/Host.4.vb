@@ -10,7 +10,12 @@ Partial Public Class Host
     Public Function AddSubWindow(ByVal type As IL5A_Host.TypeSubWindow, ByVal window As Form, Optional ByVal isVisible As Boolean = True) As Boolean Implements IL5A_Host.AddSubWindow
         _subWindows(type) = window
         If window Is Nothing Then Return True
-        If Not window.IsMdiChild Then window.MdiParent = Me
+        ' docked beside the MDI children (as a dock panel holds it): shown, it takes no activation from the editor
+        If window.TopLevel Then
+            window.TopLevel = False
+            window.Dock = DockStyle.Right
+            Controls.Add(window)
+        End If
         Dim show As Boolean = isVisible
         If _visibleWindows.ContainsKey(type) Then show = _visibleWindows(type)
         _visibleWindows(type) = show

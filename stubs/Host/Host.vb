@@ -55,6 +55,13 @@ Partial Public Class Host
     Public Sub New(ByVal target As String)
         _target = target.Trim().ToUpperInvariant()
         InitializeComponent()
+        ' the host merges its children's menus itself (OnMdiChildActivate), not Mono's MDI client, which
+        ' activates a child chosen from the Window menu or clicked, or closes the last one, without
+        ' OnMdiChildActivate: then on the child's Activated and when it is gone
+        MainMenu.AllowMerge = False
+        Dim client As MdiClient = Controls.OfType(Of MdiClient)().Single()
+        AddHandler client.ControlAdded, Sub(sender As Object, e As ControlEventArgs) AddHandler DirectCast(e.Control, Form).Activated, AddressOf MergeLater
+        AddHandler client.ControlRemoved, AddressOf MergeLater
         InstallData()
         _llp = LoadPlugin(Of IL5A_LLP)("L5A_LLP")
         If _llp IsNot Nothing Then
@@ -279,17 +286,23 @@ Partial Public Class Host
 
     ''' <summary>
     ''' The items of the host's menus below their top level: its own (Exit) and the placeholders.
-    ''' They are put back after a merge is reverted (Mono's RevertMerge drops the replaced ones).
+    ''' They are put back after a merge is reverted.
     ''' </summary>
     Private ReadOnly _menuItems As New List(Of KeyValuePair(Of ToolStripMenuItem, ToolStripItem))
 
     ''' <summary>
-    ''' Gives the host's menus what the child's items merge into, matched by Name: the child's text,
-    ''' and for a Replace item that finds nothing a disabled item of its text (a placeholder that
-    ''' stays when the child is gone).
+    ''' Merges the child's items into the host's menus by moving them, matched by Name (Mono's
+    ''' RevertMerge leaves the drop-downs marked as merged, so its Merge moved their items only once):
+    ''' the host's item takes the child's text; a Replace item takes its place, and for one that finds
+    ''' nothing the host adds a disabled item of its text (a placeholder that stays when the child is
+    ''' gone); a MatchOnly item's drop-down merges into the host item's; an Append item goes last.
     ''' </summary>
-    Private Sub PrepareMerge(ByVal source As ToolStripItemCollection, ByVal target As ToolStripItemCollection, ByVal owner As ToolStripMenuItem)
-        For Each item As ToolStripItem In source
+    Private Sub MergeItems(ByVal source As ToolStripItemCollection, ByVal target As ToolStripItemCollection, ByVal owner As ToolStripMenuItem)
+        For Each item As ToolStripItem In source.Cast(Of ToolStripItem)().ToList()
+            If item.MergeAction = MergeAction.Append Then
+                MoveItem(item, source, target, Nothing)
+                Continue For
+            End If
             If String.IsNullOrEmpty(item.Name) Then Continue For
             Dim mine As ToolStripItem = target(item.Name)
             If mine IsNot Nothing AndAlso Not String.IsNullOrEmpty(item.Text) Then mine.Text = item.Text
@@ -298,10 +311,21 @@ Partial Public Class Host
                 target.Add(mine)
                 _menuItems.Add(New KeyValuePair(Of ToolStripMenuItem, ToolStripItem)(owner, mine))
             End If
+            If item.MergeAction = MergeAction.Replace AndAlso mine IsNot Nothing Then MoveItem(item, source, target, mine)
             If item.MergeAction = MergeAction.MatchOnly AndAlso TypeOf item Is ToolStripDropDownItem AndAlso TypeOf mine Is ToolStripMenuItem Then
-                PrepareMerge(DirectCast(item, ToolStripDropDownItem).DropDownItems, DirectCast(mine, ToolStripMenuItem).DropDownItems, DirectCast(mine, ToolStripMenuItem))
+                MergeItems(DirectCast(item, ToolStripDropDownItem).DropDownItems, DirectCast(mine, ToolStripMenuItem).DropDownItems, DirectCast(mine, ToolStripMenuItem))
             End If
         Next
+    End Sub
+
+    ''' <summary>The child's items in the host's menus: the item, the collection and index it came from, where it went and the host's item it replaced</summary>
+    Private ReadOnly _mergedItems As New List(Of Tuple(Of ToolStripItem, ToolStripItemCollection, Integer, ToolStripItemCollection, ToolStripItem))
+
+    ''' <summary>Moves a child's item into a host menu: last, or in place of the host's item mine</summary>
+    Private Sub MoveItem(ByVal item As ToolStripItem, ByVal source As ToolStripItemCollection, ByVal target As ToolStripItemCollection, ByVal mine As ToolStripItem)
+        _mergedItems.Add(Tuple.Create(item, source, source.IndexOf(item), target, mine))
+        target.Insert(If(mine Is Nothing, target.Count, target.IndexOf(mine)), item)
+        If mine IsNot Nothing Then target.Remove(mine)
     End Sub
 
     ''' <summary>Menus of the active child merged into the host's</summary>
@@ -309,16 +333,31 @@ Partial Public Class Host
 
     ''' <summary>
     ''' Merges the active child's menus into the host's (as an MDI parent does; MatchOnly and Replace
-    ''' items merge by Text, see PrepareMerge). The child's MainMenuStrip (else its MenuStrips) is
-    ''' merged and hidden while merged.
+    ''' items merge by Name, see MergeItems). The child's MainMenuStrip (else its MenuStrips) is
+    ''' merged and hidden while merged. This is done once the message that activated the child is
+    ''' handled: a menu item clicked keeps its place until its Click is done (Mono then closes its drop-down).
     ''' </summary>
     Protected Overrides Sub OnMdiChildActivate(ByVal e As EventArgs)
+        MergeLater()
+        MyBase.OnMdiChildActivate(e)
+    End Sub
+
+    ''' <summary>Merges the active child's menus once the message being handled is done (see OnMdiChildActivate)</summary>
+    Private Sub MergeLater()
+        If IsHandleCreated AndAlso Not Disposing Then BeginInvoke(New MethodInvoker(AddressOf MergeActiveChild)) Else MergeActiveChild()
+    End Sub
+
+    ''' <summary>Puts the items of the last merge back and merges the menus of the child active now</summary>
+    Private Sub MergeActiveChild()
+        If IsDisposed OrElse Disposing Then Return
         If _mergedMenus.Count > 0 Then
-            Try
-                ToolStripManager.RevertMerge(MainMenu)
-            Catch ex As ArgumentNullException
-                ' nothing merged any more: Windows Forms reverted it when it activated the other child
-            End Try
+            For i As Integer = _mergedItems.Count - 1 To 0 Step -1
+                Dim merged = _mergedItems(i)
+                Dim index As Integer = merged.Item4.IndexOf(merged.Item1)
+                merged.Item2.Insert(Math.Min(merged.Item3, merged.Item2.Count), merged.Item1)
+                If merged.Item5 IsNot Nothing Then merged.Item4.Insert(Math.Max(index, 0), merged.Item5)
+            Next
+            _mergedItems.Clear()
             For Each strip As MenuStrip In _mergedMenus
                 If Not strip.IsDisposed Then strip.Visible = True
             Next
@@ -332,14 +371,12 @@ Partial Public Class Host
             Dim strips As List(Of MenuStrip) = If(child.MainMenuStrip IsNot Nothing, New List(Of MenuStrip) From {child.MainMenuStrip},
                                                   child.Controls.OfType(Of MenuStrip)().Where(Function(m) m.AllowMerge).ToList())
             For Each strip As MenuStrip In strips
-                PrepareMerge(strip.Items, MainMenu.Items, Nothing)
                 If strip.Items.Count = 0 Then Continue For
-                ToolStripManager.Merge(strip, MainMenu)
+                MergeItems(strip.Items, MainMenu.Items, Nothing)
                 strip.Visible = False
                 _mergedMenus.Add(strip)
             Next
         End If
-        MyBase.OnMdiChildActivate(e)
     End Sub
 #End Region
 

@@ -132,4 +132,17 @@ Public Class EditorTests
             Assert.Equal(0, ed.Sheet.CellInfo(4, 10).commandNo)
         End Using
     End Sub
+
+    ''' <summary>After the editor is activated twice (it shows its command window when activated) the host's Edit menu holds its own items, enabled</summary>
+    <Fact>
+    Public Sub HostEditMenuHoldsTheEditorsItemsAfterASecondActivation()
+        Using ed As New Editor()
+            ed.Form.Activate()
+            Windows.Forms.Application.DoEvents()
+            Dim edit As Windows.Forms.ToolStripMenuItem = DirectCast(ed.Host.MainMenuStrip.Items("EditMenu"), Windows.Forms.ToolStripMenuItem)
+            Dim find As Windows.Forms.ToolStripItem = edit.DropDownItems("FindToolStripMenuItem")
+            Assert.Same(ed.Field("FindToolStripMenuItem"), find)
+            Assert.True(find.Enabled)
+        End Using
+    End Sub
 End Class
