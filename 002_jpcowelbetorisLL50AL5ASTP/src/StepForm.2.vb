@@ -140,6 +140,14 @@ Partial Public Class StepForm
 
 	End Sub
 
+	''' <summary>
+	''' An edit of the cell that is still current after the last edit ended raises no CellEnter,
+	''' so the cell's parameter is taken here as CellEnter takes it.
+	''' </summary>
+	Private Sub DataGridView_CellBeginEdit(ByVal sender As Object, ByVal e As DataGridViewCellCancelEventArgs) Handles DataGridViewSEG.CellBeginEdit, DataGridViewSTAT.CellBeginEdit
+		If IsNothing(_editParam) Then DataGridView_CellEnter(sender, New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
+	End Sub
+
 	Private Sub DataGridView_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewSEG.CellEndEdit, DataGridViewSTAT.CellEndEdit
 		If Me._calcelDGVEvent = True Then Exit Sub
 
@@ -329,8 +337,8 @@ Partial Public Class StepForm
 		Try
 			Me._validationCancel = e.Cancel
 			If IsNothing(_editParam) Then Exit Try
-			' UpdateFlg lets exactly one validation pass through unchecked and is cleared when it
-			' is used.
+			' UpdateFlg lets one validation pass through unchecked until it is used or the
+			' UpdateTimer ticks.
 			If UpdateFlg = True Then
 				UpdateFlg = False
 				Exit Try
@@ -393,6 +401,7 @@ Partial Public Class StepForm
 				' 画面の値が更新されていないか？
 				If ValErrFlg = False Then
 					UpdateFlg = .Flg_UpDate	' 更新フラグの設定
+					UpdateTimer.Start()	' the next tick clears UpdateFlg, so only this edit's own events pass unchecked
 
 					Me._myOwner.ModifiedPTNData()
 					'_myOwner.paraData等に値をセット

@@ -122,6 +122,37 @@ Public Class StepJobTests
     End Sub
 
     <Fact>
+    Public Sub EditUnusedSegment_TheNextValueIsStoredToo()
+        Dim form As StepForm = ShowSegments()
+        TypeSegmentValue(form, "PNO_SEG_TSP", 1, "100")
+        ' a user types the next value some time later
+        Dim later As Date = Date.Now.AddMilliseconds(300)
+        While Date.Now < later
+            Application.DoEvents()
+        End While
+        TypeSegmentValue(form, "PNO_SEG_TIME", 1, "60")
+        Assert.Equal("60", SegValue("PNO_SEG_TIME", 1, 1))
+        Assert.Equal(1, _host.GetPTN_USE_SEG(_ver, 1))
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EditTheSelectedCellAgain_StoresTheSecondValue()
+        MakePattern(1, "P", 100)
+        Dim form As StepForm = ShowSegments()
+        Dim grid As DataGridView = form.DataGridViewSEG
+        grid.CurrentCell = grid(2, grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) "PNO_SEG_TSP".Equals(r.Tag)).Index)
+        For Each value As String In {"700", "600"}
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = value
+            grid.EndEdit()
+            Application.DoEvents()
+        Next
+        Assert.Equal("6000", SegValue("PNO_SEG_TSP", 1, 1))
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub InsertThenDeleteSegment_ShiftsTheSegments()
         MakePattern(1, "P", 100, 200)
         Dim form As StepForm = ShowSegments()
