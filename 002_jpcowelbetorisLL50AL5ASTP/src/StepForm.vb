@@ -518,6 +518,7 @@ Partial Public Class StepForm
 
         col_st_x = (DataGridViewSEG(0, 0).Size.Width + DataGridViewSEG(1, 0).Size.Width + _
                         DataGridViewSEG.Rows(0).HeaderCell.Size.Width)
+        Dim CSTART_DummyX As Single = col_st_x ' left edge of the segment columns
         ' Bars are stacked below the column header with a pitch of intTimeEventHeight +
         ' intTimeEventOffset_Y. E.g. height 10, offset 4, header 20 and Index 2 give y 20 + 4
         ' + 28 = 52.
@@ -554,14 +555,14 @@ Partial Public Class StepForm
         ''1ずらす
         x += 1
 
-        ''1ずらしてから300未満なら描画幅をその分狭める
-        If (x < 300) Then
-            w -= 300 - x
+        ' A bar that starts left of the segment columns is narrowed by the difference.
+        If (x < CSTART_DummyX) Then
+            w -= CSTART_DummyX - x
             If CInt(w) < 0 Then
                 Return
             End If
 
-            x = 300
+            x = CSTART_DummyX
         End If
 
         ' Clipping can shrink the bar again, so the minimum width is applied a second time.
@@ -586,7 +587,7 @@ Partial Public Class StepForm
         ''短いなら上下の線を描画しない
         If f_fixflg Then
             '左右の線を描画するかチェック
-            If (CInt(x) > 300.5) Then ' 左右の線を描画する
+            If (CInt(x) > CSTART_DummyX + 0.5) Then ' 左右の線を描画する
                 e.Graphics.DrawLine(outlinePen, CSng(x + 0.5), CSng(col_st_y + 0.5), CSng(x + 0.5), CSng(col_st_y + 0.5) + CSng(intTimeEventHeight - 0.5))
                 e.Graphics.DrawLine(outlinePen, CSng(x + 0.5) + CSng(w - 1.5), CSng(col_st_y + 0.5), CSng(x + 0.5) + CSng(w - 1.5), CSng(col_st_y + 0.5) + CSng(intTimeEventHeight - 0.5))
             End If
@@ -594,9 +595,9 @@ Partial Public Class StepForm
             e.Graphics.DrawLine(outlinePen, CSng(x + 0.5), CSng(col_st_y + 0.5), CSng(x + 0.5) + CSng(w - 1.5), CSng(col_st_y + 0.5)) '上の線
             e.Graphics.DrawLine(outlinePen, CSng(x + 0.6), CSng(col_st_y + 0.5) + CSng(intTimeEventHeight - 0.5), CSng(x + 0.5) + CSng(w - 1.5), CSng(col_st_y + 0.5) + CSng(intTimeEventHeight - 0.5)) '下の線
             e.Graphics.DrawLine(outlinePen, CSng(x + 0.5) + CSng(w - 1.5), CSng(col_st_y + 0.5), CSng(x + 0.5) + CSng(w - 1.5), CSng(col_st_y + 0.5) + CSng(intTimeEventHeight - 0.5)) '右の線
-            ' The left edge line is left out when the bar was clipped at x 300, so a clipped
-            ' bar reads as continuing under the frozen columns.
-            If x >= 301 - 1 + 0.5 Then '左の線
+            ' The left edge line is left out when the bar was clipped at the segment columns' left
+            ' edge, so a clipped bar reads as continuing under the frozen columns.
+            If x >= CSTART_DummyX + 0.5 Then '左の線
                 e.Graphics.DrawLine(outlinePen, CSng(x + 0.5), CSng(col_st_y + 0.5), CSng(x + 0.5), CSng(col_st_y + 0.5) + CSng(intTimeEventHeight - 0.5))
             End If
         End If
