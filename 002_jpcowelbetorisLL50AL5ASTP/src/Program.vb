@@ -38,6 +38,8 @@ Partial Public Class StepForm
             RefleshGraph(Me.GraphDataCol)
             RefleshGraph(Me.GraphDataCol2)
             DataGridViewSEG.ResumeLayout()
+            ' The graph row (RowPostPaint) is drawn from the data above, so it is drawn again.
+            DataGridViewSEG.InvalidateRow(0)
 
             _calcelDGVEvent = False
         Else
