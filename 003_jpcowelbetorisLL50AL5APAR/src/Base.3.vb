@@ -173,14 +173,12 @@ Partial Public Class Base
         If backColor = _irelayBackcolor Or backColor = _dregbackcolor Then
             'データの貼付
             dgv.CurrentCell = dgv(1, row)
-            ' Puts the sign into the editing control and sends Enter, so the dropped value goes
+            ' Puts the sign into the editing control and ends the edit, so the dropped value goes
             ' through the same CellValidating conversion, limit check and write as typed input.
             ' TextEditCtrl must refer to the control that BeginEdit opens.
             dgv.BeginEdit(True)
             TextEditCtrl.Text = DregiInfo.sDRegMark
-            ' SendKeys goes to the window that has focus, so the grid must still be focused in
-            ' edit mode when this runs.
-            My.Computer.Keyboard.SendKeys("{ENTER}")
+            dgv.EndEdit()
 
         End If
 

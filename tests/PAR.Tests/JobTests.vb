@@ -117,7 +117,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub CustomDisplay_ItemsFollowRows_RelaySignDraggedAndStored()
+    Public Sub CustomDisplay_ItemsFollowRows_RelaySignDroppedAndStored()
         Dim form As CustomDisp = Start(Of CustomDisp)("PARCUSTOM")
         Dim owner As Base = form.MyOwner
         Dim grid As DataGridView = Find(Of DataGridView)(form, "DataGridView1")
@@ -125,30 +125,27 @@ Public Class JobTests
         Assert.Equal("OFF", CStr(grid(1, 8).Value))
         Assert.False(owner.GetCustomDispONOFF({"PNO_EVENT3_RERAY_CD"}, 0))
 
-        ' the host's I relay A1 (number 3) may be dropped on the event lamp's row, a D register may not
-        Dim relayNo, lampNo As Integer
-        _host.PAR_GetParameterNoByName("PNO_A1_L1", relayNo, _host.PARA_VER)
-        _host.PAR_GetParameterNoByName("PNO_EVENT3_RERAY_CD1", lampNo, _host.PARA_VER)
-        Dim rows As IL5A_PAR.ParameterInfomation() = Enumerable.Range(0, 9).Select(Function(r) New IL5A_PAR.ParameterInfomation With {.paraKeyName = "row" & r}).ToArray()
-        rows(8) = New IL5A_PAR.ParameterInfomation With {.paraKeyName = "PNO_EVENT3_RERAY_CD1", .paramNo = lampNo}
-        Dim relay As New IL5A_Host.DRegisterInfo With {.pNo = relayNo, .sDRegMark = "A1", .fromDRegTree = False,
-                                                       .RegisterEnabledBit = IL5A_Host.RegisterEnabledBit.APPRegisterEnabledBit}
+        ' the host's register list: its I relay A1 (number 3) may be dropped on the event lamp's row, a D register may not
+        Dim tree As TreeView = Find(Of TreeView)(_host, "RegisterTree")
+        Dim relay As Object = tree.Nodes(1).Nodes.Cast(Of TreeNode)().Single(Function(n) DirectCast(n.Tag, IL5A_Host.DRegisterInfo).sDRegMark = "A1").Tag
         Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(1, 8, False)
         Dim target As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
-        Dim over As New DragEventArgs(New DataObject(relay), 0, target.X, target.Y, DragDropEffects.Copy, DragDropEffects.None)
-        owner.DataGridView_DragOver(grid, over, rows, 3, 0, 1)
-        Assert.Equal(DragDropEffects.Copy, over.Effect)
-        relay.fromDRegTree = True
-        over = New DragEventArgs(New DataObject(relay), 0, target.X, target.Y, DragDropEffects.Copy, DragDropEffects.None)
-        owner.DataGridView_DragOver(grid, over, rows, 3, 0, 1)
-        Assert.Equal(DragDropEffects.None, over.Effect)
+        Assert.Equal(DragDropEffects.Copy, Drag(grid, "OnDragOver", relay, target))
+        Assert.Equal(DragDropEffects.None, Drag(grid, "OnDragOver", tree.Nodes(0).Nodes(0).Tag, target))
 
-        ' the sign as the drop puts it into the cell: stored as the relay number, shown as the sign, the lamp is on
-        TypeInto(grid, 8, "A1")
+        ' dropped: stored as the relay number and shown as the sign at once, the lamp is on
+        Drag(grid, "OnDragDrop", relay, target)
         Assert.Equal("3", HostValue("PNO_EVENT3_RERAY_CD1"))
         Assert.Equal("A1", CStr(grid(1, 8).Value))
         Assert.True(owner.GetCustomDispONOFF({"PNO_EVENT3_RERAY_CD"}, 0))
     End Sub
+
+    ''' <summary>Raises the grid's drag event as the mouse over a screen point does, carrying a register list item; returns the effect.</summary>
+    Private Shared Function Drag(ByVal grid As DataGridView, ByVal handler As String, ByVal item As Object, ByVal point As Drawing.Point) As DragDropEffects
+        Dim e As New DragEventArgs(New DataObject(item), 0, point.X, point.Y, DragDropEffects.Copy, DragDropEffects.None)
+        GetType(Control).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {e})
+        Return e.Effect
+    End Function
 
     <Fact>
     Public Sub ProgramPattern_SegmentGridTimesAndGraph_EndOfPatternLocksLaterSegments()
