@@ -154,6 +154,12 @@ Partial Public Class Host
                                        End Sub
             AddHandler doc.PrintPage, Sub(sender As Object, e As Printing.PrintPageEventArgs)
                                           _printPageNo += 1
+                                          If Not doc.PrintController.IsPreview Then
+                                              ' Mono's printer graphics draws text in points whatever the page unit, while lines
+                                              ' follow it: in points scaled to hundredths of an inch both land where the preview has them.
+                                              e.Graphics.PageUnit = GraphicsUnit.Point
+                                              e.Graphics.ScaleTransform(0.72F, 0.72F)
+                                          End If
                                           Using f As New Font(Font.FontFamily, 10)
                                               e.Graphics.DrawString("LL50A parameters - " & menuName, f, Brushes.Black, e.MarginBounds.X, e.MarginBounds.Y)
                                               e.Graphics.DrawString("Page " & _printPageNo.ToString(), f, Brushes.Black, e.MarginBounds.X, e.MarginBounds.Bottom - f.Height)

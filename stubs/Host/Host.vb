@@ -256,10 +256,6 @@ Partial Public Class Host
         ShowStatus("program data initialized: " & type.ToString())
     End Sub
 
-    Private Sub Par_PrintParameterGroup(ByVal menuName As String, ByVal groupNum As Integer, ByVal preview As Boolean) Handles _par.PrintParameterGroup
-        ShowStatus("print " & menuName & " group " & groupNum.ToString())
-    End Sub
-
     Private Sub Lad_ClosedLadder(ByVal state As IL5A_LAD.LadderStatus) Handles _lad.ClosedLadder
         _status.LadderState = state
         ShowStatus("ladder closed")
