@@ -685,6 +685,9 @@ Partial Public Class Base
     Height = LadderPrintForm.GridLadder.Rows(0).Height * printMaxRowNo
 
     ladderImage = New Bitmap(Width, Height)
+    ' The grid's tab page is made as wide as the image: the form is never shown, and under Mono
+    ' its tab page keeps the designer's width, so the grid filling it cut off the right columns.
+    LadderGridControl.Parent.Width = Width
     LadderGridControl.DrawToBitmap(ladderImage, New Rectangle(0, 0, Width, Height))
 
     Return ladderImage

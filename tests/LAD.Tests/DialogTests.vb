@@ -126,9 +126,10 @@ Public Class DialogTests
                 Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), New PageSettings())
                 ed.Lad.Print_Init()
                 ed.Lad.GetPrintPage(DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder), e, 100, 1000)
+                ' the coil of row 1: the last of 11 columns, at the right of the ladder's width (90-750)
                 Dim inked As Integer = 0
-                For y As Integer = 100 To 999 Step 3
-                    For x As Integer = 50 To 799 Step 3
+                For y As Integer = 186 To 242
+                    For x As Integer = 700 To 744
                         If page.GetPixel(x, y).R < 128 Then inked += 1
                     Next
                 Next
