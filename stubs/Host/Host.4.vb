@@ -1,7 +1,91 @@
 ' Stand-in plug-in host, not part of the product: the IL5A_Host members the ladder plug-in (004)
 ' calls - sub windows, the plug-in's tool bar, zip files of user ladders, the custom-ladder
-' password dialogs, and the saving of the ladder data.
+' password dialogs, and the saving of the ladder data; the File menu's ladder items (save / open
+' the ladder data, print, print preview) and the ladder file named on the command line.
 Partial Public Class Host
+
+    ''' <summary>Ladder data file named on the command line (Nothing: the default ladder)</summary>
+    Private ReadOnly _ladderFile As String
+
+    ''' <summary>A command-line file is ladder data (L5A_DataLadder.Save) when its extension is .xml</summary>
+    Private Shared Function IsLadderFile(ByVal path As String) As Boolean
+        Return String.Equals(IO.Path.GetExtension(path), ".xml", StringComparison.OrdinalIgnoreCase)
+    End Function
+
+#Region "File menu for the ladder editor (save/open ladder data, print, print preview)"
+    Private Sub Host_LoadLadderMenus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        If _target <> "LAD" Then Return
+        Dim items As ToolStripItem() = {
+            New ToolStripMenuItem("&Save ladder data...", Nothing, AddressOf SaveLadderData_Click) With {.Name = "SaveLadderDataMenuItem"},
+            New ToolStripMenuItem("&Open ladder data...", Nothing, AddressOf OpenLadderData_Click) With {.Name = "OpenLadderDataMenuItem"},
+            New ToolStripMenuItem("&Print ladder...", Nothing, Sub() PrintLadder(False)) With {.Name = "PrintLadderMenuItem"},
+            New ToolStripMenuItem("Print pre&view...", Nothing, Sub() PrintLadder(True)) With {.Name = "PrintPreviewLadderMenuItem"},
+            New ToolStripSeparator()}
+        For i As Integer = 0 To items.Length - 1
+            FileMenu.DropDownItems.Insert(i, items(i))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Writes the editor's ladder to a file (L5A_DataLadder.Save) after the plug-in's own save
+    ''' step (UpdateData: program check, compile, the question on error data).
+    ''' </summary>
+    Private Sub SaveLadderData_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If _lad Is Nothing OrElse Not _lad.UpdateData(True, False) Then Return
+        Using dialog As New SaveFileDialog With {.Filter = "Ladder data (*.xml)|*.xml", .InitialDirectory = _folderInfo.CommonAppDataFolder, .FileName = _lad.LadderData.GetFileName()}
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            If Not _lad.LadderData.Save(dialog.FileName) Then
+                NeptuneMsgBox("The ladder data was not saved: " & dialog.FileName, MsgBoxStyle.Exclamation)
+                Return
+            End If
+            _modified = False
+            ShowStatus("ladder data saved: " & dialog.FileName)
+        End Using
+    End Sub
+
+    ''' <summary>Reads a file written by SaveLadderData into the editor's ladder (L5A_DataLadder.Load, ReloadData).</summary>
+    Private Sub OpenLadderData_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If _lad Is Nothing Then Return
+        Using dialog As New OpenFileDialog With {.Filter = "Ladder data (*.xml)|*.xml", .InitialDirectory = _folderInfo.CommonAppDataFolder}
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            If Not _lad.LadderData.Load(dialog.FileName) Then
+                NeptuneMsgBox("No ladder data read from " & dialog.FileName, MsgBoxStyle.Exclamation)
+                Return
+            End If
+            _lad.ReloadData()
+            _modified = False
+            ShowStatus("ladder data read: " & dialog.FileName)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Prints (printer chosen in the print dialog) or previews the editor's ladder: the plug-in
+    ''' draws the sheets, burnout and constants below the host's title (Print_Init, GetPrintPage).
+    ''' </summary>
+    Private Sub PrintLadder(ByVal preview As Boolean)
+        If _lad Is Nothing Then Return
+        Dim data As IL5A_LAD.L5A_DataLadder = DirectCast(_lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
+        Using document As New Drawing.Printing.PrintDocument With {.DocumentName = "Ladder"}
+            AddHandler document.BeginPrint, Sub(s As Object, a As Drawing.Printing.PrintEventArgs) _lad.Print_Init()
+            AddHandler document.PrintPage,
+                Sub(s As Object, a As Drawing.Printing.PrintPageEventArgs)
+                    Using font As New Font("Arial", 12, FontStyle.Bold)
+                        a.Graphics.DrawString("Ladder  " & PARA_VER, font, Brushes.Black, a.MarginBounds.Left, a.MarginBounds.Top)
+                    End Using
+                    _lad.GetPrintPage(data, a, a.MarginBounds.Top + 30, a.MarginBounds.Bottom)
+                End Sub
+            If preview Then
+                Using dialog As New PrintPreviewDialog With {.Document = document, .Width = 800, .Height = 700}
+                    dialog.ShowDialog(Me)
+                End Using
+            Else
+                Using dialog As New PrintDialog With {.Document = document}
+                    If dialog.ShowDialog(Me) = DialogResult.OK Then document.Print()
+                End Using
+            End If
+        End Using
+    End Sub
+#End Region
 
     ''' <summary>Register-tree nodes the plug-in asked to expand (the stand-in has no tree)</summary>
     Private ReadOnly _expandedNodes As New List(Of String)

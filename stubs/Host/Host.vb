@@ -2,8 +2,9 @@
 ' plug-ins 002-006 (their Base classes, by reflection from the dlls next to this exe), hands
 ' itself in as their IL5A_Host, forwards PAR_*/PTN_* to part 005's IL5A_LLP and answers their
 ' communication requests from the stand-in controller's register bank (stubs/Device).
-' Start: Host.exe STP|PAR|PARCUSTOM|LAD|LADMONITOR|LADDEBUG|TUNING|REGISTER [register file]
-' (without a register file, registers.txt next to the exe gives the controller's first values)
+' Start: Host.exe STP|PAR|PARCUSTOM|LAD|LADMONITOR|LADDEBUG|TUNING|REGISTER [ladder file *.xml] [register file]
+' (without a register file, registers.txt next to the exe gives the controller's first values; a
+' ladder data file, told by its extension .xml, is the ladder the editor and the monitor open)
 ' Other developers add the IL5A_Host members of their parts in Host.N.vb pieces of this class;
 ' this core holds the members of IL5A_Host.vb and the window registry (VisibleWindow ...) and
 ' SaveProperty.
@@ -39,9 +40,10 @@ Partial Public Class Host
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
-        Dim window As New Host(If(args.Length > 0, args(0), "PAR"))
+        Dim files As String() = args.Skip(1).ToArray()
+        Dim window As New Host(If(args.Length > 0, args(0), "PAR"), files.FirstOrDefault(AddressOf IsLadderFile))
         ' register values to start with, in the stand-in controller's register file format
-        Dim registers As String = If(args.Length > 1, args(1), IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registers.txt"))
+        Dim registers As String = If(files.FirstOrDefault(Function(f) Not IsLadderFile(f)), IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registers.txt"))
         If IO.File.Exists(registers) Then window._device.LoadRegisters(registers)
         ' a plug-in's fault is reported and leaves the host running
         AddHandler Application.ThreadException,
@@ -52,8 +54,10 @@ Partial Public Class Host
         Application.Run(window)
     End Sub
 
-    Public Sub New(ByVal target As String)
+    ''' <summary>The host of the target named on the command line (with a ladder file: the ladder LAD, LADMONITOR and LADDEBUG open)</summary>
+    Public Sub New(ByVal target As String, Optional ByVal ladderFile As String = Nothing)
         _target = target.Trim().ToUpperInvariant()
+        _ladderFile = ladderFile
         InitializeComponent()
         InstallData()
         _llp = LoadPlugin(Of IL5A_LLP)("L5A_LLP")
@@ -195,6 +199,7 @@ Partial Public Class Host
                 Catch ex As Exception
                     ShowStatus("default ladder: " & ex.Message)
                 End Try
+                If _ladderFile IsNot Nothing AndAlso Not ladder.Load(_ladderFile) Then NeptuneMsgBox("No ladder data read from " & _ladderFile, MsgBoxStyle.Exclamation)
                 _lad.LadderData = ladder
                 Dim monitor As IL5A_LAD.L5A_DataLadder = DirectCast(ladder.Clone(), IL5A_LAD.L5A_DataLadder)
                 If monitor.CompileData Is Nothing Then monitor.CompileData = New Byte() {}

@@ -139,6 +139,28 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub SavesAndOpensTheLadderThroughTheFileMenu()
+        Dim saved As String = Path.Combine(Path.GetTempPath(), "ladder_" & Guid.NewGuid().ToString("N") & ".xml")
+        Try
+            Using ed As New Editor()
+                ContactAndCoil(ed, 1)
+                ContactAndCoil(ed, 2)
+                ed.AnswerFileDialog(saved)
+                ed.HostMenu("FileMenu", "SaveLadderDataMenuItem")
+            End Using
+            Using ed As New Editor()
+                ed.AnswerFileDialog(saved)
+                ed.HostMenu("FileMenu", "OpenLadderDataMenuItem")
+                ed.OpenSheet(0)
+                Assert.Equal("AT", ed.Sheet.CellInfo(2, 0).regesterName)
+                Assert.Equal(54, ed.Sheet.CellInfo(2, 10).commandNo)
+            End Using
+        Finally
+            File.Delete(saved)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SavesAndReloadsTheLadder()
         Using ed As New Editor()
             ContactAndCoil(ed, 1)

@@ -21,7 +21,7 @@ Public Class Editor
     Private _closer As Timer
     Private _actor As Timer
 
-    Public Sub New(Optional ByVal argument As String = "LAD")
+    Public Sub New(Optional ByVal argument As String = "LAD", Optional ByVal ladderFile As String = Nothing)
         Environment.SetEnvironmentVariable("LL50A_DATA", Data)
         Dim ladder As String = Path.Combine(Data, "Ladder")
         Directory.CreateDirectory(ladder)
@@ -29,7 +29,7 @@ Public Class Editor
             File.Copy(f, Path.Combine(ladder, Path.GetFileName(f)))
         Next
         CloseMessageBoxes()
-        Host = New LL50AHost.Host(argument)
+        Host = New LL50AHost.Host(argument, ladderFile)
         Host.Show()
         For i As Integer = 1 To 200
             Application.DoEvents()
@@ -183,6 +183,17 @@ Public Class Editor
     ''' <summary>Clicks a menu item of the editor (its name in the designer)</summary>
     Public Sub Menu(ByVal name As String)
         DirectCast(Field(name), ToolStripMenuItem).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Opens a menu of the host (its name) and clicks one of its items, as the user does</summary>
+    Public Sub HostMenu(ByVal menuName As String, ByVal itemName As String)
+        Dim menu As ToolStripMenuItem = DirectCast(Host.MainMenuStrip.Items(menuName), ToolStripMenuItem)
+        menu.ShowDropDown()
+        Application.DoEvents()
+        Dim item As ToolStripItem = menu.DropDownItems(itemName)
+        menu.HideDropDown()
+        item.PerformClick()
         Application.DoEvents()
     End Sub
 
