@@ -679,9 +679,8 @@ NextRowColumn:
                 Dim xmlTable As LadderCommands = New LadderCommands()
                 If xmlTable.Load(ladderVer) Then
 
-                    ' Custom commands are added only for the communication DLL type or -1, and
-                    ' only when GetCompVer sets bkVer. Command files that fail to load are
-                    ' skipped.
+                    ' Custom commands are added for the communication DLL type or -1, or when
+                    ' GetCompVer sets bkVer. Command files that fail to load are skipped.
                     If (dllType = IL5A_Host.DLLType.TelComm Or dllType = -1) Or bkVer Then
                         Dim folderInfo As IL5A_Host.FolderInfo = New IL5A_Host.FolderInfo
                         Dim commandArry As List(Of String) = getCustomladdercommandList(folderInfo.CustomLadderFolder())
