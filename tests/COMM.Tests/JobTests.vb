@@ -32,13 +32,12 @@ Public Class JobTests
 
     <Fact>
     Public Sub Upload_ShowsTheProfileTheDeviceHolds()
-        Using ui As New UiDriver("upload")
+        Using ui As New UiDriver()
             Dim stored As L5ADeviceSheet = NewSheet(6)
             stored.GetBytes("stored.prf").CopyTo(ui.Device.Flash, 0)
             ui.Decline.Add(Text("MSG_E_ERR_CHECK_AREA"))  
 
             ui.ClickMenu("CommunicationMenu", "UploadToolStripMenuItem")
-            ui.Shot("upload_profileform")
 
             Assert.Contains(Text("MSG_I_UPLOAD_COMPLETE"), ui.Messages)
             Assert.Equal("stored.prf", ui.GetField(Of PRFStatus)("_prfstatus").FileName)
@@ -51,7 +50,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub Download_StoresTheOpenProfileInTheDevice()
-        Using ui As New UiDriver("download")
+        Using ui As New UiDriver()
             Dim sheet As L5ADeviceSheet = NewSheet(5)
             ui.Decline.Add(Text("MSG_E_ERR_CHECK_AREA"))
             ui.OpenProfile(sheet, "mine.prf")
@@ -66,7 +65,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub Compare_ReportsSameThenTheDifferenceMade()
-        Using ui As New UiDriver("compare")
+        Using ui As New UiDriver()
             Dim sheet As L5ADeviceSheet = NewSheet(4)
             ui.Decline.Add(Text("MSG_E_ERR_CHECK_AREA"))
             ui.OpenProfile(sheet, "cmp.prf")
@@ -83,8 +82,8 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub InitializeDevice_RefusesAWrongPassword_ThenRunsBehindTheCheck()
-        Using ui As New UiDriver("initialize")
+    Public Sub InitializeDevice_RefusesAWrongPassword_ThenRunsWithTheProgramsPassword()
+        Using ui As New UiDriver()
             Dim before() As Byte = NewSheet(3).GetBytes("old.prf")
             before.CopyTo(ui.Device.Flash, 0)
 
@@ -93,10 +92,11 @@ Public Class JobTests
             Assert.Equal({Text("MSG_Q_INITPROFILE"), Text("MSG_E_DIFF_PASSWORD")}, ui.Messages.ToArray())
             Assert.Equal(before, ui.Device.Flash)
 
-            ' What the program runs once the password check has passed.
+            ' The password MDIParent checks against (NEPTUNE_INITIALIZED_PASS).
+            ui.Password = "UTAdvanced_INIT"
             ui.Messages.Clear()
-            ui.CallMain("ShowCommunicatinDialog", CommunicationDialog.CommunicationDialogType.InitializedProfile)
-            Assert.Equal({Text("MSG_I_INITIALIZED_COMPLETE")}, ui.Messages.ToArray())
+            ui.ClickMenu("CommunicationMenu", "MyDataInitToolStripMenuItem")
+            Assert.Equal({Text("MSG_Q_INITPROFILE"), Text("MSG_I_INITIALIZED_COMPLETE")}, ui.Messages.ToArray())
             Assert.Equal(8UI, BitConverter.ToUInt32(ui.Device.Flash, DeviceServer.SHEET_ADDRESS + 4))
             Assert.Equal(0US, ui.Device.Bank(204))   ' tool stop released
         End Using
@@ -104,7 +104,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub ConnectionForm_UploadsModbusMasterAndSlaves()
-        Using ui As New UiDriver("modbus")
+        Using ui As New UiDriver()
             ' CTLMD is kept only for the models MDIParent lists (UT35A ...), not for a UT55A.
             ui.Device.Bank(201) = 1
             ui.Device.Bank(DeviceServer.SLAVE_MODEL + 2) = Connection.Models.UT35A
@@ -119,10 +119,8 @@ Public Class JobTests
                         master = form.ConnectionInfo
                         CType(f.Controls.Find("ButtonUploadMaster", True)(0), Button).PerformClick()
                         master = form.ConnectionInfo
-                        ui.Shot("modbus_master")
                         CType(f.Controls.Find("ButtonUploadSlave", True)(0), Button).PerformClick()
                         slaves = form.ConnectionInfo
-                        ui.Shot("modbus_slaves")
                         f.Close()
                     End If
                 End Sub

@@ -9,7 +9,6 @@ Imports Xunit
 ''' 127.0.0.1, with PRFLCNFGSettings.xml pointing there, and acts as the user while modal windows
 ''' run: presses the execute button of the communication dialog once it is ready, answers message
 ''' boxes with their first button (recording their text), types into the password dialog.
-''' Screenshots go to $COMM_SHOTS when it is set.
 ''' </summary>
 Friend Class UiDriver
     Implements IDisposable
@@ -30,8 +29,7 @@ Friend Class UiDriver
     Private ReadOnly _pressed As New HashSet(Of Form)
     Private _busy As Boolean
 
-    Public Sub New(ByVal job As String)
-        _job = job
+    Public Sub New()
         ' The program reads its Table folder next to the running executable (the test runner).
         Dim target As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Table")
         Directory.CreateDirectory(target)
@@ -62,8 +60,6 @@ Friend Class UiDriver
         AddHandler _timer.Tick, AddressOf Tick
         _timer.Start()
     End Sub
-
-    Private ReadOnly _job As String
 
     ''' <summary>Opens a menu (so its items are enabled as the program decides) and clicks an item.</summary>
     Public Sub ClickMenu(ByVal menuName As String, ByVal itemName As String)
@@ -110,20 +106,17 @@ Friend Class UiDriver
                 If f.GetType().Name = "MessageBoxForm" Then
                     Dim text As String = CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
                     Messages.Add(text)
-                    Shot(_job & "_message" & Messages.Count.ToString())
                     Dim buttons() As Button = CType(f.GetType().GetField("buttons", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Button())
                     buttons(If(Decline.Contains(text), buttons.Count(Function(b) b IsNot Nothing) - 1, 0)).PerformClick()
                 ElseIf TypeOf f Is CommunicationDialog AndAlso Not _pressed.Contains(f) Then
                     Dim exec As Button = CType(f.Controls.Find("ButtonExec", True)(0), Button)
                     If exec.Enabled Then
                         _pressed.Add(f)
-                        Shot(_job & "_dialog")
                         exec.PerformClick()
                     End If
                 ElseIf TypeOf f Is PasswordDialog AndAlso Not _pressed.Contains(f) AndAlso f.Visible Then
                     _pressed.Add(f)
                     f.Controls.Find("TextBoxPassword", True)(0).Text = Password
-                    Shot(_job & "_password")
                     ' Posted: a refused password shows a message box inside the click, and the timer
                     ' does not tick while its own handler runs.
                     Dim ok As Button = CType(f.Controls.Find("OK_Button", True)(0), Button)
@@ -151,17 +144,6 @@ Friend Class UiDriver
                                                   End Try
                                               End Sub))
         End If
-    End Sub
-
-    ''' <summary>Screenshot of the whole (virtual) screen, when $COMM_SHOTS names a folder.</summary>
-    Public Sub Shot(ByVal name As String)
-        Dim folder As String = Environment.GetEnvironmentVariable("COMM_SHOTS")
-        If String.IsNullOrEmpty(folder) Then Return
-        Application.DoEvents()
-        Directory.CreateDirectory(folder)
-        Using p As Process = Process.Start(New ProcessStartInfo("import", "-window root " & Path.Combine(folder, name & ".png")) With {.UseShellExecute = False})
-            p.WaitForExit(10000)
-        End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
