@@ -33,7 +33,7 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing
             If container IsNot Nothing Then container.Add(Me)
         End Sub
 
-        ''' <summary>The form printed by Print().</summary>
+        ''' <summary>The form the component belongs to.</summary>
         Public Property Form As Form
         Public Property DocumentName As String = "document"
         Public Property PrintAction As PrintAction = PrintAction.PrintToPrinter
@@ -50,10 +50,6 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing
                 _printerSettings = value
             End Set
         End Property
-
-        Public Sub Print()
-            Print(Form, PrintOption.FullWindow)
-        End Sub
 
         ''' <summary>Prints the image of the form, the whole window or its client area.</summary>
         Public Sub Print(ByVal printForm As Form, ByVal printFormOption As PrintOption)

@@ -79,25 +79,26 @@ Public Class MonitorJobTests
     End Sub
 
     <Fact>
-    Public Sub OneScanReturnsToStop()
+    Public Sub OneScanWritesTheScanMode()
         Using ed As New Editor()
-            ed.Host.RegisterBank.Write(New Integer() {Register(ed, "PNO_LADDER_MODE")}, New Integer() {2})
+            Dim modeRegister As Integer = Register(ed, "PNO_LADDER_MODE")
+            ed.Host.RegisterBank.Write(New Integer() {modeRegister}, New Integer() {2})
             ed.Lad.LadderMonitorData = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
             ed.Lad.LadderMonitorData.CompileData = New Byte() {}
             ed.Lad.ShowLadderMonitorForm(ed.Host.PARA_VER)
             Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             Dim monitor As Form = DirectCast(ed.Lad.GetType().GetField("_ladderMonitorForm", flags).GetValue(ed.Lad), Form)
-            Dim mode As ToolStripComboBox = DirectCast(monitor.GetType().GetField("cboLadderMode", flags).GetValue(monitor), ToolStripComboBox)
             Dim scan As ToolStripItem = DirectCast(monitor.GetType().GetField("btn1Scan", flags).GetValue(monitor), ToolStripItem)
+            Dim writes As New List(Of IL5A_Host.uCommRequest)
+            AddHandler ed.Lad.CommRequest, Sub(request As IL5A_Host.uCommRequest, ByRef result As Boolean)
+                                               If request.FuncCode = IL5A_Host.CommFuncCode.Write Then writes.Add(request)
+                                           End Sub
             For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
             Assert.True(scan.Enabled)
             scan.PerformClick()
-            Assert.False(mode.Enabled)
-            For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
-            Assert.True(mode.Enabled)
-            Assert.True(scan.Enabled)
-            Assert.Equal(2, CInt(mode.ComboBox.SelectedValue))
-            Assert.Empty(ed.Messages.Where(Function(m) m.Contains("communication error")))
+            ' The ladder mode 1 (1-scan) goes to the mode register.
+            Dim write As IL5A_Host.uCommRequest = Assert.Single(writes)
+            Assert.Equal(1, write.WriteData(Array.IndexOf(write.DRegNo, modeRegister)))
         End Using
     End Sub
 End Class

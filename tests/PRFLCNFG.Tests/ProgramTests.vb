@@ -40,15 +40,8 @@ Public Class ProgramTests
                         main.FileMenu.ShowDropDown()
                     End Sub)
         Thread.Sleep(300)
-        Dim state As String = CStr(main.Invoke(Function()
-                                                   Dim s As String = main.ExitToolStripMenuItem.Enabled & " " & If(main.ActiveMdiChild Is Nothing, "-", main.ActiveMdiChild.Name)
-                                                   main.ExitToolStripMenuItem.PerformClick()
-                                                   Return s
-                                               End Function))
-        Console.WriteLine("EXIT " & state)
-        Dim ended As Boolean = ui.Join(30000)
-        If Not ended Then Console.WriteLine("OPEN: " & String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Text)))
-        Assert.True(ended, "the program did not end after Exit")
+        main.Invoke(Sub() main.ExitToolStripMenuItem.PerformClick())
+        Assert.True(ui.Join(30000), "the program did not end after Exit")
         Assert.Null(failure)
     End Sub
 End Class
