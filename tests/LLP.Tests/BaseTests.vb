@@ -70,8 +70,8 @@ Public Class BaseTests
         Assert.Equal(0, type)
         Assert.True(_llp.PAR_GetSelectionName(pno, 2, item, disp))
         Assert.Equal("CAS", item)
-        Assert.Equal("'Single-loop control'@'Cascade control'@'Cascade control 2'@'Dual-loop control'", disp)
-        Assert.False(_llp.PAR_GetSelectionName(pno, 5, item, disp))
+        Assert.Equal("'Single-loop control'@'Cascade control'@'Cascade control 2'@'Dual-loop control'@'Cascade control, PV feed-forward'", disp)
+        Assert.False(_llp.PAR_GetSelectionName(pno, 6, item, disp))
         Assert.False(_llp.PAR_GetParameterNoByName("PNO_NO_SUCH_KEY", pno))
 
         Assert.True(_llp.PAR_GetParameterNoByName("PNO_SEG_TSP", pno))

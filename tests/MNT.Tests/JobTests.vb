@@ -21,6 +21,7 @@ Public Class JobTests
     Private Const PV_L1 As Integer = 2003, CSP_L1 As Integer = 2004, OUT_L1 As Integer = 2005, A_M_L1 As Integer = 2101, AT_L1 As Integer = 2102
     Private Const S_R As Integer = 2103, R_L_L1 As Integer = 2105, A1_L1 As Integer = 4002, PV_RH_L1 As Integer = 5201, PV_DP_L1 As Integer = 5203, CTLMD As Integer = 5101, AL1_SEL_L1 As Integer = 4001
     Private Const SPNO_L1 As Integer = 2301, PIDNO_L1 As Integer = 2302, PV_UNI_L1 As Integer = 5204
+    Private Const C_A_M As Integer = 2104, OUT_L2 As Integer = 2008, PIDNO_L2 As Integer = 2303
 
     Public Sub New()
         Environment.SetEnvironmentVariable("LL50A_DATA", _data)
@@ -41,12 +42,12 @@ Public Class JobTests
         End Try
     End Sub
 
-    ''' <summary>Starts the host with a controller holding PV 123.4 C, SP 150.0 C (one decimal place), OUT 45.6 % and returns the monitor once shown.</summary>
-    Private Function Start(ByVal argument As String) As RegisterTuning
+    ''' <summary>Starts the host with a controller holding PV 123.4 C, SP 150.0 C (one decimal place), OUT 45.6 % (single-loop control unless another control mode is given) and returns the monitor once shown.</summary>
+    Private Function Start(ByVal argument As String, Optional ByVal controlMode As Integer = 1) As RegisterTuning
         _host = New LL50AHost.Host(argument)
         Dim bank As LL50ADevice.RegisterBank = _host.RegisterBank
         bank(PV_L1) = 1234 : bank(CSP_L1) = 1500 : bank(OUT_L1) = 456
-        bank(PV_RH_L1) = 2000 : bank(PV_DP_L1) = 1 : bank(CTLMD) = 1 : bank(R_L_L1) = 1 : bank(SPNO_L1) = 1 : bank(PIDNO_L1) = 1 : bank(PV_UNI_L1) = 1
+        bank(PV_RH_L1) = 2000 : bank(PV_DP_L1) = 1 : bank(CTLMD) = controlMode : bank(R_L_L1) = 1 : bank(SPNO_L1) = 1 : bank(PIDNO_L1) = 1 : bank(PIDNO_L2) = 1 : bank(PV_UNI_L1) = 1
         _host.Show()
         Dim monitor As RegisterTuning = Nothing
         Pump(5, Function()
@@ -334,5 +335,22 @@ Public Class JobTests
         End Using
         Assert.Equal(5, other.MonitorSetting.TuningSetting.Standard.SamplingInterval)
         Assert.Equal("PNO_A1_L1", other.MonitorSetting.TuningSetting.Standard.RegisterKeyName(5))
+    End Sub
+
+    <Fact>
+    Public Sub TuningMonitorRunsInCascadeControl()
+        Dim monitor As RegisterTuning = Start("TUNING", IL5A_Host.ControlMode.CTLMD_CS_PV_FF_CLOSE)
+        _host.RegisterBank(OUT_L2) = 321
+        Dim out As Label = Find(Of Label)(monitor, "LabelLoopOut1Value")
+        Assert.True(Pump(5, Function() out.Text = "32.1"), out.Text)
+        Assert.Equal("123.4", Find(Of Label)(monitor, "LabelLoopPVValue").Text)
+        Assert.Equal("150.0", Find(Of Label)(monitor, "LabelLoopSPValue").Text)
+        Assert.Equal("CAS-FF", Find(Of Label)(monitor, "LabelContModeValue").Text)
+
+        Dim cam As ComboBox = Find(Of ComboBox)(monitor, "ComboboxCAM")
+        Choose(cam, "MAN")
+        Assert.True(Pump(2, Function() _host.RegisterBank(C_A_M) = 2))
+        Assert.True(Pump(4, Function() cam.Enabled))
+        Assert.Equal("MAN", cam.Text)
     End Sub
 End Class
