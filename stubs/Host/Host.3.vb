@@ -100,19 +100,20 @@ Partial Public Class Host
 #Region "Register list (drag source)"
     ''' <summary>
     ''' A tree of the D registers (D number = register address + 1) and I relays docked at the left;
-    ''' an item dragged onto the parameter grid carries its IL5A_Host.DRegisterInfo.
+    ''' an item dragged onto the parameter grid (or the monitor's grid) carries its
+    ''' IL5A_Host.DRegisterInfo with the RegisterEnabledBit the receiving window accepts.
     ''' </summary>
-    Private Sub ShowRegisterTree()
+    Private Sub ShowRegisterTree(Optional ByVal enabledBits As Integer = IL5A_Host.RegisterEnabledBit.Monitor Or IL5A_Host.RegisterEnabledBit.APPRegisterEnabledBit)
         If _registerTree IsNot Nothing Then Return
         _registerTree = New TreeView With {.Name = "RegisterTree", .Dock = DockStyle.Left, .Width = 220, .HideSelection = False}
         Dim dregs As TreeNode = _registerTree.Nodes.Add("D register")
         Dim relays As TreeNode = _registerTree.Nodes.Add("I relay")
         For Each item As IL5A_Host.NeptuneResource.Item In GetALLRegister(PARA_VER).Items
             If item.DRegisterAddress <> -1 Then
-                dregs.Nodes.Add(New TreeNode(String.Format("D{0:0000} {1} {2}", item.DRegisterAddress + 1, item.Mark, item.Name)) With {.Tag = RegisterInfo(item, True)})
+                dregs.Nodes.Add(New TreeNode(String.Format("D{0:0000} {1} {2}", item.DRegisterAddress + 1, item.Mark, item.Name)) With {.Tag = RegisterInfo(item, True, enabledBits)})
             End If
             If item.IRelayAddress <> -1 Then
-                relays.Nodes.Add(New TreeNode(String.Format("I{0:0000} {1} {2}", item.IRelayAddress, item.Mark, item.Name)) With {.Tag = RegisterInfo(item, False)})
+                relays.Nodes.Add(New TreeNode(String.Format("I{0:0000} {1} {2}", item.IRelayAddress, item.Mark, item.Name)) With {.Tag = RegisterInfo(item, False, enabledBits)})
             End If
         Next
         _registerTree.ExpandAll()
@@ -123,10 +124,10 @@ Partial Public Class Host
         Controls.Add(_registerTree)
     End Sub
 
-    Private Shared Function RegisterInfo(ByVal item As IL5A_Host.NeptuneResource.Item, ByVal fromDRegTree As Boolean) As IL5A_Host.DRegisterInfo
+    Private Shared Function RegisterInfo(ByVal item As IL5A_Host.NeptuneResource.Item, ByVal fromDRegTree As Boolean, ByVal enabledBits As Integer) As IL5A_Host.DRegisterInfo
         Return New IL5A_Host.DRegisterInfo With {.KeyName = item.KeyName, .pNo = item.pNo, .DRegNo = item.DRegisterAddress, .sDRegMark = item.Mark,
                                                  .sDRegName = item.Name, .IRelayFlg = Not fromDRegTree, .fromDRegTree = fromDRegTree,
-                                                 .RegisterEnabledBit = IL5A_Host.RegisterEnabledBit.Monitor Or IL5A_Host.RegisterEnabledBit.APPRegisterEnabledBit}
+                                                 .RegisterEnabledBit = enabledBits}
     End Function
 #End Region
 

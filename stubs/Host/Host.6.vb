@@ -4,6 +4,11 @@ Partial Public Class Host
 
     Private _registerMenuChecked As Boolean
 
+    ''' <summary>The monitors take registers dragged from the host's register list (the bit 006's grid accepts, RegisterTuning.2.vb DragOver).</summary>
+    Private Sub Host_LoadMonitorRegisterTree(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        If _target = "TUNING" OrElse _target = "REGISTER" Then ShowRegisterTree(IL5A_Host.RegisterEnabledBit.Monitor Or IL5A_Host.RegisterEnabledBit.LadderLD)
+    End Sub
+
     ''' <summary>Fills each entry (by its KeyName) with the table's number, mark, names, type, decimal point and selections.</summary>
     Public Sub Set_TS_PARAMETER_TABLEs(ByRef _Parameter() As IL5A_Host.TS_PARAMETER_TABLE, ByVal DLLVersion As String, ByVal IsNoLimit As Boolean) Implements IL5A_Host.Set_TS_PARAMETER_TABLEs
         If _Parameter Is Nothing Then Return

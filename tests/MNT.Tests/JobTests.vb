@@ -84,13 +84,11 @@ Public Class JobTests
         Run(combo, "OnSelectionChangeCommitted", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Drops a register of the table (by key) on a cell of the register monitor, as dragged from the register list.</summary>
+    ''' <summary>Drops a register (by key) on a cell of the register monitor, as the host's register list gives it when dragged (its D register item).</summary>
     Private Sub DropRegister(ByVal monitor As RegisterTuning, ByVal key As String, ByVal column As Integer, ByVal row As Integer)
         Dim grid As DataGridView = Find(Of DataGridView)(monitor, "DataGridView_Kahen")
-        Dim pno As Integer
-        _host.PAR_GetParameterNoByName(key, pno, _host.PARA_VER)
-        Dim info As IL5A_Host.DRegisterInfo = _host.DRegInfo(pno)
-        info.RegisterEnabledBit = IL5A_Host.RegisterEnabledBit.LadderLD
+        Dim list As TreeView = Find(Of TreeView)(_host, "RegisterTree")
+        Dim info As IL5A_Host.DRegisterInfo = list.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) DirectCast(n.Tag, IL5A_Host.DRegisterInfo)).Single(Function(d) d.KeyName = key)
         Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(column, row, False)
         Dim pt As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.Left + 4, cell.Top + 4))
         Dim e As New DragEventArgs(New DataObject(GetType(IL5A_Host.DRegisterInfo).FullName, info), 0, pt.X, pt.Y, DragDropEffects.Copy, DragDropEffects.None)
