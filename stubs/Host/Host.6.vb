@@ -9,6 +9,44 @@ Partial Public Class Host
         If _target = "TUNING" OrElse _target = "REGISTER" Then ShowRegisterTree(IL5A_Host.RegisterEnabledBit.Monitor Or IL5A_Host.RegisterEnabledBit.LadderLD)
     End Sub
 
+#Region "Monitor settings (sampling interval, registers, trend colours), kept in MonitorSetting.xml"
+    Private ReadOnly Property MonitorSettingFile As String
+        Get
+            Return IO.Path.Combine(_folderInfo.CommonAppDataFolder, "MonitorSetting.xml")
+        End Get
+    End Property
+
+    ''' <summary>Writes &lt;MNT&gt; holding the plug-in's MonitorSetting (IXmlSerializable.WriteXml); SaveProperty calls it.</summary>
+    Private Sub SaveMonitorSettings()
+        Using writer As Xml.XmlWriter = Xml.XmlWriter.Create(MonitorSettingFile, New Xml.XmlWriterSettings With {.Indent = True})
+            writer.WriteStartElement("MNT")
+            _mnt.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The monitor refuses a close by its MDI parent (CloseReason.MdiFormClosing): it is closed on
+    ''' its own first (saving its settings), and the host stays open while the user keeps it open.
+    ''' </summary>
+    Private Sub Host_CloseMonitorFirst(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If _mnt Is Nothing OrElse Not _mnt.IsExecute Then Return
+        For Each child As Form In MdiChildren
+            child.Close()
+        Next
+        e.Cancel = _mnt.IsExecute
+    End Sub
+
+    ''' <summary>Reads the settings SaveMonitorSettings wrote into the plug-in (IXmlSerializable.ReadXml) before the monitor opens.</summary>
+    Private Sub ReadMonitorSettings()
+        If Not IO.File.Exists(MonitorSettingFile) Then Return
+        Using reader As Xml.XmlReader = Xml.XmlReader.Create(MonitorSettingFile)
+            reader.MoveToContent()
+            _mnt.ReadXml(reader)
+        End Using
+    End Sub
+#End Region
+
     ''' <summary>Fills each entry (by its KeyName) with the table's number, mark, names, type, decimal point and selections.</summary>
     Public Sub Set_TS_PARAMETER_TABLEs(ByRef _Parameter() As IL5A_Host.TS_PARAMETER_TABLE, ByVal DLLVersion As String, ByVal IsNoLimit As Boolean) Implements IL5A_Host.Set_TS_PARAMETER_TABLEs
         If _Parameter Is Nothing Then Return

@@ -219,6 +219,7 @@ Partial Public Class Host
                 Dim settings As New IL5A_MNT.MonitorSettings
                 settings.Initialize()
                 _mnt.MonitorSetting = settings
+                ReadMonitorSettings()
                 _mnt.USE_PARA_VER = PARA_VER
                 _mnt.SYS_MODEL = _dataSystem.SYSCODE_STD.SYS_MODEL.ToString()
                 _mnt.MSCode1 = _dataSystem.SYSCODE_STD.SYS_MODEL.ToString()
@@ -752,11 +753,12 @@ Partial Public Class Host
         End Set
     End Property
 
-    ''' <summary>Saves the host's settings (shown windows) to Host.settings.xml in the data folder</summary>
+    ''' <summary>Saves the host's settings (shown windows) to Host.settings.xml in the data folder, and the monitor's settings</summary>
     Public Sub SaveProperty() Implements IL5A_Host.SaveProperty
         Dim settings As New XElement("HostSettings", New XAttribute("PARA_VER", PARA_VER),
             From w In _visibleWindows Select New XElement("Window", New XAttribute("Type", w.Key.ToString()), New XAttribute("Visible", w.Value)))
         settings.Save(IO.Path.Combine(_folderInfo.CommonAppDataFolder, "Host.settings.xml"))
+        If _mnt IsNot Nothing Then SaveMonitorSettings()
     End Sub
 #End Region
 

@@ -299,9 +299,10 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub SamplingIntervalAndRegistersAreKeptInTheMonitorSettings()
+    Public Sub SamplingIntervalRegistersAndColoursAreKeptAcrossARestart()
         Dim monitor As RegisterTuning = Start("TUNING")
         DropRegister(monitor, "PNO_A1_L1", 2, 1)
+        Find(Of TrendData)(monitor, "TrendData1").TrendColor = Drawing.Color.Red
         Dim status As StatusStripMonitor = Find(Of StatusStripMonitor)(monitor, "StatusStripMonitor1")
         Using dialog As Timer = OnModal(Of StatusStripMonitor.SMPDialog)(Function(d) True,
                                    Sub(d)
@@ -311,28 +312,16 @@ Public Class JobTests
             status.ShowSamplingDialog()
         End Using
         Assert.Equal(5, status.CommunicationInterval)
+        ' the host's Exit: the monitor closes first (its settings go to the host's file), then the host
         Using boxes As Timer = AnswerMessageBoxes("No")
-            monitor.Close()
-            Assert.True(Pump(3, Function() monitor.IsDisposed OrElse Not monitor.Visible))
+            MenuItem(monitor, "ExitToolStripMenuItem").PerformClick()
+            Assert.True(Pump(3, Function() _host.IsDisposed))
         End Using
-        Dim setting As IL5A_MNT.MonitorSettings = Plugin().MonitorSetting
-        Assert.Equal(5, setting.TuningSetting.Standard.SamplingInterval)
-        Assert.Equal("PNO_A1_L1", setting.TuningSetting.Standard.RegisterKeyName(5))
 
-        ' kept through the plug-in's XML (the host's settings)
-        Dim xml As New Text.StringBuilder
-        Using writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(xml)
-            writer.WriteStartElement("Monitor")
-            Plugin().WriteXml(writer)
-            writer.WriteEndElement()
-        End Using
-        Dim other As New Base
-        Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New StringReader(xml.ToString()))
-            reader.MoveToContent()
-            other.ReadXml(reader)
-        End Using
-        Assert.Equal(5, other.MonitorSetting.TuningSetting.Standard.SamplingInterval)
-        Assert.Equal("PNO_A1_L1", other.MonitorSetting.TuningSetting.Standard.RegisterKeyName(5))
+        monitor = Start("TUNING")
+        Assert.Equal(5, Find(Of StatusStripMonitor)(monitor, "StatusStripMonitor1").CommunicationInterval)
+        Assert.Equal("A1", Find(Of DataGridView)(monitor, "DataGridView_Kahen")(2, 1).Value)
+        Assert.Equal(Drawing.Color.Red.ToArgb(), Find(Of TrendData)(monitor, "TrendData1").TrendColor.ToArgb())
     End Sub
 
     <Fact>
