@@ -21,6 +21,7 @@ Public Class JobTests
     Private Const PV_L1 As Integer = 2003, CSP_L1 As Integer = 2004, OUT_L1 As Integer = 2005, A_M_L1 As Integer = 2101, AT_L1 As Integer = 2102
     Private Const S_R As Integer = 2103, R_L_L1 As Integer = 2105, A1_L1 As Integer = 4002, PV_RH_L1 As Integer = 5201, PV_DP_L1 As Integer = 5203, CTLMD As Integer = 5101, AL1_SEL_L1 As Integer = 4001
     Private Const SPNO_L1 As Integer = 2301, PIDNO_L1 As Integer = 2302, PV_UNI_L1 As Integer = 5204
+    Private Const C_A_M As Integer = 2104, OUT_L2 As Integer = 2008, PIDNO_L2 As Integer = 2303
 
     Public Sub New()
         Environment.SetEnvironmentVariable("LL50A_DATA", _data)
@@ -41,12 +42,12 @@ Public Class JobTests
         End Try
     End Sub
 
-    ''' <summary>Starts the host with a controller holding PV 123.4 C, SP 150.0 C (one decimal place), OUT 45.6 % and returns the monitor once shown.</summary>
-    Private Function Start(ByVal argument As String) As RegisterTuning
+    ''' <summary>Starts the host with a controller holding PV 123.4 C, SP 150.0 C (one decimal place), OUT 45.6 % (single-loop control unless another control mode is given) and returns the monitor once shown.</summary>
+    Private Function Start(ByVal argument As String, Optional ByVal controlMode As Integer = 1) As RegisterTuning
         _host = New LL50AHost.Host(argument)
         Dim bank As LL50ADevice.RegisterBank = _host.RegisterBank
         bank(PV_L1) = 1234 : bank(CSP_L1) = 1500 : bank(OUT_L1) = 456
-        bank(PV_RH_L1) = 2000 : bank(PV_DP_L1) = 1 : bank(CTLMD) = 1 : bank(R_L_L1) = 1 : bank(SPNO_L1) = 1 : bank(PIDNO_L1) = 1 : bank(PV_UNI_L1) = 1
+        bank(PV_RH_L1) = 2000 : bank(PV_DP_L1) = 1 : bank(CTLMD) = controlMode : bank(R_L_L1) = 1 : bank(SPNO_L1) = 1 : bank(PIDNO_L1) = 1 : bank(PIDNO_L2) = 1 : bank(PV_UNI_L1) = 1
         _host.Show()
         Dim monitor As RegisterTuning = Nothing
         Pump(5, Function()
@@ -83,13 +84,11 @@ Public Class JobTests
         Run(combo, "OnSelectionChangeCommitted", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Drops a register of the table (by key) on a cell of the register monitor, as dragged from the register list.</summary>
+    ''' <summary>Drops a register (by key) on a cell of the register monitor, as the host's register list gives it when dragged (its D register item).</summary>
     Private Sub DropRegister(ByVal monitor As RegisterTuning, ByVal key As String, ByVal column As Integer, ByVal row As Integer)
         Dim grid As DataGridView = Find(Of DataGridView)(monitor, "DataGridView_Kahen")
-        Dim pno As Integer
-        _host.PAR_GetParameterNoByName(key, pno, _host.PARA_VER)
-        Dim info As IL5A_Host.DRegisterInfo = _host.DRegInfo(pno)
-        info.RegisterEnabledBit = IL5A_Host.RegisterEnabledBit.LadderLD
+        Dim list As TreeView = Find(Of TreeView)(_host, "RegisterTree")
+        Dim info As IL5A_Host.DRegisterInfo = list.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) DirectCast(n.Tag, IL5A_Host.DRegisterInfo)).Single(Function(d) d.KeyName = key)
         Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(column, row, False)
         Dim pt As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.Left + 4, cell.Top + 4))
         Dim e As New DragEventArgs(New DataObject(GetType(IL5A_Host.DRegisterInfo).FullName, info), 0, pt.X, pt.Y, DragDropEffects.Copy, DragDropEffects.None)
@@ -300,9 +299,10 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub SamplingIntervalAndRegistersAreKeptInTheMonitorSettings()
+    Public Sub SamplingIntervalRegistersAndColoursAreKeptAcrossARestart()
         Dim monitor As RegisterTuning = Start("TUNING")
         DropRegister(monitor, "PNO_A1_L1", 2, 1)
+        Find(Of TrendData)(monitor, "TrendData1").TrendColor = Drawing.Color.Red
         Dim status As StatusStripMonitor = Find(Of StatusStripMonitor)(monitor, "StatusStripMonitor1")
         Using dialog As Timer = OnModal(Of StatusStripMonitor.SMPDialog)(Function(d) True,
                                    Sub(d)
@@ -312,27 +312,59 @@ Public Class JobTests
             status.ShowSamplingDialog()
         End Using
         Assert.Equal(5, status.CommunicationInterval)
+        ' the host's Exit: the monitor closes first (its settings go to the host's file), then the host
         Using boxes As Timer = AnswerMessageBoxes("No")
-            monitor.Close()
-            Assert.True(Pump(3, Function() monitor.IsDisposed OrElse Not monitor.Visible))
+            MenuItem(monitor, "ExitToolStripMenuItem").PerformClick()
+            Assert.True(Pump(3, Function() _host.IsDisposed))
         End Using
-        Dim setting As IL5A_MNT.MonitorSettings = Plugin().MonitorSetting
-        Assert.Equal(5, setting.TuningSetting.Standard.SamplingInterval)
-        Assert.Equal("PNO_A1_L1", setting.TuningSetting.Standard.RegisterKeyName(5))
 
-        ' kept through the plug-in's XML (the host's settings)
-        Dim xml As New Text.StringBuilder
-        Using writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(xml)
-            writer.WriteStartElement("Monitor")
-            Plugin().WriteXml(writer)
-            writer.WriteEndElement()
+        monitor = Start("TUNING")
+        Assert.Equal(5, Find(Of StatusStripMonitor)(monitor, "StatusStripMonitor1").CommunicationInterval)
+        Assert.Equal("A1", Find(Of DataGridView)(monitor, "DataGridView_Kahen")(2, 1).Value)
+        Assert.Equal(Drawing.Color.Red.ToArgb(), Find(Of TrendData)(monitor, "TrendData1").TrendColor.ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub TuningMonitorRunsInCascadeControl()
+        Dim monitor As RegisterTuning = Start("TUNING", IL5A_Host.ControlMode.CTLMD_CS_PV_FF_CLOSE)
+        _host.RegisterBank(OUT_L2) = 321
+        Dim out As Label = Find(Of Label)(monitor, "LabelLoopOut1Value")
+        Assert.True(Pump(5, Function() out.Text = "32.1"), out.Text)
+        Assert.Equal("123.4", Find(Of Label)(monitor, "LabelLoopPVValue").Text)
+        Assert.Equal("150.0", Find(Of Label)(monitor, "LabelLoopSPValue").Text)
+        Assert.Equal("CAS-FF", Find(Of Label)(monitor, "LabelContModeValue").Text)
+
+        Dim cam As ComboBox = Find(Of ComboBox)(monitor, "ComboboxCAM")
+        Choose(cam, "MAN")
+        Assert.True(Pump(2, Function() _host.RegisterBank(C_A_M) = 2))
+        Assert.True(Pump(4, Function() cam.Enabled))
+        Assert.Equal("MAN", cam.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ParameterTableImportFromTheHostMenuIsRefusedWithItsReason()
+        Start("REGISTER")
+        Dim noHash As String = Path.Combine(_data, "UT5xPAR19901.dll")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UT5xPAR10401.dll"), noHash)
+        ' the user picks the file in the open dialog, then reads the message box
+        Using user As New Timer With {.Interval = 100}
+            AddHandler user.Tick, Sub()
+                                      For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                          Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                          If text IsNot Nothing Then
+                                              _messages.Add(CStr(text.GetValue(f)))
+                                              f.Close()
+                                          ElseIf f.GetType().Name = "DialogForm" Then
+                                              Dim dialog As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                                              DirectCast(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), ComboBox).Text = noHash
+                                              DirectCast(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Button).PerformClick()
+                                          End If
+                                      Next
+                                  End Sub
+            user.Start()
+            DirectCast(_host.MainMenuStrip.Items("ToolsMenu"), ToolStripMenuItem).DropDownItems("ImportParameterTableMenuItem").PerformClick()
         End Using
-        Dim other As New Base
-        Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New StringReader(xml.ToString()))
-            reader.MoveToContent()
-            other.ReadXml(reader)
-        End Using
-        Assert.Equal(5, other.MonitorSetting.TuningSetting.Standard.SamplingInterval)
-        Assert.Equal("PNO_A1_L1", other.MonitorSetting.TuningSetting.Standard.RegisterKeyName(5))
+        Assert.StartsWith(noHash & ": not imported (BAD_HASH_VALUE)", _messages.Single())
+        Assert.EndsWith("Versions: " & String.Join(", ", jp.co.welbetor.[is].LL50A.L5A_LLP.Decrela.NPTPAR_LIST_UT5x), _messages.Single())
     End Sub
 End Class
