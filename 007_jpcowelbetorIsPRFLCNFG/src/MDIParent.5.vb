@@ -628,8 +628,8 @@ Partial Public Class MDIParent
                     ' マスタはマスタ形式での受信になるのでマスタデータ化
                     masterConnectionInfo = New ConnectionInfo()
                     masterConnectionInfo.ModbusMaster = _communicationDialog.ModbusMaster
-                    ' Models not in the list get CTLMD reset to None; None and the listed models
-                    ' keep the uploaded value.
+                    ' The listed models (None and those with a single control mode) get CTLMD reset
+                    ' to None; the others keep the uploaded value.
                     If Upload_ModbusException(masterConnectionInfo.ModbusMaster.MasterInfo.Model) Then
                         masterConnectionInfo.ModbusMaster.MasterInfo.CTLMD = Connection.CTLMDs.None
                     End If
@@ -755,7 +755,7 @@ Partial Public Class MDIParent
                                                 , Connection.Models.UM33A _
                                                 , Connection.Models.UP32A _
                                                 , Connection.Models.UT32D}
-        Return Not modelList.Contains(model)
+        Return modelList.Contains(model)
     End Function
 
 

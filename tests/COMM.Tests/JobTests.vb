@@ -105,7 +105,8 @@ Public Class JobTests
     <Fact>
     Public Sub ConnectionForm_UploadsModbusMasterAndSlaves()
         Using ui As New UiDriver("modbus")
-            ' CTLMD is kept only for the models MDIParent lists (UT35A ...), not for a UT55A.
+            ' The uploaded CTLMD is kept for a model with a choice (UT55A: cascade), reset for the
+            ' single-mode models MDIParent lists (UT35A ...).
             ui.Device.Bank(201) = 1
             ui.Device.Bank(DeviceServer.SLAVE_MODEL + 2) = Connection.Models.UT35A
             ui.Device.Bank(DeviceServer.SLAVE_CTLMD + 2) = 2
@@ -132,10 +133,10 @@ Public Class JobTests
             Assert.Null(ui.Failure)
             Assert.NotNull(slaves)
             Assert.Equal(Connection.Models.UT55A, master.ModbusMaster.MasterInfo.Model)
-            Assert.Equal(Connection.CTLMDs.None, master.ModbusMaster.MasterInfo.CTLMD)
+            Assert.Equal(Connection.CTLMDs.CAS, master.ModbusMaster.MasterInfo.CTLMD)
             Assert.Equal(Connection.Models.UT35A, slaves.ModbusSlave.SlaveInfo(0).Model)
             Assert.Equal(2, slaves.ModbusSlave.SlaveInfo(0).Address)
-            Assert.Equal(Connection.CTLMDs.LP2, slaves.ModbusSlave.SlaveInfo(0).CTLMD)
+            Assert.Equal(Connection.CTLMDs.None, slaves.ModbusSlave.SlaveInfo(0).CTLMD)
             Assert.Equal(Connection.Models.UT55A, slaves.ModbusSlave.SlaveInfo(18).Model)
             Assert.Equal(20, slaves.ModbusSlave.SlaveInfo(18).Address)
             Assert.Equal(Connection.Models.None, slaves.ModbusSlave.SlaveInfo(1).Model)
