@@ -103,6 +103,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub InitializeDevice_OlderBoard_GetsTheEmptySheet_UploadFindsNoProfile()
+        Using ui As New UiDriver("initialize_old")
+            ui.Device.Bank(211) = &H100   ' board 1.00.00: no initialize command, a download instead
+            NewSheet(3).GetBytes("old.prf").CopyTo(ui.Device.Flash, 0)
+
+            ' What the program runs once the password check has passed.
+            ui.CallMain("ShowCommunicatinDialog", CommunicationDialog.CommunicationDialogType.InitializedProfile)
+            ui.ClickMenu("CommunicationMenu", "UploadToolStripMenuItem")
+
+            Assert.Equal({Text("MSG_I_INITIALIZED_COMPLETE"), Text("MSG_E_NOTEXISTPROFILE")}, ui.Messages.ToArray())
+            Assert.Equal(8UI, BitConverter.ToUInt32(ui.Device.Flash, DeviceServer.SHEET_ADDRESS + 4))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ConnectionForm_UploadsModbusMasterAndSlaves()
         Using ui As New UiDriver("modbus")
             ' The uploaded CTLMD is kept for a model with a choice (UT55A: cascade), reset for the
