@@ -454,14 +454,12 @@ Partial Public Class ProfileForm
             ' The bit/word splitter position is kept here and restored after the grids are
             ' reparented and refilled.
             cclinkBit_Word_SplitterDistance = SplitContainerCCLinkIN.SplitterDistance
-            ' Dock is cleared before the parent changes and set to Fill afterwards, so the
-            ' container sizes to the new tab.
-            SplitContainerCCLinkGrid.Dock = DockStyle.None
+            ' The container keeps Dock Fill while it moves (the pages are of one size): under Mono
+            ' a Dock None here shrank it to its designer size, and Fill set again laid nothing out.
             SplitContainerCCLinkGrid.Parent = TabPgCtl.SelectedTab
             SplitContainerCCLinkGrid.Dock = DockStyle.Fill
         Else
 
-            SplitContainerGrid.Dock = DockStyle.None
             SplitContainerGrid.Parent = TabPgCtl.SelectedTab
             SplitContainerGrid.Dock = DockStyle.Fill
         End If

@@ -50,6 +50,23 @@ Public Class ProfileFormTests
     End Sub
 
     <Fact>
+    Public Sub AnotherProfileTab_TheGridsFillItsPage()
+        TestTables.Install()
+        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
+        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+        Try
+            form.Show()
+            Pump(300)
+            form.TabPgCtl.SelectedIndex = 1
+            Pump(300)
+            Assert.Same(form.TabPgCtl.SelectedTab, form.SplitContainerGrid.Parent)
+            Assert.Equal(form.TabPgCtl.SelectedTab.DisplayRectangle.Size, form.SplitContainerGrid.Size)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FixedDataDetails_ShowsFixedRows_AndHidingThemLeavesTheProfileAsItWas()
         TestTables.Install()
         Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
