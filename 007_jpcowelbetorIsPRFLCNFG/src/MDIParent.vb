@@ -602,9 +602,6 @@ Partial Public Class MDIParent
                 cancelPrintFlg = False
                 ppDialog = New PrintPreviewDialog()
                 ppDialog.StartPosition = FormStartPosition.CenterScreen
-                ' This is only the default. QueryPageSettings sets the orientation for each page
-                ' from direction_flg.
-                pd.DefaultPageSettings.Landscape = True
                 AddHandler ppDialog.FormClosing, AddressOf ppFormClosing
                 AddHandler ppDialog.Load, AddressOf preview_Load
                 ' This makes the first QueryPageSettings run Print_Init, because the preview
@@ -653,6 +650,10 @@ Partial Public Class MDIParent
 
         ' Margins are in hundredths of an inch, so only the bottom has 0.4 inch for the footer.
         pd.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 40)
+        ' This is only the default (preview and print): QueryPageSettings sets the orientation for
+        ' each page from direction_flg.
+        pd.DefaultPageSettings.Landscape = True
+        LandscapePaperOnMono(pd.DefaultPageSettings)
         ' The time is captured once so every page shows the same print date.
         _printDate = Strings.Format(Now, "yyyy/MM/dd  HH:mm:ss")
         direction_flg = 0
@@ -739,14 +740,33 @@ Partial Public Class MDIParent
             ElseIf direction_flg = 2 Then
                 e.PageSettings.Landscape = False
             End If
+            LandscapePaperOnMono(e.PageSettings)
 
         Catch ex As Exception
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Under Mono a page is sized from its paper alone, Landscape aside (the preview's image; the
+    ''' printed sheet, which the whole job takes from DefaultPageSettings and CUPS turns once more
+    ''' when it is marked landscape): there every page gets the landscape sheet as its paper.
+    ''' </summary>
+    Private Shared Sub LandscapePaperOnMono(ByVal settings As PageSettings)
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        Dim paper As PaperSize = settings.PaperSize
+        settings.PaperSize = New PaperSize(paper.PaperName, Math.Max(paper.Width, paper.Height), Math.Min(paper.Width, paper.Height))
+        settings.Landscape = False
+    End Sub
+
     Private Sub PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Dim wa, ha As Integer
 
+        ' Mono's printer graphics place text in points but lines in the page unit (hundredths of an
+        ' inch): drawing in points scaled to hundredths puts the text on its lines.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not CType(sender, PrintDocument).PrintController.IsPreview Then
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+        End If
         PrintHeaderFooter(e, ha, wa)
 
         ' printend_flg selects the section: 0 is read tables, 1 is write tables, 2 is the

@@ -112,4 +112,34 @@ Public Class MenuTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PrintPreview_ShowsTheProfilePagesInLandscape()
+        ' Without a printer (a CUPS queue) the preview cannot run at all.
+        If Not New Drawing.Printing.PrinterSettings().IsValid Then Return
+        TestTables.Install()
+        Dim main As New MDIParent()
+        Try
+            main.Show()
+            Pump(500)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(MDIParent).GetField("_l5adevicesheet", flags).SetValue(main, ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP))
+            GetType(MDIParent).GetMethod("ShowProfileForm", flags).Invoke(main, Nothing)
+            Pump(500)
+            ' The document File - Print - Preview renders, as the preview dialog renders it.
+            Dim args() As Object = {Nothing}
+            GetType(MDIParent).GetMethod("GetPrintSettings", flags).Invoke(main, args)
+            Dim document As Drawing.Printing.PrintDocument = CType(args(0), Drawing.Printing.PrintDocument)
+            GetType(MDIParent).GetField("PrintInitialize", flags).SetValue(main, True)
+            Dim preview As New Drawing.Printing.PreviewPrintController()
+            document.PrintController = preview
+            document.Print()
+
+            Dim pages() As Drawing.Printing.PreviewPageInfo = preview.GetPreviewPageInfo()
+            Assert.NotEmpty(pages)
+            Assert.All(pages, Sub(page) Assert.True(page.Image.Width > page.Image.Height, page.Image.Size.ToString()))
+        Finally
+            main.Dispose()
+        End Try
+    End Sub
+
 End Class
