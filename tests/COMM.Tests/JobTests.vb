@@ -103,9 +103,25 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub InitializeDevice_OlderBoard_GetsTheEmptySheet_UploadFindsNoProfile()
+        Using ui As New UiDriver()
+            ui.Device.Bank(211) = &H100   ' board 1.00.00: no initialize command, a download instead
+            NewSheet(3).GetBytes("old.prf").CopyTo(ui.Device.Flash, 0)
+
+            ui.Password = "UTAdvanced_INIT"
+            ui.ClickMenu("CommunicationMenu", "MyDataInitToolStripMenuItem")
+            ui.ClickMenu("CommunicationMenu", "UploadToolStripMenuItem")
+
+            Assert.Equal({Text("MSG_Q_INITPROFILE"), Text("MSG_I_INITIALIZED_COMPLETE"), Text("MSG_E_NOTEXISTPROFILE")}, ui.Messages.ToArray())
+            Assert.Equal(8UI, BitConverter.ToUInt32(ui.Device.Flash, DeviceServer.SHEET_ADDRESS + 4))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ConnectionForm_UploadsModbusMasterAndSlaves()
         Using ui As New UiDriver()
-            ' CTLMD is kept only for the models MDIParent lists (UT35A ...), not for a UT55A.
+            ' The uploaded CTLMD is kept for a model with a choice (UT55A: cascade), reset for the
+            ' single-mode models MDIParent lists (UT35A ...).
             ui.Device.Bank(201) = 1
             ui.Device.Bank(DeviceServer.SLAVE_MODEL + 2) = Connection.Models.UT35A
             ui.Device.Bank(DeviceServer.SLAVE_CTLMD + 2) = 2
@@ -130,10 +146,10 @@ Public Class JobTests
             Assert.Null(ui.Failure)
             Assert.NotNull(slaves)
             Assert.Equal(Connection.Models.UT55A, master.ModbusMaster.MasterInfo.Model)
-            Assert.Equal(Connection.CTLMDs.None, master.ModbusMaster.MasterInfo.CTLMD)
+            Assert.Equal(Connection.CTLMDs.CAS, master.ModbusMaster.MasterInfo.CTLMD)
             Assert.Equal(Connection.Models.UT35A, slaves.ModbusSlave.SlaveInfo(0).Model)
             Assert.Equal(2, slaves.ModbusSlave.SlaveInfo(0).Address)
-            Assert.Equal(Connection.CTLMDs.LP2, slaves.ModbusSlave.SlaveInfo(0).CTLMD)
+            Assert.Equal(Connection.CTLMDs.None, slaves.ModbusSlave.SlaveInfo(0).CTLMD)
             Assert.Equal(Connection.Models.UT55A, slaves.ModbusSlave.SlaveInfo(18).Model)
             Assert.Equal(20, slaves.ModbusSlave.SlaveInfo(18).Address)
             Assert.Equal(Connection.Models.None, slaves.ModbusSlave.SlaveInfo(1).Model)
