@@ -118,14 +118,18 @@ Public Class MonitorJobTests
             ed.Lad.ShowLadderMonitorForm(ed.Host.PARA_VER)
             Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             Dim monitor As Form = DirectCast(ed.Lad.GetType().GetField("_ladderMonitorForm", flags).GetValue(ed.Lad), Form)
-            Dim scan As ToolStripItem = DirectCast(monitor.GetType().GetField("btn1Scan", flags).GetValue(monitor), ToolStripItem)
+            Dim scan As Control = DirectCast(monitor.GetType().GetField("btn1Scan", flags).GetValue(monitor), ToolStripControlHost).Control
             Dim writes As New List(Of IL5A_Host.uCommRequest)
             AddHandler ed.Lad.CommRequest, Sub(request As IL5A_Host.uCommRequest, ByRef result As Boolean)
                                                If request.FuncCode = IL5A_Host.CommFuncCode.Write Then writes.Add(request)
                                            End Sub
             For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
             Assert.True(scan.Enabled)
-            scan.PerformClick()
+            ' The mouse's button down and up reach the hosted button as the windowing system sends them.
+            Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", flags)
+            For Each msg As Integer In {&H201, &H202}
+                wndProc.Invoke(scan, New Object() {Message.Create(scan.Handle, msg, New IntPtr(msg And 1), New IntPtr(&H50005))})
+            Next
             ' The ladder mode 1 (1-scan) goes to the mode register.
             Dim write As IL5A_Host.uCommRequest = Assert.Single(writes)
             Assert.Equal(1, write.WriteData(Array.IndexOf(write.DRegNo, modeRegister)))
