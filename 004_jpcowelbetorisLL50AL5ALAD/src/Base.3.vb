@@ -324,7 +324,7 @@ Partial Public Class Base
       Me.Host.PAR_GetSize(paraNo, paraSize, paraVer)
       ' ASCII data is resized to the host's parameter size before it is written, and trailing
       ' spaces are trimmed after reading it back.
-      paraData = jp.co.welbetor.[is].LL50A.L5A_LAD.LL50ACommon.ResizeStringdata(paraData, paraSize)
+      paraData = jp.co.welbetor.[is].LL50A.L5A_MNG.LL50ACommon.ResizeStringdata(paraData, paraSize)
       _host.PAR_SetParameter(paraNo, paraData, paraVer)
 
       'LL-NT.PAR_GetParameter
@@ -685,6 +685,9 @@ Partial Public Class Base
     Height = LadderPrintForm.GridLadder.Rows(0).Height * printMaxRowNo
 
     ladderImage = New Bitmap(Width, Height)
+    ' The grid's tab page is made as wide as the image: the form is never shown, and under Mono
+    ' its tab page keeps the designer's width, so the grid filling it cut off the right columns.
+    LadderGridControl.Parent.Width = Width
     LadderGridControl.DrawToBitmap(ladderImage, New Rectangle(0, 0, Width, Height))
 
     Return ladderImage

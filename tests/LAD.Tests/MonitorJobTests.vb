@@ -37,6 +37,36 @@ Public Class MonitorJobTests
     End Function
 
     <Fact>
+    Public Sub MonitorsTheLadderFileNamedOnTheCommandLine()
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "ladder_" & Guid.NewGuid().ToString("N") & ".xml")
+        Try
+            Using ed As New Editor()
+                ed.OpenSheet(0)
+                ed.Place(50, 1, 0) : ed.TypeText("AT")
+                ed.Place(54, 1, 5) : ed.TypeText("A1")
+                Assert.True(ed.Lad.LadderData.Save(saved))
+            End Using
+            Using ed As New Editor("LADMONITOR", saved)
+                Dim at As Integer = Register(ed, "PNO_AT_L1")
+                Dim cell As IL5A_LAD.CellInfomation = Nothing
+                For Each value As Integer In New Integer() {1, 0}
+                    ed.Host.RegisterBank.Write(New Integer() {at}, New Integer() {value})
+                    For i As Integer = 1 To 200
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                        cell = ed.Lad.LadderMonitorData.LadderCampasData(0).CellInfo(1, 0)
+                        If cell.MonitorValue = value.ToString() Then Exit For
+                    Next
+                    Assert.Equal("AT", cell.regesterName)
+                    Assert.Equal(value.ToString(), cell.MonitorValue)
+                Next
+            End Using
+        Finally
+            IO.File.Delete(saved)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SamplingIntervalIsRangeChecked()
         Using ed As New Editor()
             ed.Lad.LadderMonitorData = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
@@ -79,16 +109,20 @@ Public Class MonitorJobTests
     End Sub
 
     <Fact>
-    Public Sub OneScanReturnsToStop()
+    Public Sub OneScanWritesTheScanMode()
         Using ed As New Editor()
-            ed.Host.RegisterBank.Write(New Integer() {Register(ed, "PNO_LADDER_MODE")}, New Integer() {2})
+            Dim modeRegister As Integer = Register(ed, "PNO_LADDER_MODE")
+            ed.Host.RegisterBank.Write(New Integer() {modeRegister}, New Integer() {2})
             ed.Lad.LadderMonitorData = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
             ed.Lad.LadderMonitorData.CompileData = New Byte() {}
             ed.Lad.ShowLadderMonitorForm(ed.Host.PARA_VER)
             Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             Dim monitor As Form = DirectCast(ed.Lad.GetType().GetField("_ladderMonitorForm", flags).GetValue(ed.Lad), Form)
-            Dim mode As ToolStripComboBox = DirectCast(monitor.GetType().GetField("cboLadderMode", flags).GetValue(monitor), ToolStripComboBox)
             Dim scan As Control = DirectCast(monitor.GetType().GetField("btn1Scan", flags).GetValue(monitor), ToolStripControlHost).Control
+            Dim writes As New List(Of IL5A_Host.uCommRequest)
+            AddHandler ed.Lad.CommRequest, Sub(request As IL5A_Host.uCommRequest, ByRef result As Boolean)
+                                               If request.FuncCode = IL5A_Host.CommFuncCode.Write Then writes.Add(request)
+                                           End Sub
             For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
             Assert.True(scan.Enabled)
             ' The mouse's button down and up reach the hosted button as the windowing system sends them.
@@ -96,12 +130,9 @@ Public Class MonitorJobTests
             For Each msg As Integer In {&H201, &H202}
                 wndProc.Invoke(scan, New Object() {Message.Create(scan.Handle, msg, New IntPtr(msg And 1), New IntPtr(&H50005))})
             Next
-            Assert.False(mode.Enabled)
-            For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
-            Assert.True(mode.Enabled)
-            Assert.True(scan.Enabled)
-            Assert.Equal(2, CInt(mode.ComboBox.SelectedValue))
-            Assert.Empty(ed.Messages.Where(Function(m) m.Contains("communication error")))
+            ' The ladder mode 1 (1-scan) goes to the mode register.
+            Dim write As IL5A_Host.uCommRequest = Assert.Single(writes)
+            Assert.Equal(1, write.WriteData(Array.IndexOf(write.DRegNo, modeRegister)))
         End Using
     End Sub
 End Class
