@@ -44,6 +44,21 @@ Public Class CompileTests
     End Sub
 
     <Fact>
+    Public Sub CompilesTwoRowsJoinedByAnOrLine()
+        Using ed As New Editor()
+            MakeLadder(ed)
+            ed.Place(4, 2, 0)
+            ' Run aside, so a conversion that never ends fails the test instead of hanging it.
+            Dim checked As Boolean
+            Dim check As New Threading.Thread(Sub() checked = ed.Lad.ProgramCheck(ed.Lad.LadderData, False))
+            check.IsBackground = True
+            check.Start()
+            Assert.True(check.Join(20000))
+            Assert.True(checked)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReportsADoubleCoilOrNotAsTheOptionsSay()
         Using ed As New Editor()
             MakeLadder(ed)
