@@ -278,6 +278,13 @@ static const Param P[] = {
  {"PNO_K29D", "K29.DP", "Ladder constant 29 decimal point", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "0", 0, 0, 0, 0, "0|0;1|0.0;2|0.00;3|0.000;4|0.0000", 0, 0, 0, 0},
  {"PNO_K30", "K30", "Ladder constant 30", "", T_NUM, A_PAR, 2, 0, 0, -19999, 30000, "0", 0, 0, 0, 0, NULL, 0, 0, 0, 0},
  {"PNO_K30D", "K30.DP", "Ladder constant 30 decimal point", "", T_SEL, A_PAR, 2, 0, 0, 0, 4, "0", 0, 0, 0, 0, "0|0;1|0.0;2|0.00;3|0.000;4|0.0000", 0, 0, 0, 0},
+ /* TIM / CNT operands (004): clocks, timer bits T1-T2, counter bits C1-C2 (the TIML / CNTL operand is the sign's last digit) */
+ {"PNO_CLK1", "CLK01", "0.1 s clock", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "OFF|Off;ON|On", 0, 0, 0, 0},
+ {"PNO_CLK10", "CLK10", "1 s clock", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "OFF|Off;ON|On", 0, 0, 0, 0},
+ {"PNO_TIM1_BIT", "T1", "Timer 1", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "OFF|Off;ON|On", 0, 0, 0, 0},
+ {"PNO_TIM2_BIT", "T2", "Timer 2", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "OFF|Off;ON|On", 0, 0, 0, 0},
+ {"PNO_CNT1_BIT", "C1", "Counter 1", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "OFF|Off;ON|On", 0, 0, 0, 0},
+ {"PNO_CNT2_BIT", "C2", "Counter 2", "", T_SEL, A_PAR, 2, 0, 0, 0, 1, "0", 0, 0, 0, RO, "OFF|Off;ON|On", 0, 0, 0, 0},
 };
 #define NPAR ((int)(sizeof(P) / sizeof(P[0])))
 #define PAT(p) (P[p].area != A_PAR)

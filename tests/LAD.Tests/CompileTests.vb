@@ -44,6 +44,29 @@ Public Class CompileTests
     End Sub
 
     <Fact>
+    Public Sub CompilesATimerAndACounterAndReverseCompilesThem()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ed.Place(50, 1, 0) : ed.TypeText("AT")
+            ed.Place(57, 1, 5) : ed.TypeText("CLK01") : ed.TypeText("T1") : ed.TypeText("SP")
+            ed.Place(50, 2, 0) : ed.TypeText("A1")
+            ed.Place(58, 2, 5) : ed.TypeText("C1") : ed.TypeText("PV")
+            ' The counter's second input row: a contact and lines up to the column before CNT, joined by an OR line.
+            ed.Place(50, 3, 0) : ed.TypeText("A/M")
+            For c As Integer = 1 To 7 : ed.Place(1, 3, c) : Next
+            ed.Place(4, 3, 7)
+            ed.Lad.LadderData.MaxStepCnt = 500
+            Dim rows As String() = Enumerable.Range(1, 3).Select(Function(r) RowOf(ed.Lad.LadderData.LadderCampasData(0), r)).ToArray()
+            Assert.Equal("50:AT 1: 1: 1: 1: 1: 1: 57: 9:CLK01 9:T1 9:SP", rows(0))
+            Assert.True(ed.Lad.ProgramCheck(ed.Lad.LadderData, True))
+            Dim back As IL5A_LAD.LadderClass() = New IL5A_LAD.L5A_DataLadder().LadderCampasData
+            Assert.True(ed.Lad.IsConvCompDataToLadderCampasData(back, ed.Lad.LadderData.CompileData, IL5A_Host.DLLType.UT5x, ed.Host.PARA_VER, ed.Host,
+                                                                IL5A_Host.DLLType.UT5x, ed.Host.PARA_VER, IL5A_LAD.RvsCompileType.FileRead))
+            Assert.Equal(rows, Enumerable.Range(0, 3).Select(Function(r) RowOf(back(0), r)).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CompilesTwoRowsJoinedByAnOrLine()
         Using ed As New Editor()
             MakeLadder(ed)
