@@ -65,7 +65,7 @@ Partial Public Class Host
         MainMenu.AllowMerge = False
         Dim client As MdiClient = Controls.OfType(Of MdiClient)().Single()
         AddHandler client.ControlAdded, Sub(sender As Object, e As ControlEventArgs) AddHandler DirectCast(e.Control, Form).Activated, AddressOf MergeLater
-        AddHandler client.ControlRemoved, AddressOf MergeLater
+        AddHandler client.ControlRemoved, Sub() If IsHandleCreated AndAlso Not Disposing Then BeginInvoke(New MethodInvoker(AddressOf ActivateChildLeft)) Else MergeActiveChild()
         InstallData()
         _llp = LoadPlugin(Of IL5A_LLP)("L5A_LLP")
         If _llp IsNot Nothing Then
@@ -347,6 +347,20 @@ Partial Public Class Host
     ''' <summary>Merges the active child's menus once the message being handled is done (see OnMdiChildActivate)</summary>
     Private Sub MergeLater()
         If IsHandleCreated AndAlso Not Disposing Then BeginInvoke(New MethodInvoker(AddressOf MergeActiveChild)) Else MergeActiveChild()
+    End Sub
+
+    ''' <summary>
+    ''' Once a child is closed, activates the child left (its Activated merges its menus), else merges:
+    ''' Mono makes it active without its Activated when the host's active control is it already (a maximized
+    ''' child closed), so the host's MDI client takes that place first
+    ''' </summary>
+    Private Sub ActivateChildLeft()
+        If ActiveMdiChild Is Nothing OrElse IsDisposed Then
+            MergeActiveChild()
+        Else
+            ActiveControl = ActiveMdiChild.Parent
+            ActiveMdiChild.Activate()
+        End If
     End Sub
 
     ''' <summary>Puts the items of the last merge back and merges the menus of the child active now</summary>

@@ -145,4 +145,19 @@ Public Class EditorTests
             Assert.True(find.Enabled)
         End Using
     End Sub
+
+    ''' <summary>The constants form maximized and closed: the editor is active again with its palette and command window</summary>
+    <Fact>
+    Public Sub PaletteShowsAgainWhenAMaximizedConstantsFormCloses()
+        Using ed As New Editor()
+            ed.HostMenu("ToolsMenu", "ConstantSettingToolStripMenuItem")
+            ed.Host.ActiveMdiChild.WindowState = Windows.Forms.FormWindowState.Maximized
+            Windows.Forms.Application.DoEvents()
+            ed.Host.ActiveMdiChild.Close()
+            Windows.Forms.Application.DoEvents()
+            Assert.Same(ed.Form, ed.Host.ActiveMdiChild)
+            Assert.True(DirectCast(ed.Field("LadderProgramForm_ToolStrip"), Windows.Forms.ToolStrip).Visible)
+            Assert.True(ed.Host.VisibleWindow(IL5A_Host.TypeSubWindow.CmdInput))
+        End Using
+    End Sub
 End Class
