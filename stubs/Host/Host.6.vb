@@ -26,15 +26,16 @@ Partial Public Class Host
     End Sub
 
     ''' <summary>
-    ''' The monitor refuses a close by its MDI parent (CloseReason.MdiFormClosing): it is closed on
-    ''' its own first (saving its settings), and the host stays open while the user keeps it open.
+    ''' The monitors and the ladder editor refuse a close by their MDI parent (CloseReason.MdiFormClosing):
+    ''' they are closed on their own first (the monitor saving its settings, the editor checking its
+    ''' data), and the host stays open while the user keeps one open.
     ''' </summary>
-    Private Sub Host_CloseMonitorFirst(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        If _mnt Is Nothing OrElse Not _mnt.IsExecute Then Return
+    Private Sub Host_CloseChildrenFirst(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If (_mnt Is Nothing OrElse Not _mnt.IsExecute) AndAlso _lad Is Nothing Then Return
         For Each child As Form In MdiChildren
             child.Close()
         Next
-        e.Cancel = _mnt.IsExecute
+        e.Cancel = (_mnt IsNot Nothing AndAlso _mnt.IsExecute) OrElse MdiChildren.Any(Function(c) Not c.IsDisposed)
     End Sub
 
     ''' <summary>Reads the settings SaveMonitorSettings wrote into the plug-in (IXmlSerializable.ReadXml) before the monitor opens.</summary>
