@@ -67,6 +67,8 @@ Partial Public Class LadderForm
         ' DefaultButton2 makes No the default, so pressing Enter keeps the current tab.
         If substanceOwner.NeptuneMsgBox(msgStr, MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             e.Cancel = True
+            ' Mono paints the refused tab as selected while the box is open; repaint the headers.
+            TabLadder.Invalidate()
             Exit Sub
         End If
 
