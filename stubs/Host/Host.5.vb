@@ -4,9 +4,7 @@
 Partial Public Class Host
 
     Private Sub Host_LoadParameterTableMenu(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        Dim item As New ToolStripMenuItem("&Import parameter table...", Nothing, AddressOf ImportParameterTable_Click) With {.Name = "ImportParameterTableMenuItem"}
-        ToolsMenu.DropDownItems.Add(item)
-        _menuItems.Add(New KeyValuePair(Of ToolStripMenuItem, ToolStripItem)(ToolsMenu, item))
+        ToolsMenu.DropDownItems.Add(New ToolStripMenuItem("&Import parameter table...", Nothing, AddressOf ImportParameterTable_Click) With {.Name = "ImportParameterTableMenuItem"})
     End Sub
 
     ''' <summary>

@@ -28,7 +28,6 @@ Partial Public Class Host
         StatusLabel = New ToolStripStatusLabel With {.Name = "StatusLabel", .Spring = True, .TextAlign = ContentAlignment.MiddleLeft}
 
         FileMenu.DropDownItems.Add(ExitToolStripMenuItem)
-        _menuItems.Add(New KeyValuePair(Of ToolStripMenuItem, ToolStripItem)(FileMenu, ExitToolStripMenuItem))
         MainMenu.Items.AddRange(New ToolStripItem() {FileMenu, EditMenu, ViewMenu, ToolsMenu, MonitorToolStripMenuItem, WindowMenu, HelpMenu})
         MainMenu.MdiWindowListItem = WindowMenu
         StatusBar.Items.Add(StatusLabel)

@@ -287,12 +287,6 @@ Partial Public Class Host
     End Sub
 
     ''' <summary>
-    ''' The items of the host's menus below their top level: its own (Exit) and the placeholders.
-    ''' They are put back after a merge is reverted.
-    ''' </summary>
-    Private ReadOnly _menuItems As New List(Of KeyValuePair(Of ToolStripMenuItem, ToolStripItem))
-
-    ''' <summary>
     ''' Merges the child's items into the host's menus by moving them, matched by Name (Mono's
     ''' RevertMerge leaves the drop-downs marked as merged, so its Merge moved their items only once):
     ''' the host's item takes the child's text; a Replace item takes its place, and for one that finds
@@ -311,7 +305,6 @@ Partial Public Class Host
             If mine Is Nothing AndAlso owner IsNot Nothing AndAlso item.MergeAction = MergeAction.Replace AndAlso TypeOf item Is ToolStripMenuItem Then
                 mine = New ToolStripMenuItem(item.Text) With {.Name = item.Name, .Enabled = False}
                 target.Add(mine)
-                _menuItems.Add(New KeyValuePair(Of ToolStripMenuItem, ToolStripItem)(owner, mine))
             End If
             If item.MergeAction = MergeAction.Replace AndAlso mine IsNot Nothing Then MoveItem(item, source, target, mine)
             If item.MergeAction = MergeAction.MatchOnly AndAlso TypeOf item Is ToolStripDropDownItem AndAlso TypeOf mine Is ToolStripMenuItem Then
@@ -378,9 +371,6 @@ Partial Public Class Host
                 If Not strip.IsDisposed Then strip.Visible = True
             Next
             _mergedMenus.Clear()
-            For Each own As KeyValuePair(Of ToolStripMenuItem, ToolStripItem) In _menuItems
-                If Not own.Key.DropDownItems.Contains(own.Value) Then own.Key.DropDownItems.Add(own.Value)
-            Next
         End If
         Dim child As Form = ActiveMdiChild
         If child IsNot Nothing Then
