@@ -227,7 +227,7 @@ Public Class StatusStripMonitor
             Me.OK_Button.AccessibleDescription = Nothing
             Me.OK_Button.AccessibleName = Nothing
             Me.OK_Button.Location = New System.Drawing.Point(3, 3)
-            Me.OK_Button.Size = New System.Drawing.Size(67, 21)
+            Me.OK_Button.Size = New System.Drawing.Size(67, 24)
             Me.OK_Button.Text = componentResourceManager.GetString("OK_Button.Text")
             Me.OK_Button.BackgroundImage = Nothing
             Me.OK_Button.Font = Nothing
@@ -238,7 +238,7 @@ Public Class StatusStripMonitor
             Me.Cancel_Button.AccessibleDescription = Nothing
             Me.Cancel_Button.AccessibleName = Nothing
             Me.Cancel_Button.Location = New System.Drawing.Point(76, 3)
-            Me.Cancel_Button.Size = New System.Drawing.Size(67, 21)
+            Me.Cancel_Button.Size = New System.Drawing.Size(67, 24)
             Me.Cancel_Button.Text = componentResourceManager.GetString("Cancel_Button.Text")
             Me.Cancel_Button.BackgroundImage = Nothing
             Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
