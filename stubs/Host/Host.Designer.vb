@@ -33,7 +33,7 @@ Partial Public Class Host
         StatusBar.Items.Add(StatusLabel)
 
         IsMdiContainer = True
-        ClientSize = New Size(1024, 720)
+        Bounds = Screen.PrimaryScreen.WorkingArea
         Controls.Add(StatusBar)
         Controls.Add(MainMenu)
         MainMenuStrip = MainMenu
