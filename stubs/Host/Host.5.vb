@@ -17,12 +17,14 @@ Partial Public Class Host
             If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
             Dim errors As List(Of IL5A_LLP.ErrorImportDLL) = Nothing
             Dim skips As List(Of IL5A_LLP.ErrorImportDLL) = Nothing
+            Dim before As Integer = _llp.NPTPAR_LIST(IL5A_Host.DLLType.UT5x, True).Length
             _llp.ImportCustomParameterDLL(New List(Of String) From {dialog.FileName}, errors, skips)
             Dim lines As New List(Of String)
             For Each refused As IL5A_LLP.ErrorImportDLL In errors.Concat(skips)
                 lines.Add(String.Format("{0}: not imported ({1})", refused.Path, refused.ErrorType))
             Next
-            If lines.Count = 0 Then lines.Add(dialog.FileName & ": no error returned")
+            ' 005 skips a file named like a version it has without a word: then no version is added
+            If lines.Count = 0 Then lines.Add(dialog.FileName & If(_llp.NPTPAR_LIST(IL5A_Host.DLLType.UT5x, True).Length = before, ": nothing imported (a table of this version is there already)", ": imported"))
             lines.Add("Versions: " & String.Join(", ", _llp.NPTPAR_LIST(IL5A_Host.DLLType.UT5x, True)))
             ShowStatus(lines(0))
             NeptuneMsgBox(String.Join(vbCrLf, lines), If(errors.Count + skips.Count > 0, MsgBoxStyle.Exclamation, MsgBoxStyle.Information))
