@@ -268,7 +268,7 @@ Public Class JobTests
         Dim pv As Label = Find(Of Label)(monitor, "LabelLoopPVValue")
         Assert.True(Pump(6, Function() pv.Text = "123.4"))
         MenuItem(monitor, "CopyClipboadToolStripMenuItem").PerformClick()
-        ' what Mono's X11 clipboard serves to other programs (as PIXMAP / BITMAP)
+        ' the image on the program's clipboard (Mono's X11 driver holds it; other programs get none)
         Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
         Dim clipboard As Object = x11.GetField("Clipboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         Dim image As Drawing.Bitmap = DirectCast(clipboard.GetType().GetMethod("GetImage", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(clipboard, Nothing), Drawing.Bitmap)
