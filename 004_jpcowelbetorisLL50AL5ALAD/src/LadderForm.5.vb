@@ -364,6 +364,8 @@ Partial Public Class LadderForm
 
 #Region "Ladder Area RightClick"
     Private Sub GridLadder_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles GridLadder.CellMouseDown
+        ' Under Mono the keys go to the closed window after a message box until the grid takes the focus.
+        GridLadder.Focus()
 
         ' Clicks on the column header row are ignored. The row-header column responds only to a
         ' right click.
