@@ -146,6 +146,7 @@ Partial Public Class Base
     End Function
 
     Public Sub GridLadderRefresh() Implements L5A_MNG.IL5A_LAD.GridLadderRefresh
+        _ladderForm.DrawRowNo()
         _ladderForm.GridLadder.Refresh()
     End Sub
 

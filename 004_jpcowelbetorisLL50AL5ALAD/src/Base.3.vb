@@ -237,6 +237,7 @@ Partial Public Class Base
           stepCount, Me._LadderData.MaxStepCnt)
 
       Me._ladderForm.LadderCampasData = Me._LadderData.LadderCampasData
+      Me._ladderForm.DrawRowNo()
       Me._ladderForm.GridLadder.Refresh()
     End If
 

@@ -170,4 +170,28 @@ Public Class EditorTests
             Assert.True(ed.Host.VisibleWindow(IL5A_Host.TypeSubWindow.CmdInput))
         End Using
     End Sub
+
+    ''' <summary>A row deleted, then the saved ladder opened (File) or the user ladder imported (Ladder): the rows it brings back are numbered</summary>
+    <Fact>
+    Public Sub NumbersTheRowsOfAnOpenedOrImportedLadder()
+        Using ed As New Editor()
+            ed.OpenSheet(0)
+            ContactAndCoil(ed, 1)
+            ContactAndCoil(ed, 2)
+            Dim saved As String = IO.Path.Combine(ed.Data, "saved.xml"), user As String = IO.Path.Combine(ed.Data, "user.pld")
+            ed.AnswerFileDialog(saved)
+            ed.HostMenu("FileMenu", "SaveLadderDataMenuItem")
+            ed.AnswerFileDialog(user)
+            ed.HostMenu("LadderMenu", "UserLadderExportMenuItem")
+            ed.Answer = "OK"
+            For Each item As String() In {New String() {"FileMenu", "OpenLadderDataMenuItem", saved}, New String() {"LadderMenu", "UserLadderImportMenuItem", user}}
+                ed.SelectCells(1, 1, 0, 10)
+                ed.Menu("DeleteRowToolStripMenuItem")
+                ed.AnswerFileDialog(item(2))
+                ed.HostMenu(item(0), item(1))
+                Assert.Equal(CONTACT_ROW, ed.Row(2))
+                Assert.Equal("003", ed.Grid.Rows(2).HeaderCell.Value)
+            Next
+        End Using
+    End Sub
 End Class
