@@ -35,30 +35,27 @@ Partial Public Class Host
     ''' <summary>Writes &lt;STP&gt; holding the plug-in's step data (IXmlSerializable.WriteXml).</summary>
     Private Sub SaveStepData_Click(ByVal sender As Object, ByVal e As EventArgs)
         If _stp Is Nothing Then Return
-        Using dialog As New SaveFileDialog With {.Filter = "Step data (*.xml)|*.xml", .InitialDirectory = _folderInfo.CommonAppDataFolder, .FileName = New IL5A_STP.L5A_DataStep().GetFileName()}
-            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
-            Using writer As Xml.XmlWriter = Xml.XmlWriter.Create(dialog.FileName, New Xml.XmlWriterSettings With {.Indent = True})
-                writer.WriteStartElement("STP")
-                _stp.WriteXml(writer)
-                writer.WriteEndElement()
-            End Using
-            _modified = False
-            ShowStatus("step data saved: " & dialog.FileName)
-        End Using
+        SaveOrOpenData(New SaveFileDialog With {.FileName = New IL5A_STP.L5A_DataStep().GetFileName()}, "Step data",
+                       Function(file)
+                           Using writer As Xml.XmlWriter = Xml.XmlWriter.Create(file, New Xml.XmlWriterSettings With {.Indent = True})
+                               writer.WriteStartElement("STP")
+                               _stp.WriteXml(writer)
+                               writer.WriteEndElement()
+                           End Using
+                           Return True
+                       End Function)
     End Sub
 
     ''' <summary>Reads a file written by SaveStepData into the plug-in (IXmlSerializable.ReadXml).</summary>
     Private Sub OpenStepData_Click(ByVal sender As Object, ByVal e As EventArgs)
         If _stp Is Nothing Then Return
-        Using dialog As New OpenFileDialog With {.Filter = "Step data (*.xml)|*.xml", .InitialDirectory = _folderInfo.CommonAppDataFolder}
-            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
-            Using reader As Xml.XmlReader = Xml.XmlReader.Create(dialog.FileName)
-                reader.MoveToContent()
-                _stp.ReadXml(reader)
-            End Using
-            _modified = False
-            ShowStatus("step data read: " & dialog.FileName)
-        End Using
+        SaveOrOpenData(New OpenFileDialog, "Step data", Function(file)
+                                                            Using reader As Xml.XmlReader = Xml.XmlReader.Create(file)
+                                                                reader.MoveToContent()
+                                                                _stp.ReadXml(reader)
+                                                            End Using
+                                                            Return True
+                                                        End Function)
     End Sub
 
     ''' <summary>The patterns ticked in the plug-in's pattern select dialog, read from the table.</summary>
@@ -93,19 +90,7 @@ Partial Public Class Host
         If _stp Is Nothing Then Return
         Dim data As IL5A_STP.L5A_DataStep = SelectPatterns(IL5A_STP.L5A_DataStep.PatternSelectType.PrintPattern)
         If data Is Nothing Then Return
-        Using document As New Drawing.Printing.PrintDocument With {.DocumentName = "Program pattern"}
-            AddHandler document.BeginPrint, Sub(s As Object, a As Drawing.Printing.PrintEventArgs) _stp.Print_Init()
-            AddHandler document.PrintPage,
-                Sub(s As Object, a As Drawing.Printing.PrintPageEventArgs)
-                    Using font As New Font("Arial", 12, FontStyle.Bold)
-                        a.Graphics.DrawString("Program pattern  " & PARA_VER, font, Brushes.Black, a.MarginBounds.Left, a.MarginBounds.Top)
-                    End Using
-                    _stp.GetPrintPage(data, a, a.MarginBounds.Top + 30, a.MarginBounds.Bottom)
-                End Sub
-            Using preview As New PrintPreviewDialog With {.Document = document, .Width = 800, .Height = 700}
-                preview.ShowDialog(Me)
-            End Using
-        End Using
+        PrintPages("Program pattern", AddressOf _stp.Print_Init, Sub(page) _stp.GetPrintPage(data, page, PrintTitle(page, "Program pattern"), page.MarginBounds.Bottom), True)
     End Sub
 #End Region
 

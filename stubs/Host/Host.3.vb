@@ -147,43 +147,32 @@ Partial Public Class Host
         _par.PRINT_SYSTEMDATA = New IL5A_PAR.SystemDataInformation() {
             New IL5A_PAR.SystemDataInformation With {.Name = "Model", .Value = _dataSystem.SYSCODE_STD.SYS_MODEL.ToString()},
             New IL5A_PAR.SystemDataInformation With {.Name = "Parameter table version", .Value = PARA_VER}}
-        Using doc As New Printing.PrintDocument
-            doc.DocumentName = menuName
-            AddHandler doc.BeginPrint, Sub()
-                                           _printPageNo = 0
-                                           _par.Print_Init()
-                                       End Sub
-            AddHandler doc.PrintPage, Sub(sender As Object, e As Printing.PrintPageEventArgs)
-                                          _printPageNo += 1
-                                          If Not doc.PrintController.IsPreview Then
-                                              ' Mono's printer graphics draws text in points whatever the page unit, while lines
-                                              ' follow it: in points scaled to hundredths of an inch both land where the preview has them.
-                                              e.Graphics.PageUnit = GraphicsUnit.Point
-                                              e.Graphics.ScaleTransform(0.72F, 0.72F)
-                                          End If
-                                          Using f As New Font(Font.FontFamily, 10)
-                                              e.Graphics.DrawString("LL50A parameters - " & menuName, f, Brushes.Black, e.MarginBounds.X, e.MarginBounds.Y)
-                                              e.Graphics.DrawString("Page " & _printPageNo.ToString(), f, Brushes.Black, e.MarginBounds.X, e.MarginBounds.Bottom - f.Height)
-                                          End Using
-                                          _par.GetPrintPage(_par.DataParameter, e, e.MarginBounds.Y + 30, e.MarginBounds.Bottom - 30, printGroup)
-                                      End Sub
-            If preview Then
-                Using dialog As New PrintPreviewDialog With {.Document = doc, .Width = 800, .Height = 900}
-                    dialog.ShowDialog(Me)
-                End Using
-            ElseIf Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
-                doc.Print()
-            Else
-                Dim controller As New Printing.PreviewPrintController
-                doc.PrintController = controller
-                doc.Print()
-                Dim pages As Printing.PreviewPageInfo() = controller.GetPreviewPageInfo()
-                For i As Integer = 0 To pages.Length - 1
-                    pages(i).Image.Save(IO.Path.Combine(_folderInfo.TempFolder, String.Format("print_{0}_{1}.png", menuName, i + 1)), Drawing.Imaging.ImageFormat.Png)
-                Next
-                ShowStatus(String.Format("printed {0} page(s) to {1}", pages.Length, _folderInfo.TempFolder))
-            End If
-        End Using
+        PrintPages(menuName, Sub()
+                                 _printPageNo = 0
+                                 _par.Print_Init()
+                             End Sub,
+                   Sub(e)
+                       _printPageNo += 1
+                       Using f As New Font(Font.FontFamily, 10)
+                           e.Graphics.DrawString("LL50A parameters - " & menuName, f, Brushes.Black, e.MarginBounds.X, e.MarginBounds.Y)
+                           e.Graphics.DrawString("Page " & _printPageNo.ToString(), f, Brushes.Black, e.MarginBounds.X, e.MarginBounds.Bottom - f.Height)
+                       End Using
+                       _par.GetPrintPage(_par.DataParameter, e, e.MarginBounds.Y + 30, e.MarginBounds.Bottom - 30, printGroup)
+                   End Sub, preview,
+                   Sub(doc)
+                       If Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
+                           doc.Print()
+                           Return
+                       End If
+                       Dim controller As New Printing.PreviewPrintController
+                       doc.PrintController = controller
+                       doc.Print()
+                       Dim pages As Printing.PreviewPageInfo() = controller.GetPreviewPageInfo()
+                       For i As Integer = 0 To pages.Length - 1
+                           pages(i).Image.Save(IO.Path.Combine(_folderInfo.TempFolder, String.Format("print_{0}_{1}.png", menuName, i + 1)), Drawing.Imaging.ImageFormat.Png)
+                       Next
+                       ShowStatus(String.Format("printed {0} page(s) to {1}", pages.Length, _folderInfo.TempFolder))
+                   End Sub)
     End Sub
 #End Region
 

@@ -32,30 +32,17 @@ Partial Public Class Host
     ''' </summary>
     Private Sub SaveLadderData_Click(ByVal sender As Object, ByVal e As EventArgs)
         If _lad Is Nothing OrElse Not _lad.UpdateData(True, False) Then Return
-        Using dialog As New SaveFileDialog With {.Filter = "Ladder data (*.xml)|*.xml", .InitialDirectory = _folderInfo.CommonAppDataFolder, .FileName = _lad.LadderData.GetFileName()}
-            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
-            If Not _lad.LadderData.Save(dialog.FileName) Then
-                NeptuneMsgBox("The ladder data was not saved: " & dialog.FileName, MsgBoxStyle.Exclamation)
-                Return
-            End If
-            _modified = False
-            ShowStatus("ladder data saved: " & dialog.FileName)
-        End Using
+        SaveOrOpenData(New SaveFileDialog With {.FileName = _lad.LadderData.GetFileName()}, "Ladder data", AddressOf _lad.LadderData.Save)
     End Sub
 
     ''' <summary>Reads a file written by SaveLadderData into the editor's ladder (L5A_DataLadder.Load, ReloadData).</summary>
     Private Sub OpenLadderData_Click(ByVal sender As Object, ByVal e As EventArgs)
         If _lad Is Nothing Then Return
-        Using dialog As New OpenFileDialog With {.Filter = "Ladder data (*.xml)|*.xml", .InitialDirectory = _folderInfo.CommonAppDataFolder}
-            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
-            If Not _lad.LadderData.Load(dialog.FileName) Then
-                NeptuneMsgBox("No ladder data read from " & dialog.FileName, MsgBoxStyle.Exclamation)
-                Return
-            End If
-            _lad.ReloadData()
-            _modified = False
-            ShowStatus("ladder data read: " & dialog.FileName)
-        End Using
+        SaveOrOpenData(New OpenFileDialog, "Ladder data", Function(file)
+                                                              If Not _lad.LadderData.Load(file) Then Return False
+                                                              _lad.ReloadData()
+                                                              Return True
+                                                          End Function)
     End Sub
 
     ''' <summary>
@@ -65,25 +52,7 @@ Partial Public Class Host
     Private Sub PrintLadder(ByVal preview As Boolean)
         If _lad Is Nothing Then Return
         Dim data As IL5A_LAD.L5A_DataLadder = DirectCast(_lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
-        Using document As New Drawing.Printing.PrintDocument With {.DocumentName = "Ladder"}
-            AddHandler document.BeginPrint, Sub(s As Object, a As Drawing.Printing.PrintEventArgs) _lad.Print_Init()
-            AddHandler document.PrintPage,
-                Sub(s As Object, a As Drawing.Printing.PrintPageEventArgs)
-                    Using font As New Font("Arial", 12, FontStyle.Bold)
-                        a.Graphics.DrawString("Ladder  " & PARA_VER, font, Brushes.Black, a.MarginBounds.Left, a.MarginBounds.Top)
-                    End Using
-                    _lad.GetPrintPage(data, a, a.MarginBounds.Top + 30, a.MarginBounds.Bottom)
-                End Sub
-            If preview Then
-                Using dialog As New PrintPreviewDialog With {.Document = document, .Width = 800, .Height = 700}
-                    dialog.ShowDialog(Me)
-                End Using
-            Else
-                Using dialog As New PrintDialog With {.Document = document}
-                    If dialog.ShowDialog(Me) = DialogResult.OK Then document.Print()
-                End Using
-            End If
-        End Using
+        PrintPages("Ladder", AddressOf _lad.Print_Init, Sub(page) _lad.GetPrintPage(data, page, PrintTitle(page, "Ladder"), page.MarginBounds.Bottom), preview)
     End Sub
 #End Region
 
