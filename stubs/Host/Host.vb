@@ -210,6 +210,8 @@ Partial Public Class Host
                 _lad.LadderData = ladder
                 Dim monitor As IL5A_LAD.L5A_DataLadder = DirectCast(ladder.Clone(), IL5A_LAD.L5A_DataLadder)
                 If monitor.CompileData Is Nothing Then monitor.CompileData = New Byte() {}
+                ' the controller's ladder: the one rebuilt from the compiled data it holds (the file's, when it has any)
+                If _target = "LADMONITOR" AndAlso monitor.CompileData.Length > 0 Then _lad.IsConvCompDataToLadderCampasData(monitor.LadderCampasData, monitor.CompileData, IL5A_Host.DLLType.UT5x, PARA_VER, Me, IL5A_Host.DLLType.UT5x, PARA_VER, IL5A_LAD.RvsCompileType.LadderMonitor)
                 _lad.LadderMonitorData = monitor
                 Select Case _target
                     Case "LAD"

@@ -135,4 +135,38 @@ Public Class MonitorJobTests
             Assert.Equal(1, write.WriteData(Array.IndexOf(write.DRegNo, modeRegister)))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub MonitorsTheLadderRebuiltFromTheCompiledDataOfTheFile()
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "ladder_" & Guid.NewGuid().ToString("N") & ".xml")
+        Try
+            Using ed As New Editor()
+                ed.OpenSheet(0)
+                ed.Place(50, 1, 0) : ed.TypeText("AT")
+                ed.Place(54, 1, 5) : ed.TypeText("A1")
+                ed.AnswerFileDialog(saved)
+                ed.HostMenu("FileMenu", "SaveLadderDataMenuItem")
+            End Using
+            ' the file's sheets emptied: only its compiled data (what the controller holds) keeps the ladder
+            Dim file As New IL5A_LAD.L5A_DataLadder
+            Assert.True(file.Load(saved))
+            file.LadderCampasData = New IL5A_LAD.L5A_DataLadder().LadderCampasData
+            IO.File.Delete(saved)
+            Assert.True(file.Save(saved))
+            Using ed As New Editor("LADMONITOR", saved)
+                ed.Host.RegisterBank.Write(New Integer() {Register(ed, "PNO_AT_L1")}, New Integer() {1})
+                Dim sheet As IL5A_LAD.LadderClass = ed.Lad.LadderMonitorData.LadderCampasData(0)
+                For i As Integer = 1 To 200
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                    If sheet.CellInfo(0, 0).MonitorValue = "1" Then Exit For
+                Next
+                Assert.Equal("AT", sheet.CellInfo(0, 0).regesterName)
+                Assert.Equal("1", sheet.CellInfo(0, 0).MonitorValue)
+                Assert.Equal("A1", sheet.CellInfo(0, 10).regesterName)
+            End Using
+        Finally
+            IO.File.Delete(saved)
+        End Try
+    End Sub
 End Class
