@@ -852,7 +852,7 @@ Public Interface IL5A_LAD
             ' returning False. Once deleted, the previous file is gone even if serialization then
             ' fails.
             If IO.File.Exists(Path) Then
-                My.Computer.FileSystem.DeleteFile(Path, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                FileIO.FileSystem.DeleteFile(Path, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
             End If
             Dim wsr As System.IO.StreamWriter = Nothing
             Try
@@ -1810,7 +1810,7 @@ Public Interface IL5A_LAD
             If IO.File.Exists(Path) Then
                 ' The delete is outside the Try, so a failed delete throws instead of returning
                 ' False.
-                My.Computer.FileSystem.DeleteFile(Path, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                FileIO.FileSystem.DeleteFile(Path, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
             End If
             Dim wsr As System.IO.StreamWriter = Nothing
             Try

@@ -591,7 +591,7 @@ Public Interface IL5A_STP
         ''' </summary>
         Function Save(ByVal Path As String) As Boolean
             If System.IO.File.Exists(Path) = True Then
-                My.Computer.FileSystem.DeleteFile(Path, _
+                FileIO.FileSystem.DeleteFile(Path, _
                         Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
                         Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
             End If
@@ -1212,7 +1212,7 @@ Public Interface IL5A_STP
         ''' </summary>
         Function Save(ByVal Path As String) As Boolean
             If System.IO.File.Exists(Path) = True Then
-                My.Computer.FileSystem.DeleteFile(Path, _
+                FileIO.FileSystem.DeleteFile(Path, _
                         Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
                         Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
             End If

@@ -152,7 +152,7 @@ Public Class CustomLadderCommand
         If File.Exists(Path) Then
             ' The old file is removed permanently, not sent to the Recycle Bin. With
             ' OnlyErrorDialogs, a failure shows a dialog.
-            My.Computer.FileSystem.DeleteFile(Path, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+            Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(Path, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
         End If
 
         Dim infoFolder As FolderInfo = New FolderInfo

@@ -151,7 +151,6 @@ Public Class MonitorJobTests
             Dim file As New IL5A_LAD.L5A_DataLadder
             Assert.True(file.Load(saved))
             file.LadderCampasData = New IL5A_LAD.L5A_DataLadder().LadderCampasData
-            IO.File.Delete(saved)
             Assert.True(file.Save(saved))
             Using ed As New Editor("LADMONITOR", saved)
                 ed.Host.RegisterBank.Write(New Integer() {Register(ed, "PNO_AT_L1")}, New Integer() {1})
