@@ -68,6 +68,9 @@ Partial Public Class ProfileForm
                 selectedColIndex = targetGrid.CurrentCell.ColumnIndex
             End If
 
+            ' The rows are rebuilt from the table, so an open edit is dropped: under Mono an edit that
+            ' cannot end (the address combo's) keeps a removed cell current through Rows.Clear.
+            targetGrid.CancelEdit()
             targetGrid.Rows.Clear()
             targetGrid.RowCount = AddRowCount
             Dim rowIndex As Integer = 0
