@@ -2,7 +2,8 @@
 ''' プラグイン共通の変換処理
 ''' </summary>
 ''' <remarks>
-''' Built once here in 001; 002/003/004/006 and the stand-in host use it through their reference to 001.
+''' このファイルは 001 に置き、002/003/004/006 の各プロジェクトにもリンクしてコンパイルする
+''' (各プロジェクトのルート名前空間の LL50ACommon になる)。ここでは 001 のホスト型を使わないこと。
 ''' </remarks>
 Public Class LL50ACommon
 

@@ -324,7 +324,7 @@ Partial Public Class Base
       Me.Host.PAR_GetSize(paraNo, paraSize, paraVer)
       ' ASCII data is resized to the host's parameter size before it is written, and trailing
       ' spaces are trimmed after reading it back.
-      paraData = jp.co.welbetor.[is].LL50A.L5A_MNG.LL50ACommon.ResizeStringdata(paraData, paraSize)
+      paraData = jp.co.welbetor.[is].LL50A.L5A_LAD.LL50ACommon.ResizeStringdata(paraData, paraSize)
       _host.PAR_SetParameter(paraNo, paraData, paraVer)
 
       'LL-NT.PAR_GetParameter
