@@ -477,8 +477,8 @@ Public Class CommandTablePage
         Dim cclink() As Byte = Nothing
         'ＣＣバッドリンクエリア（0のとき２SV ,1のとき４SV)
         ReDim cclink(0)
-        ' An empty table (a page without rows) takes the first branch.
-        If _commandtable.Count = 0 OrElse _commandtable(0).Area = 0 Then
+        ' An empty table throws here.
+        If (_commandtable(0).Area = 0) Then
             cclink(0) = 100
         Else
             cclink(0) = 50

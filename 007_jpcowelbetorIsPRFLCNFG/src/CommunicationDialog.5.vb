@@ -164,14 +164,21 @@ Partial Public Class CommunicationDialog
                 setOpenNetworkBoardCommand(CommExec, OpenNetworkBoard.READPROFILE, New Integer() {0, 0, 0, 0})
 
             Case CommunicationDialogType.Download_Profile
-                SetCommand_Download(CommExec, _l5ADeviceSheet)
+                SetCommand_Download(CommExec, _l5ADeviceSheet.GetBytes(_prfStatus.FileName))
 
             Case CommunicationDialogType.InitializedProfile
                 If _useInitializedCommand Then
                     SetCommand_InitializedProfile(CommExec)
                 Else
-                    ' Boards without the initialize command get the initial (empty) profile.
-                    SetCommand_Download(CommExec, New L5ADeviceSheet)
+                    ' Boards without the initialize command get what the command leaves: an erased
+                    ' flash holding the empty profile sheet, its 8-byte header only (sum, length 8).
+                    Dim image(&H7FFFF) As Byte
+                    For i As Integer = 0 To image.Length - 1
+                        image(i) = &HFF
+                    Next
+                    BitConverter.GetBytes(8UI).CopyTo(image, &H40004)
+                    BitConverter.GetBytes(Common.CalcSum4(image, &H40004, &H40008) + 1UI).CopyTo(image, &H40000)
+                    SetCommand_Download(CommExec, image)
                 End If
         End Select
     End Sub
@@ -181,7 +188,7 @@ Partial Public Class CommunicationDialog
     ''' for each 28-byte packet of the flash image that holds data, checksum of the eight blocks,
     ''' reload, board back to Modbus, then tool and profile writing off again.
     ''' </summary>
-    Private Sub SetCommand_Download(ByRef CommExec As IMDIParent.CommExecType, ByVal Sheet As L5ADeviceSheet)
+    Private Sub SetCommand_Download(ByRef CommExec As IMDIParent.CommExecType, ByVal image() As Byte)
         Dim startNetwork(BOARD_DATA_COUNT - 1) As Integer
         Dim startModbus(BOARD_DATA_COUNT - 1) As Integer
         startNetwork(4) = &HAA
@@ -194,7 +201,6 @@ Partial Public Class CommunicationDialog
         setOpenNetworkBoardCommand(CommExec, OpenNetworkBoard.STARTMODBUS, startNetwork)
         setOpenNetworkBoardCommand(CommExec, OpenNetworkBoard.CHIPERASE, New Integer() {})
 
-        Dim image() As Byte = Sheet.GetBytes(_prfStatus.FileName)
         Dim packets As New flashUtil(image, 0)
         Dim written As Integer = 0
         Dim last As Boolean = False
@@ -212,11 +218,12 @@ Partial Public Class CommunicationDialog
         ' The progress bar counts the packets written.
         _flashUtil = New flashUtil(New Byte(Math.Max(written, 1) * 28 - 1) {}, 0)
 
-        Dim sums() As UInt32 = Sheet.GetSum(_prfStatus.FileName)
+        ' The sum of each 64 KiB block of the image, as L5ADeviceSheet.GetSum gives it.
         Dim sumData(BOARD_DATA_COUNT - 1) As Integer
-        For i As Integer = 0 To sums.Length - 1
+        For i As Integer = 0 To 7
+            Dim sum As UInt32 = Common.CalcSum4(image, i * &H10000, i * &H10000 + &HFFFF) + 1UI
             For b As Integer = 0 To 3
-                sumData(i * 4 + b) = CInt((sums(i) >> (24 - b * 8)) And &HFF)
+                sumData(i * 4 + b) = CInt((sum >> (24 - b * 8)) And &HFF)
             Next
         Next
         setOpenNetworkBoardCommand(CommExec, OpenNetworkBoard.CHECKSUM, sumData)

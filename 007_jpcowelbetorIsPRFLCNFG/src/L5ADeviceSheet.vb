@@ -548,13 +548,10 @@ Public Class L5ADeviceSheet
 
             '   ファイル名（string）のバイナリ化（byte()）
             Dim DeviceNameByte As Byte()
-            ' The initial sheet (no master model) gets the empty sheet, its 8-byte header only, as
-            ' the board's initialize command leaves it: no name length, name or profile.
-            Dim isInitial As Boolean = (Me._connectioninfo.ModbusMaster.MasterInfo.Model = Connection.Models.None)
-            DeviceNameByte = If(isInitial, New Byte() {}, System.Text.Encoding.Unicode.GetBytes(FileName))
+            DeviceNameByte = System.Text.Encoding.Unicode.GetBytes(FileName)
             '   サイズ取得
             Dim DeviceNameLength As Byte()
-            DeviceNameLength = If(isInitial, New Byte() {}, System.BitConverter.GetBytes(DeviceNameByte.Length))
+            DeviceNameLength = System.BitConverter.GetBytes(DeviceNameByte.Length)
 
 
             Dim Pos As Integer
@@ -570,7 +567,7 @@ Public Class L5ADeviceSheet
             Pos = Pos + DeviceNameByte.Length
 
             '   プロファイル書き込み
-            Dim ProfileBuff() As Byte = If(isInitial, New Byte() {}, ExportZipData())
+            Dim ProfileBuff() As Byte = ExportZipData()
 
             ' ExportZipData returns Nothing when it fails. This copy then throws, and the
             ' catch below ends the build with the sheet area only partly written.
