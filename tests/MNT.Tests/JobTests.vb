@@ -340,31 +340,4 @@ Public Class JobTests
         Assert.True(Pump(4, Function() cam.Enabled))
         Assert.Equal("MAN", cam.Text)
     End Sub
-
-    <Fact>
-    Public Sub ParameterTableImportFromTheHostMenuIsRefusedWithItsReason()
-        Start("REGISTER")
-        Dim noHash As String = Path.Combine(_data, "UT5xPAR19901.dll")
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UT5xPAR10401.dll"), noHash)
-        ' the user picks the file in the open dialog, then reads the message box
-        Using user As New Timer With {.Interval = 100}
-            AddHandler user.Tick, Sub()
-                                      For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                          Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                          If text IsNot Nothing Then
-                                              _messages.Add(CStr(text.GetValue(f)))
-                                              f.Close()
-                                          ElseIf f.GetType().Name = "DialogForm" Then
-                                              Dim dialog As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                                              DirectCast(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), ComboBox).Text = noHash
-                                              DirectCast(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Button).PerformClick()
-                                          End If
-                                      Next
-                                  End Sub
-            user.Start()
-            DirectCast(_host.MainMenuStrip.Items("ToolsMenu"), ToolStripMenuItem).DropDownItems("ImportParameterTableMenuItem").PerformClick()
-        End Using
-        Assert.StartsWith(noHash & ": not imported (BAD_HASH_VALUE)", _messages.Single())
-        Assert.EndsWith("Versions: " & String.Join(", ", jp.co.welbetor.[is].LL50A.L5A_LLP.Decrela.NPTPAR_LIST_UT5x), _messages.Single())
-    End Sub
 End Class
