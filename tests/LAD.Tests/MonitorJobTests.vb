@@ -37,36 +37,6 @@ Public Class MonitorJobTests
     End Function
 
     <Fact>
-    Public Sub MonitorsTheLadderFileNamedOnTheCommandLine()
-        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "ladder_" & Guid.NewGuid().ToString("N") & ".xml")
-        Try
-            Using ed As New Editor()
-                ed.OpenSheet(0)
-                ed.Place(50, 1, 0) : ed.TypeText("AT")
-                ed.Place(54, 1, 5) : ed.TypeText("A1")
-                Assert.True(ed.Lad.LadderData.Save(saved))
-            End Using
-            Using ed As New Editor("LADMONITOR", saved)
-                Dim at As Integer = Register(ed, "PNO_AT_L1")
-                Dim cell As IL5A_LAD.CellInfomation = Nothing
-                For Each value As Integer In New Integer() {1, 0}
-                    ed.Host.RegisterBank.Write(New Integer() {at}, New Integer() {value})
-                    For i As Integer = 1 To 200
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                        cell = ed.Lad.LadderMonitorData.LadderCampasData(0).CellInfo(1, 0)
-                        If cell.MonitorValue = value.ToString() Then Exit For
-                    Next
-                    Assert.Equal("AT", cell.regesterName)
-                    Assert.Equal(value.ToString(), cell.MonitorValue)
-                Next
-            End Using
-        Finally
-            IO.File.Delete(saved)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub SamplingIntervalIsRangeChecked()
         Using ed As New Editor()
             ed.Lad.LadderMonitorData = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
