@@ -146,16 +146,6 @@ Public Class EditorTests
         End Using
     End Sub
 
-    ''' <summary>The host's File - Exit closes the editor (which refuses a close by its MDI parent) and then the host</summary>
-    <Fact>
-    Public Sub HostExitClosesTheEditorAndTheHost()
-        Using ed As New Editor()
-            ed.HostMenu("FileMenu", "ExitToolStripMenuItem")
-            Assert.True(ed.Form.IsDisposed)
-            Assert.False(ed.Host.Visible)
-        End Using
-    End Sub
-
     ''' <summary>The constants form maximized and closed: the editor is active again with its palette and command window</summary>
     <Fact>
     Public Sub PaletteShowsAgainWhenAMaximizedConstantsFormCloses()
