@@ -193,6 +193,7 @@ Public Class Editor
         Application.DoEvents()
         Dim item As ToolStripItem = menu.DropDownItems(itemName)
         menu.HideDropDown()
+        Xunit.Assert.True(item.Enabled, itemName & " is disabled")
         item.PerformClick()
         Application.DoEvents()
     End Sub
