@@ -13,32 +13,59 @@ Public Class MenuTests
         Loop
     End Sub
 
-    Private Shared Sub Click(ByVal main As MDIParent, ByVal text As String)
-        main.EditMenu.ShowDropDown()
+    Private Shared Sub Click(ByVal menu As ToolStripMenuItem, ByVal text As String)
+        menu.ShowDropDown()
         Pump(100)
-        Dim item As ToolStripItem = main.EditMenu.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = text)
+        Dim item As ToolStripItem = menu.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = text)
+        menu.HideDropDown()
         Assert.True(item.Enabled, text & " is disabled")
         item.PerformClick()
-        main.EditMenu.HideDropDown()
         Pump(300)
+    End Sub
+
+    ''' <summary>Clicks a menu item and, while the modal windows it opens run, answers each shown window of type T.</summary>
+    Private Shared Sub ClickAndAnswer(Of T As Form)(ByVal menu As ToolStripMenuItem, ByVal text As String, ByVal answer As Action(Of T))
+        Using user As New Timer With {.Interval = 200}
+            AddHandler user.Tick, Sub()
+                                      For Each f As T In Application.OpenForms.OfType(Of T)().Where(Function(x) x.Visible).ToList()
+                                          answer(f)
+                                      Next
+                                  End Sub
+            user.Start()
+            Click(menu, text)
+        End Using
+    End Sub
+
+    ''' <summary>The main window shown, File - New and the connection settings taken as they come
+    ''' (UT55A on PROFIBUS-DP) with OK: the profile window that opens.</summary>
+    Friend Shared Function OpenNewProfile() As ProfileForm
+        TestTables.Install()
+        Dim main As New MDIParent()
+        main.Show()
+        Pump(500)
+        ClickAndAnswer(Of ConnectionForm)(main.FileMenu, main.NewToolStripMenuItem.Text, Sub(f) f.OK_Button.PerformClick())
+        Pump(500)
+        Return main.MdiChildren.OfType(Of ProfileForm)().Single()
+    End Function
+
+    ''' <summary>Data - Word size of the profile window: the read and write sizes typed, OK.</summary>
+    Friend Shared Sub SetWordSizes(ByVal form As ProfileForm, ByVal read As Integer, ByVal write As Integer)
+        Dim item As ToolStripMenuItem = form.WordSizeSettingToolStripMenuItem
+        ClickAndAnswer(Of WordSizeDialog)(CType(item.OwnerItem, ToolStripMenuItem), item.Text,
+                                          Sub(dialog)
+                                              dialog.txtRdWordSize.Text = read.ToString()
+                                              dialog.txtWrWordSize.Text = write.ToString()
+                                              dialog.OK_Button.PerformClick()
+                                          End Sub)
     End Sub
 
     <Fact>
     Public Sub EditMenu_InsertsUndoesCopiesAndPastesProfileRows()
-        TestTables.Install()
-        Dim main As New MDIParent()
+        Dim form As ProfileForm = OpenNewProfile()
+        Dim main As MDIParent = CType(form.MdiParent, MDIParent)
         Try
-            main.Show()
-            Pump(500)
-            ' The profile as File - New leaves it, shown the way ShowProfileForm shows it.
-            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
             ' (room left at the end, so inserting a row pushes out no entry)
-            sheet.ProfileInfo.UpdateAreaSize(CommandDefinitionTable.AreaTypes.ReadArea, 16)
-            GetType(MDIParent).GetField("_l5adevicesheet", flags).SetValue(main, sheet)
-            GetType(MDIParent).GetMethod("ShowProfileForm", flags).Invoke(main, Nothing)
-            Pump(800)
-            Dim form As ProfileForm = main.MdiChildren.OfType(Of ProfileForm)().Single()
+            SetWordSizes(form, 16, form.ProfileData.ProfileInfo.WrAreaSize)
             Dim page = Function() form.ProfileData.ProfileInfo.RdPage(0).CommandTable
             Dim grid As DataGridView = form.dgvReadArea
             Dim row = Function(key As String) grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) key.Equals(r.Cells(4).Value)).Index
@@ -48,31 +75,31 @@ Public Class MenuTests
             grid.Focus()
             grid.CurrentCell = grid(1, row("CSP"))
             Pump(200)
-            Click(main, "&Insert rows")
+            Click(main.EditMenu, "&Insert rows")
             Assert.Equal(CByte(cspWord + 1), page().First(Function(c) c.KeyName = "PNO_CSP").WordPos)
             Dim inserted As CommandDefinitionTable = page().First(Function(c) c.WordPos = cspWord)
             Assert.Equal(CommandDefinitionTable.ADDRESS_NONE, inserted.Address)
             Assert.Equal("-", grid(3, row("CSP") - 1).FormattedValue)
 
             ' Undo brings the profile back.
-            Click(main, "&Undo")
+            Click(main.EditMenu, "&Undo")
             Assert.Equal(cspWord, page().First(Function(c) c.KeyName = "PNO_CSP").WordPos)
 
             ' Copy the CSP row and paste it over the PV row.
             grid.Focus()
             grid.CurrentCell = grid(1, row("CSP"))
             Pump(200)
-            Click(main, "&Copy")
+            Click(main.EditMenu, "&Copy")
             Dim pvWord As Byte = page().First(Function(c) c.KeyName = "PNO_PV").WordPos
             grid.CurrentCell = grid(1, row("PV"))
             Pump(200)
-            Click(main, "&Paste")
+            Click(main.EditMenu, "&Paste")
             Assert.Equal(2, page().Where(Function(c) c.KeyName = "PNO_CSP").Count())
             Assert.Equal("PNO_CSP", page().First(Function(c) c.WordPos = pvWord AndAlso Not c.IsFixed).KeyName)
 
             ' Closed, the profile window takes its items back and the main menu has its own again.
             ' (saved, so closing asks nothing)
-            DirectCast(GetType(MDIParent).GetField("_prfstatus", flags).GetValue(main), PRFStatus).Modified = False
+            form.PRFStatus.Modified = False
             form.Close()
             Pump(500)
             Assert.Same(main.UndoToolStripMenuItem, main.EditMenu.DropDownItems(0))
@@ -83,7 +110,6 @@ Public Class MenuTests
 
     <Fact>
     Public Sub Japanese_MainMenuInJapanese_AndTheProfileItemsStillMerge()
-        TestTables.Install()
         Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
         ' Debug - Language - Japanese saves the language; the restarted program reads it.
         Dim settings As New PRFProperty()
@@ -91,15 +117,9 @@ Public Class MenuTests
         Dim language As Integer = settings.Language
         settings.Language = 1041
         settings.Save()
-        Dim main As New MDIParent()
+        Dim form As ProfileForm = OpenNewProfile()
+        Dim main As MDIParent = CType(form.MdiParent, MDIParent)
         Try
-            main.Show()
-            Pump(500)
-            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            GetType(MDIParent).GetField("_l5adevicesheet", flags).SetValue(main, ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP))
-            GetType(MDIParent).GetMethod("ShowProfileForm", flags).Invoke(main, Nothing)
-            Pump(800)
-            Dim form As ProfileForm = main.MdiChildren.OfType(Of ProfileForm)().Single()
             Assert.Equal("ファイル(&F)", main.FileMenu.Text)
             Assert.Equal("編集(&E)", main.EditMenu.Text)
             Assert.Same(form.InsertRowToolStripMenuItem, main.EditMenu.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = "行の挿入(&I)"))
@@ -114,32 +134,45 @@ Public Class MenuTests
 
     <Fact>
     Public Sub PrintPreview_ShowsTheProfilePagesInLandscape()
-        ' Without a printer (a CUPS queue) the preview cannot run at all.
-        If Not New Drawing.Printing.PrinterSettings().IsValid Then Return
-        TestTables.Install()
-        Dim main As New MDIParent()
+        Assert.True(New Drawing.Printing.PrinterSettings().IsValid, "no printer: the preview needs a CUPS default queue")
+        Dim form As ProfileForm = OpenNewProfile()
+        Dim main As MDIParent = CType(form.MdiParent, MDIParent)
+        ' The user takes Preview in the print dialog, then looks at the first page (white on the preview's grey).
+        Dim page As Drawing.Rectangle = Drawing.Rectangle.Empty
         Try
-            main.Show()
-            Pump(500)
-            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            GetType(MDIParent).GetField("_l5adevicesheet", flags).SetValue(main, ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP))
-            GetType(MDIParent).GetMethod("ShowProfileForm", flags).Invoke(main, Nothing)
-            Pump(500)
-            ' The document File - Print - Preview renders, as the preview dialog renders it.
-            Dim args() As Object = {Nothing}
-            GetType(MDIParent).GetMethod("GetPrintSettings", flags).Invoke(main, args)
-            Dim document As Drawing.Printing.PrintDocument = CType(args(0), Drawing.Printing.PrintDocument)
-            GetType(MDIParent).GetField("PrintInitialize", flags).SetValue(main, True)
-            Dim preview As New Drawing.Printing.PreviewPrintController()
-            document.PrintController = preview
-            document.Print()
-
-            Dim pages() As Drawing.Printing.PreviewPageInfo = preview.GetPreviewPageInfo()
-            Assert.NotEmpty(pages)
-            Assert.All(pages, Sub(page) Assert.True(page.Image.Width > page.Image.Height, page.Image.Size.ToString()))
+            ClickAndAnswer(Of Form)(main.FileMenu, main.PrintToolStripMenuItem.Text,
+                                    Sub(f)
+                                        If TypeOf f Is PrintSelectionDialog Then
+                                            CType(f, PrintSelectionDialog).ButtonPreview.PerformClick()
+                                        ElseIf TypeOf f Is PrintPreviewDialog Then
+                                            page = FirstPage(CType(f, PrintPreviewDialog).PrintPreviewControl)
+                                            If Not page.IsEmpty Then f.Close()
+                                        End If
+                                    End Sub)
         Finally
             main.Dispose()
         End Try
+        Assert.False(page.IsEmpty, "no page in the preview")
+        Assert.True(page.Width > page.Height, page.ToString())
     End Sub
+
+    ''' <summary>The first page a preview control shows: its white pixels from the first row holding
+    ''' any down to the next row without (the grey between the pages).</summary>
+    Private Shared Function FirstPage(ByVal control As Control) As Drawing.Rectangle
+        Using image As New Drawing.Bitmap(control.Width, control.Height)
+            control.DrawToBitmap(image, New Drawing.Rectangle(0, 0, image.Width, image.Height))
+            Dim page As Drawing.Rectangle = Drawing.Rectangle.Empty
+            For y As Integer = 0 To image.Height - 1
+                Dim white As List(Of Integer) = Enumerable.Range(0, image.Width).Where(Function(x) image.GetPixel(x, y).ToArgb() = Drawing.Color.White.ToArgb()).ToList()
+                If white.Count = 0 Then
+                    If Not page.IsEmpty Then Exit For
+                Else
+                    Dim row As Drawing.Rectangle = Drawing.Rectangle.FromLTRB(white.Min(), y, white.Max() + 1, y + 1)
+                    page = If(page.IsEmpty, row, Drawing.Rectangle.Union(page, row))
+                End If
+            Next
+            Return page
+        End Using
+    End Function
 
 End Class

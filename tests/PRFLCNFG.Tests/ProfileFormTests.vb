@@ -15,13 +15,10 @@ Public Class ProfileFormTests
 
     <Fact>
     Public Sub AddressEdit_ClearsTheParameter_AndUndoBringsItBack()
-        TestTables.Install()
-        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
-        Dim status As New PRFStatus()
-        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = status, .PRFProperty = New PRFProperty()}
+        Dim form As ProfileForm = MenuTests.OpenNewProfile()
+        ' (saved: nothing modified yet)
+        form.PRFStatus.Modified = False
         Try
-            form.Show()
-            Pump(300)
             Dim grid As DataGridView = form.dgvReadArea
             Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) "CSP".Equals(r.Cells(4).Value)).Index
             Dim wordPos As Byte = CByte(grid(1, row).Value)
@@ -34,7 +31,7 @@ Public Class ProfileFormTests
             Dim edited As CommandDefinitionTable = tableRow()
             Assert.Equal(CByte(&H40), edited.Address)
             Assert.Equal(String.Empty, edited.KeyName)
-            Assert.True(status.Modified)
+            Assert.True(form.PRFStatus.Modified)
 
             grid.Focus()
             Assert.True(form.UndoToolStripMenuItem.Enabled)
@@ -45,35 +42,27 @@ Public Class ProfileFormTests
             Assert.Equal("PNO_CSP", restored.KeyName)
             Assert.True(form.RedoToolStripMenuItem.Enabled)
         Finally
-            form.Dispose()
+            form.MdiParent.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub AnotherProfileTab_TheGridsFillItsPage()
-        TestTables.Install()
-        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
-        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+        Dim form As ProfileForm = MenuTests.OpenNewProfile()
         Try
-            form.Show()
-            Pump(300)
             form.TabPgCtl.SelectedIndex = 1
             Pump(300)
             Assert.Same(form.TabPgCtl.SelectedTab, form.SplitContainerGrid.Parent)
             Assert.Equal(form.TabPgCtl.SelectedTab.DisplayRectangle.Size, form.SplitContainerGrid.Size)
         Finally
-            form.Dispose()
+            form.MdiParent.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub FixedDataDetails_ShowsFixedRows_AndHidingThemLeavesTheProfileAsItWas()
-        TestTables.Install()
-        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
-        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+        Dim form As ProfileForm = MenuTests.OpenNewProfile()
         Try
-            form.Show()
-            Pump(300)
             Dim rows = Function() form.ProfileData.ProfileInfo.RdPage(0).CommandTable.Select(Function(c) c.ExportToString()).ToList()
             Dim before As List(Of String) = rows()
             Dim shown As Integer = form.dgvReadArea.RowCount
@@ -86,19 +75,15 @@ Public Class ProfileFormTests
             Assert.Equal(shown, form.dgvReadArea.RowCount)
             Assert.Equal(before, rows())
         Finally
-            form.Dispose()
+            form.MdiParent.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub RegisterDroppedOnAnEmptyRow_TakesUnitAndRegister()
-        TestTables.Install()
-        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
-        sheet.ProfileInfo.UpdateAreaSize(CommandDefinitionTable.AreaTypes.WriteArea, sheet.ProfileInfo.WrAreaSize + 1)
-        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+        Dim form As ProfileForm = MenuTests.OpenNewProfile()
         Try
-            form.Show()
-            Pump(300)
+            MenuTests.SetWordSizes(form, form.ProfileData.ProfileInfo.RdAreaSize, form.ProfileData.ProfileInfo.WrAreaSize + 1)
             Dim grid As DataGridView = form.dgvWriteArea
             Dim row As Integer = grid.RowCount - 1
             Dim word As Byte = CByte(grid(1, row).Value)
@@ -116,15 +101,13 @@ Public Class ProfileFormTests
             Assert.Equal(CByte(1), dropped.Address)
             Assert.Equal("P", grid(ProfileForm.DgvColSetting.paraSign, row).Value)
         Finally
-            form.Dispose()
+            form.MdiParent.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub TypedUnknownSign_IsRefusedWithItsMessage_AndTheRowKeepsItsRegister()
-        TestTables.Install()
-        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
-        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+        Dim form As ProfileForm = MenuTests.OpenNewProfile()
         ' The message box is answered as a user would; its title is kept.
         Dim shownMessages As New List(Of String)
         Dim answer As New Timer() With {.Interval = 100}
@@ -135,8 +118,6 @@ Public Class ProfileFormTests
                                     Next
                                 End Sub
         Try
-            form.Show()
-            Pump(300)
             Dim grid As DataGridView = form.dgvWriteArea
             Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) "A1".Equals(r.Cells(4).Value)).Index
             grid.Focus()
@@ -154,7 +135,7 @@ Public Class ProfileFormTests
             Assert.DoesNotContain(form.ProfileData.ProfileInfo.WrPage(0).CommandTable, Function(c) c.KeyName.Contains("XYZ"))
         Finally
             answer.Dispose()
-            form.Dispose()
+            form.MdiParent.Dispose()
         End Try
     End Sub
 
