@@ -79,65 +79,42 @@ Public Class ProfileFormTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub RegisterDroppedOnAnEmptyRow_TakesUnitAndRegister()
-        Dim form As ProfileForm = MenuTests.OpenNewProfile()
-        Try
-            MenuTests.SetWordSizes(form, form.ProfileData.ProfileInfo.RdAreaSize, form.ProfileData.ProfileInfo.WrAreaSize + 1)
-            Dim grid As DataGridView = form.dgvWriteArea
-            Dim row As Integer = grid.RowCount - 1
-            Dim word As Byte = CByte(grid(1, row).Value)
-            ' What the register tree hands DoDragDrop for "P" of unit 01.
-            Dim registers As List(Of RegisterManager.DRegisterInfo) = RegisterManager.GetDRegisterList(Connection.Models.UT55A)
-            Dim item As New DragItemInfo With {.address = 1, .dregInfo = registers(RegisterManager.FindRegIndexByKeyName(registers, "PNO_P"))}
-            Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(ProfileForm.DgvColSetting.paraSign, row, False)
-            Dim target As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2))
-            Dim drop As New DragEventArgs(New DataObject(item), 0, target.X, target.Y, DragDropEffects.All, DragDropEffects.Copy)
-            GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {drop})
-            Pump(300)
-
-            Dim dropped As CommandDefinitionTable = form.ProfileData.ProfileInfo.WrPage(0).CommandTable.First(Function(c) c.WordPos = word)
-            Assert.Equal("PNO_P", dropped.KeyName)
-            Assert.Equal(CByte(1), dropped.Address)
-            Assert.Equal("P", grid(ProfileForm.DgvColSetting.paraSign, row).Value)
-        Finally
-            form.MdiParent.Dispose()
-        End Try
+    ''' <summary>"P" of unit 01 dropped on the sign cell of the grid's row (what the register tree hands DoDragDrop).</summary>
+    Private Shared Sub DropP(ByVal grid As DataGridView, ByVal row As Integer)
+        Dim registers As List(Of RegisterManager.DRegisterInfo) = RegisterManager.GetDRegisterList(Connection.Models.UT55A)
+        Dim item As New DragItemInfo With {.address = 1, .dregInfo = registers(RegisterManager.FindRegIndexByKeyName(registers, "PNO_P"))}
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(ProfileForm.DgvColSetting.paraSign, row, False)
+        Dim target As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2))
+        Dim drop As New DragEventArgs(New DataObject(item), 0, target.X, target.Y, DragDropEffects.All, DragDropEffects.Copy)
+        GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {drop})
+        Pump(300)
     End Sub
 
     <Fact>
-    Public Sub RegistersDroppedAfterAnotherSignCellWasClicked_StayInTheirRows()
-        TestTables.Install()
-        Dim sheet As L5ADeviceSheet = ProfileJobTests.NewProfile(ModbusMaster.OpennetworkProtcols.PROFIBUS_DP)
-        sheet.ProfileInfo.UpdateAreaSize(CommandDefinitionTable.AreaTypes.WriteArea, sheet.ProfileInfo.WrAreaSize + 2)
-        Dim form As New ProfileForm() With {.ProfileData = sheet, .PRFStatus = New PRFStatus(), .PRFProperty = New PRFProperty()}
+    Public Sub RegistersDroppedOnEmptyRows_TakeUnitAndRegister_AlsoAfterAnotherSignCellWasClicked()
+        Dim form As ProfileForm = MenuTests.OpenNewProfile()
         Try
-            form.Show()
-            Pump(300)
+            MenuTests.SetWordSizes(form, form.ProfileData.ProfileInfo.RdAreaSize, form.ProfileData.ProfileInfo.WrAreaSize + 2)
             Dim grid As DataGridView = form.dgvWriteArea
             Dim sign As Integer = ProfileForm.DgvColSetting.paraSign
-            Dim registers As List(Of RegisterManager.DRegisterInfo) = RegisterManager.GetDRegisterList(Connection.Models.UT55A)
-            Dim item As New DragItemInfo With {.address = 1, .dregInfo = registers(RegisterManager.FindRegIndexByKeyName(registers, "PNO_P"))}
-            ' "P" of unit 01 dropped on an empty row (its unit changes, so the grid is refilled).
-            Dim drop = Sub(row As Integer)
-                           Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(sign, row, False)
-                           Dim target As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2))
-                           GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {New DragEventArgs(New DataObject(item), 0, target.X, target.Y, DragDropEffects.All, DragDropEffects.Copy)})
-                           Pump(300)
-                       End Sub
             Dim first As Integer = grid.RowCount - 2
-            drop(first)
-            ' The A1 sign cell clicked, then the press on the register list that starts the next drag.
+            Dim word As Byte = CByte(grid(1, first).Value)
+            DropP(grid, first)
+            Dim dropped As CommandDefinitionTable = form.ProfileData.ProfileInfo.WrPage(0).CommandTable.First(Function(c) c.WordPos = word)
+            Assert.Equal("PNO_P", dropped.KeyName)
+            Assert.Equal(CByte(1), dropped.Address)
+
+            ' The A1 sign cell clicked, then the press on the register list that starts the next drag
+            ' (the grid is refilled with the cell still in edit).
             grid.Focus()
             grid.CurrentCell = grid(sign, first - 1)
             Pump(200)
             form.RegTree.TreeViewRegister.Focus()
-            drop(first + 1)
-
+            DropP(grid, first + 1)
             Assert.Equal({"A1", "P", "P"}, {grid(sign, first - 1).Value, grid(sign, first).Value, grid(sign, first + 1).Value})
             Assert.Equal("01", grid(ProfileForm.DgvColSetting.address, first + 1).FormattedValue)
         Finally
-            form.Dispose()
+            form.MdiParent.Dispose()
         End Try
     End Sub
 
