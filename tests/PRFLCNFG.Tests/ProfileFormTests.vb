@@ -91,7 +91,7 @@ Public Class ProfileFormTests
     End Sub
 
     <Fact>
-    Public Sub RegistersDroppedOnEmptyRows_TakeUnitAndRegister_AlsoAfterAnotherSignCellWasClicked()
+    Public Sub RegistersDroppedOnEmptyRows_TakeUnitAndRegister_AlsoAfterAnotherSignCellWasClicked_AndTheGridMovesOn()
         Dim form As ProfileForm = MenuTests.OpenNewProfile()
         Try
             MenuTests.SetWordSizes(form, form.ProfileData.ProfileInfo.RdAreaSize, form.ProfileData.ProfileInfo.WrAreaSize + 2)
@@ -113,6 +113,11 @@ Public Class ProfileFormTests
             DropP(grid, first + 1)
             Assert.Equal({"A1", "P", "P"}, {grid(sign, first - 1).Value, grid(sign, first).Value, grid(sign, first + 1).Value})
             Assert.Equal("01", grid(ProfileForm.DgvColSetting.address, first + 1).FormattedValue)
+            ' The dropped row's address cell is in edit (the grid edits on entering a cell) on its unit,
+            ' and a click on another cell moves there.
+            Assert.Equal("01", grid.EditingControl.Text)
+            grid.CurrentCell = grid(sign, first)
+            Assert.Equal(first, grid.CurrentCell.RowIndex)
         Finally
             form.MdiParent.Dispose()
         End Try
