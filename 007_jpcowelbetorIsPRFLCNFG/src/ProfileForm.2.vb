@@ -64,7 +64,7 @@ Partial Public Class ProfileForm
             comboEditCtl = DirectCast(e.Control, DataGridViewComboBoxEditingControl)
             AddHandler comboEditCtl.PreviewKeyDown, AddressOf dgvCmdArea_PreviewKeyDown
             ' Mono's combo editor opens on the list's first item ("-"), not on the cell's unit, and its
-            ' text is what ending the edit parses back ("-" does not parse as the cell's Byte).
+            ' text is what ending the edit stores.
             comboEditCtl.SelectedIndex = comboEditCtl.FindStringExact(CStr(gridView.CurrentCell.FormattedValue))
         End If
     End Sub

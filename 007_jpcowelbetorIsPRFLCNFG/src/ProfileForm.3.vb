@@ -69,7 +69,7 @@ Partial Public Class ProfileForm
             End If
 
             ' The rows are rebuilt from the table, so an open edit is dropped: under Mono an edit that
-            ' cannot end (the address combo's) keeps a removed cell current through Rows.Clear.
+            ' cannot end (a refused value's) keeps a removed cell current through Rows.Clear.
             targetGrid.CancelEdit()
             targetGrid.Rows.Clear()
             targetGrid.RowCount = AddRowCount
@@ -501,6 +501,7 @@ Partial Public Class ProfileForm
         ' and column 1 is stored.
         DataGridView.RowCount = 0
         Dim dCol As DataGridViewComboBoxColumn = DirectCast(DataGridView.Columns(3), DataGridViewComboBoxColumn)
+        dCol.CellTemplate = New AddressComboCell()
         dCol.DataSource = adrDataTable
         dCol.DisplayMember = adrDataTable.Columns(0).ColumnName
         dCol.ValueMember = adrDataTable.Columns(1).ColumnName

@@ -250,4 +250,17 @@ Partial Public Class ProfileForm
             e.FormattingApplied = True
         End If
     End Sub
+
+    ''' <summary>
+    ''' Mono ends the edit of a combo box cell by parsing the editor's text with the converter of
+    ''' the cell's value (a Byte), not through its list ("-" does not parse, and the grid stays on
+    ''' the cell): the address column's cells take the list's value of the chosen text.
+    ''' </summary>
+    Private Class AddressComboCell
+        Inherits DataGridViewComboBoxCell
+        Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle,
+            ByVal formattedValueTypeConverter As ComponentModel.TypeConverter, ByVal valueTypeConverter As ComponentModel.TypeConverter) As Object
+            Return DirectCast(DataSource, DataTable).Rows.Cast(Of DataRow)().First(Function(r) r(DisplayMember).Equals(formattedValue))(ValueMember)
+        End Function
+    End Class
 End Class

@@ -24,9 +24,16 @@ Public Class ProfileFormTests
             Dim wordPos As Byte = CByte(grid(1, row).Value)
             Dim tableRow = Function() form.ProfileData.ProfileInfo.RdPage(0).CommandTable.First(Function(c) c.WordPos = wordPos AndAlso Not c.IsFixed)
 
+            ' "-" chosen in the cell's combo editor (the grid edits on entering a cell; under Mono the
+            ' form's first combo editor binds its list and that puts the grid back on its first cell,
+            ' so the cell is entered twice); moving on to the word cell ends the edit.
             grid.Focus()
             grid.CurrentCell = grid(3, row)
-            grid(3, row).Value = CByte(&H40)
+            grid.CurrentCell = grid(3, row)
+            Dim combo As ComboBox = CType(grid.EditingControl, ComboBox)
+            combo.SelectedIndex = combo.FindStringExact("-")
+            grid.CurrentCell = grid(1, row)
+            Assert.Equal(1, grid.CurrentCell.ColumnIndex)
             Pump(300)
             Dim edited As CommandDefinitionTable = tableRow()
             Assert.Equal(CByte(&H40), edited.Address)
