@@ -23,9 +23,10 @@ Partial Public Class Host
             For Each refused As IL5A_LLP.ErrorImportDLL In errors.Concat(skips)
                 lines.Add(String.Format("{0}: not imported ({1})", refused.Path, refused.ErrorType))
             Next
+            Dim versions As String() = _llp.NPTPAR_LIST(IL5A_Host.DLLType.UT5x, True)
             ' 005 skips a file named like a version it has without a word: then no version is added
-            If lines.Count = 0 Then lines.Add(dialog.FileName & If(_llp.NPTPAR_LIST(IL5A_Host.DLLType.UT5x, True).Length = before, ": nothing imported (a table of this version is there already)", ": imported"))
-            lines.Add("Versions: " & String.Join(", ", _llp.NPTPAR_LIST(IL5A_Host.DLLType.UT5x, True)))
+            If lines.Count = 0 Then lines.Add(dialog.FileName & If(versions.Length = before, ": nothing imported (a table of this version is there already)", ": imported"))
+            lines.Add("Versions: " & String.Join(", ", versions))
             ShowStatus(lines(0))
             NeptuneMsgBox(String.Join(vbCrLf, lines), If(errors.Count + skips.Count > 0, MsgBoxStyle.Exclamation, MsgBoxStyle.Information))
         End Using
