@@ -254,13 +254,15 @@ Partial Public Class ProfileForm
     ''' <summary>
     ''' Mono ends the edit of a combo box cell by parsing the editor's text with the converter of
     ''' the cell's value (a Byte), not through its list ("-" does not parse, and the grid stays on
-    ''' the cell): the address column's cells take the list's value of the chosen text.
+    ''' the cell): the address column's cells take the list's value of the chosen text. A text outside
+    ''' the list, and a read-only cell (Mono begins edits there too), keep the cell's value.
     ''' </summary>
     Private Class AddressComboCell
         Inherits DataGridViewComboBoxCell
         Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle,
             ByVal formattedValueTypeConverter As ComponentModel.TypeConverter, ByVal valueTypeConverter As ComponentModel.TypeConverter) As Object
-            Return DirectCast(DataSource, DataTable).Rows.Cast(Of DataRow)().First(Function(r) r(DisplayMember).Equals(formattedValue))(ValueMember)
+            Dim row As DataRow = DirectCast(DataSource, DataTable).Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) r(DisplayMember).Equals(formattedValue))
+            Return If(IsNothing(row) OrElse [ReadOnly], Value, row(ValueMember))
         End Function
     End Class
 End Class

@@ -37,13 +37,23 @@ Public Class MenuTests
     End Sub
 
     ''' <summary>The main window shown, File - New and the connection settings taken as they come
-    ''' (UT55A on PROFIBUS-DP) with OK: the profile window that opens.</summary>
-    Friend Shared Function OpenNewProfile() As ProfileForm
+    ''' (UT55A on PROFIBUS-DP, or on the protocol given) with OK: the profile window that opens
+    ''' (a message that the recommended data was cut is closed).</summary>
+    Friend Shared Function OpenNewProfile(Optional ByVal protocol As String = Nothing) As ProfileForm
         TestTables.Install()
         Dim main As New MDIParent()
         main.Show()
         Pump(500)
-        ClickAndAnswer(Of ConnectionForm)(main.FileMenu, main.NewToolStripMenuItem.Text, Sub(f) f.OK_Button.PerformClick())
+        ClickAndAnswer(Of Form)(main.FileMenu, main.NewToolStripMenuItem.Text,
+                                Sub(f)
+                                    If Not TypeOf f Is ConnectionForm Then
+                                        If f.Modal Then f.Close()
+                                        Return
+                                    End If
+                                    Dim connection As ConnectionForm = CType(f, ConnectionForm)
+                                    If Not IsNothing(protocol) Then connection.ComboBoxProtocol.SelectedItem = protocol
+                                    connection.OK_Button.PerformClick()
+                                End Sub)
         Pump(500)
         Return main.MdiChildren.OfType(Of ProfileForm)().Single()
     End Function

@@ -53,14 +53,26 @@ Public Class ProfileFormTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub AnotherProfileTab_TheGridsFillItsPage()
-        Dim form As ProfileForm = MenuTests.OpenNewProfile()
+    <Theory>
+    <InlineData("PROFIBUS-DP")>
+    <InlineData("CC-Link Ver.1")>
+    Public Sub AnotherProfileTab_TheGridsFillItsPage_AndBackOnTheFirstTabAWordCellCanBeChosen(ByVal protocol As String)
+        Dim form As ProfileForm = MenuTests.OpenNewProfile(protocol)
         Try
+            Dim cclink As Boolean = protocol.StartsWith("CC-Link")
+            Dim container As SplitContainer = If(cclink, form.SplitContainerCCLinkGrid, form.SplitContainerGrid)
             form.TabPgCtl.SelectedIndex = 1
             Pump(300)
-            Assert.Same(form.TabPgCtl.SelectedTab, form.SplitContainerGrid.Parent)
-            Assert.Equal(form.TabPgCtl.SelectedTab.DisplayRectangle.Size, form.SplitContainerGrid.Size)
+            Assert.Same(form.TabPgCtl.SelectedTab, container.Parent)
+            Assert.Equal(form.TabPgCtl.SelectedTab.DisplayRectangle.Size, container.Size)
+
+            ' (on CC-Link the grid comes back on the summary row "0-383", whose address is none of the list's)
+            form.TabPgCtl.SelectedIndex = 0
+            Pump(300)
+            Dim grid As DataGridView = If(cclink, form.DataGridViewCCLinkOUTWord, form.dgvWriteArea)
+            grid.Focus()
+            grid.CurrentCell = grid(ProfileForm.DgvColSetting.paraSign, 2)
+            Assert.Equal(2, grid.CurrentCell.RowIndex)
         Finally
             form.MdiParent.Dispose()
         End Try
