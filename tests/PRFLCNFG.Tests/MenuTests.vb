@@ -154,7 +154,9 @@ Public Class MenuTests
                                     Sub(f)
                                         If TypeOf f Is PrintSelectionDialog Then
                                             CType(f, PrintSelectionDialog).ButtonPreview.PerformClick()
-                                        ElseIf TypeOf f Is PrintPreviewDialog Then
+                                        ElseIf TypeOf f Is PrintPreviewDialog AndAlso Not New Diagnostics.StackTrace().GetFrames().Any(Function(frame) frame.GetMethod().Name = "GeneratePreview") Then
+                                            ' (not while the preview builds its pages: the print's QueryPageSettings runs DoEvents,
+                                            ' and drawing the control then builds them anew and disposes the first ones)
                                             page = FirstPage(CType(f, PrintPreviewDialog).PrintPreviewControl)
                                             If Not page.IsEmpty Then f.Close()
                                         End If
