@@ -243,7 +243,7 @@ Partial Public Class Base
         'ヘッダーは必ず追加
         'ヘッダーはFooter以下には追加できない
 
-        Dim printEndPosition As Integer = CInt(e.Graphics.VisibleClipBounds.Height) - footerStart
+        Dim printEndPosition As Integer = e.PageBounds.Height - footerStart
         ' The left edge is indented 40 past the margin, and the right edge stops 90 short of the
         ' margin width. Example: X 100 and width 600 give 140 and 650.
         Dim marginLeft As Integer = e.MarginBounds.X + NextPrintBlank

@@ -103,11 +103,13 @@ Partial Public Class Base
     Me._retrievalDialog.ShowInTaskbar = False
     Me._retrievalDialog.DllType = jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host.ModelDLLReference.GetSeriesByModel(_l5a_dataSystem.GetModel, _l5a_dataSystem.GetSYS_TYPE1)
 
-    If Me._retrievalDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-      Return Windows.Forms.DialogResult.OK
-    Else
-      Return Windows.Forms.DialogResult.Cancel
-    End If
+    Using Me._retrievalDialog
+      If Me._retrievalDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+        Return Windows.Forms.DialogResult.OK
+      Else
+        Return Windows.Forms.DialogResult.Cancel
+      End If
+    End Using
   End Function
 #End Region
 
@@ -134,11 +136,13 @@ Partial Public Class Base
     Me._replacementDialog.CNTBit_BKRegListName = _ladderForm.CNTBit_BKRegListName
     Me._replacementDialog.ShowInTaskbar = False
 
-    If Me._replacementDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-      Return Windows.Forms.DialogResult.OK
-    Else
-      Return Windows.Forms.DialogResult.Cancel
-    End If
+    Using Me._replacementDialog
+      If Me._replacementDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+        Return Windows.Forms.DialogResult.OK
+      Else
+        Return Windows.Forms.DialogResult.Cancel
+      End If
+    End Using
   End Function
 #End Region
 

@@ -43,7 +43,7 @@ Public Class RetrievalDialog
     ''' </summary>
     Private Enum LstResultWidth
         RegisterName = 110
-        Column = 60
+        Column = 130
         Command = 110
     End Enum
 #End Region

@@ -219,9 +219,9 @@ Partial Public Class Host
                         _lad.ShowLadderForm()
                     Case "LADMONITOR" : _lad.ShowLadderMonitorForm(PARA_VER)
                     Case Else
-                        ' the debug view of a mnemonic file the user picks (cancel: the monitor data as it is)
+                        ' the debug view of a mnemonic file the user picks, converted into empty sheets (cancel: the monitor data as it is)
                         Using dialog As New OpenFileDialog With {.Title = "Mnemonic file", .Filter = "Mnemonic files (*.txt)|*.txt|All files (*.*)|*.*"}
-                            If dialog.ShowDialog(Me) = DialogResult.OK Then _lad.RvsNimoniccPath = dialog.FileName
+                            If dialog.ShowDialog(Me) = DialogResult.OK Then _lad.RvsNimoniccPath = dialog.FileName : monitor.LadderCampasData = New IL5A_LAD.L5A_DataLadder().LadderCampasData
                         End Using
                         _lad.ShowLadderDebugForm()
                 End Select
