@@ -4,14 +4,15 @@ Partial Public Class Host
 
     Private Const SEG_TIME_UNUSED As String = "65535"
 
-#Region "File menu for the step editor (save/open step data, pattern CSV, pattern print)"
+#Region "File menu for the step editor (save/open step data, pattern CSV, pattern print, print preview)"
     Private Sub Host_LoadStepMenus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         If _target <> "STP" Then Return
         Dim items As ToolStripItem() = {
             New ToolStripMenuItem("&Save step data...", Nothing, AddressOf SaveStepData_Click) With {.Name = "SaveStepDataMenuItem"},
             New ToolStripMenuItem("&Open step data...", Nothing, AddressOf OpenStepData_Click) With {.Name = "OpenStepDataMenuItem"},
             New ToolStripMenuItem("Pattern &CSV...", Nothing, AddressOf PatternCsv_Click) With {.Name = "PatternCsvMenuItem"},
-            New ToolStripMenuItem("&Print pattern...", Nothing, AddressOf PrintPattern_Click) With {.Name = "PrintPatternMenuItem"},
+            New ToolStripMenuItem("&Print pattern...", Nothing, Sub() PrintPattern(False)) With {.Name = "PrintPatternMenuItem"},
+            New ToolStripMenuItem("Print pre&view...", Nothing, Sub() PrintPattern(True)) With {.Name = "PrintPreviewPatternMenuItem"},
             New ToolStripSeparator()}
         For i As Integer = 0 To items.Length - 1
             FileMenu.DropDownItems.Insert(i, items(i))
@@ -85,12 +86,12 @@ Partial Public Class Host
         End Using
     End Sub
 
-    ''' <summary>Print preview of the ticked patterns (the plug-in draws each page below the host's title).</summary>
-    Private Sub PrintPattern_Click(ByVal sender As Object, ByVal e As EventArgs)
+    ''' <summary>Prints (printer chosen in the print dialog) or previews the ticked patterns (the plug-in draws each page below the host's title).</summary>
+    Private Sub PrintPattern(ByVal preview As Boolean)
         If _stp Is Nothing Then Return
         Dim data As IL5A_STP.L5A_DataStep = SelectPatterns(IL5A_STP.L5A_DataStep.PatternSelectType.PrintPattern)
         If data Is Nothing Then Return
-        PrintPages("Program pattern", AddressOf _stp.Print_Init, Sub(page) _stp.GetPrintPage(data, page, PrintTitle(page, "Program pattern"), page.MarginBounds.Bottom), True)
+        PrintPages("Program pattern", AddressOf _stp.Print_Init, Sub(page) _stp.GetPrintPage(data, page, PrintTitle(page, "Program pattern"), page.MarginBounds.Bottom), preview)
     End Sub
 #End Region
 
