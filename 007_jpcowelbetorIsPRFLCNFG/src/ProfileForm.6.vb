@@ -106,13 +106,14 @@ Partial Public Class ProfileForm
         RaiseEvent ProfileFormResult(_result, e)
     End Sub
 
-    ''' <summary>Checks a typed cell (sign, D register number, bit number); a refused value keeps the cell in edit.</summary>
+    ''' <summary>Checks a typed cell (sign, D register number, bit number); a refused value keeps the cell in edit, an unchanged text changes nothing.</summary>
     Private Sub dgvCmdArea_CellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs) Handles _
         dgvReadArea.CellValidating, dgvWriteArea.CellValidating, DataGridViewCCLinkINBit.CellValidating,
         DataGridViewCCLinkINWord.CellValidating, DataGridViewCCLinkOUTBit.CellValidating, DataGridViewCCLinkOUTWord.CellValidating
 
         Dim grid As DataGridView = DirectCast(sender, DataGridView)
-        If Not (grid.IsCurrentCellDirty OrElse grid.IsCurrentCellInEditMode) OrElse Not (e.ColumnIndex = 4 Or e.ColumnIndex = 7 Or e.ColumnIndex = 8) Then
+        If Not (grid.IsCurrentCellDirty OrElse grid.IsCurrentCellInEditMode) OrElse Not (e.ColumnIndex = 4 Or e.ColumnIndex = 7 Or e.ColumnIndex = 8) OrElse
+           Equals(e.FormattedValue, grid(e.ColumnIndex, e.RowIndex).FormattedValue) Then
             gridEnterKeyFlg = False
             Return
         End If

@@ -160,6 +160,11 @@ Public Class ProfileFormTests
             grid.Focus()
             grid.CurrentCell = grid(ProfileForm.DgvColSetting.paraSign, row)
             Pump(200)
+            ' Entered and left unchanged, the sign cell changes nothing.
+            form.PRFStatus.Modified = False
+            If Not grid.IsCurrentCellInEditMode Then grid.BeginEdit(True)
+            Assert.True(grid.EndEdit())
+            Assert.False(form.PRFStatus.Modified)
             ' (the grid edits on entering a cell)
             If Not grid.IsCurrentCellInEditMode Then grid.BeginEdit(True)
             grid.EditingControl.Text = "XYZ"
