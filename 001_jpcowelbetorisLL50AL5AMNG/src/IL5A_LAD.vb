@@ -983,9 +983,9 @@ Public Interface IL5A_LAD
                 If isNewData Then
                     Me.ConstRegister(index) = registData
                 Else
-                    If IsNothing(Me.ConstRegister(index)) Then
-                        Me.ConstRegister(index) = registData
-                    End If
+                    registData.Data = Me.ConstRegister(index).Data
+                    registData.DecimalPlace = Me.ConstRegister(index).DecimalPlace
+                    Me.ConstRegister(index) = registData
                 End If
             Next
 
