@@ -1226,7 +1226,7 @@ Partial Public Class PTNSelectDialog
                         Continue For
                     End If
 
-                    If Not _myOwner.CheckOnePatternSegNum(IL5A_STP.SegCheckType.LOAD_PATTERN_INCLUDE_SEG0, ii + 1, ii + 1, 0, 0) Then
+                    If Not _myOwner.CheckOnePatternSegNum(IL5A_STP.SegCheckType.LOAD_PATTERN_INCLUDE_SEG0, CInt(Me.DataGridViewPTN_B(2, ii).Value), ii + 1, 0, 0) Then
                         Me.setErrorList(errList, ii, My.Resources.PTN_8, My.Resources.PTN_7)
                         DataGridViewPTN_B(0, ii).Value = False
                         Continue For
