@@ -239,6 +239,7 @@ Partial Public Class StepForm
 				maxW = CInt(w)
 			End If
 		Next
+		g.Dispose()
 	End Sub
 
 	Private Sub TextEditCtrl_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -417,6 +418,8 @@ Partial Public Class StepForm
 
 			End With
 		Catch ex As Exception
+			Me._myOwner.Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation)
+			CType(sender, DataGridView).CancelEdit()
 		End Try
 	End Sub
 
