@@ -181,7 +181,7 @@ Partial Public Class StepForm
         If extraCnt > 0 Then
             Dim selStart As Integer = CType(sender, TextBox).SelectionStart
             CType(sender, TextBox).Text = CutExtraString(str, extraCnt)
-            CType(sender, TextBox).SelectionStart = selStart + extraCnt - 1
+            CType(sender, TextBox).SelectionStart = Math.Min(selStart, CType(sender, TextBox).Text.Length)
         End If
     End Sub
 
