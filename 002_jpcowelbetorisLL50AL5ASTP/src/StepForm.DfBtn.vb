@@ -616,13 +616,24 @@ Partial Public Class StepForm
 
         _myOwner.CopyPTN(retPTN + 1, tempPtn + 1)
 
+        Dim dstIdx As Integer = -1
+        For i As Integer = 0 To UBound(_myOwner.L5A_StepData.PatternDatas)
+            If _myOwner.L5A_StepData.PatternDatas(i).PTN_No = tempPtn + 1 Then
+                dstIdx = i
+                Exit For
+            End If
+        Next
+
         ' Remove followed by Add keeps a single entry for the destination number, even when it was
         ' already listed.
         _myOwner.L5A_StepData.PatternNum.Remove(tempPtn + 1)
         _myOwner.L5A_StepData.PatternNum.Add(tempPtn + 1)
-        ' This grows PatternDatas by one slot. Its length becomes the old Count plus one, and the
-        ' copied pattern goes into that new last slot.
-        ReDim Preserve _myOwner.L5A_StepData.PatternDatas(_myOwner.L5A_StepData.PatternDatas.Count)
+        ' When the destination has no entry yet, this grows PatternDatas by one slot and the
+        ' copied pattern goes into that new last slot. Otherwise its existing entry is reused.
+        If dstIdx < 0 Then
+            ReDim Preserve _myOwner.L5A_StepData.PatternDatas(_myOwner.L5A_StepData.PatternDatas.Count)
+            dstIdx = UBound(_myOwner.L5A_StepData.PatternDatas)
+        End If
 
         ' retPTN is reused here. It changes from a pattern number to the index of the source
         ' pattern's entry in PatternDatas, because that array's order does not follow pattern
@@ -635,11 +646,11 @@ Partial Public Class StepForm
             End If
         Next
 
-        _myOwner.L5A_StepData.PatternDatas(_myOwner.L5A_StepData.PatternDatas.Count - 1) = _myOwner.L5A_StepData.PatternDatas(retPTN).Clone
+        _myOwner.L5A_StepData.PatternDatas(dstIdx) = _myOwner.L5A_StepData.PatternDatas(retPTN).Clone
 
-        ' The clone is stored first and PTN_No is then changed only on the new last entry, so the
+        ' The clone is stored first and PTN_No is then changed only on the destination entry, so the
         ' source entry keeps its own number.
-        _myOwner.L5A_StepData.PatternDatas(_myOwner.L5A_StepData.PatternDatas.Count - 1).PTN_No = tempPtn + 1
+        _myOwner.L5A_StepData.PatternDatas(dstIdx).PTN_No = tempPtn + 1
 
 
         ' _ptnInfo is refreshed before the tabs are rebuilt and the status bar is recounted, so
