@@ -243,6 +243,7 @@ Partial Public Class Base
             CBoxEditCtrl = CType(e.Control, DataGridViewComboBoxEditingControl)
             CBoxEditCtrl.ImeMode = ImeMode.Disable
 
+            RemoveHandler CBoxEditCtrl.DropDown, AddressOf CBoxEditCtrl_DropDown
             AddHandler CBoxEditCtrl.DropDown, AddressOf CBoxEditCtrl_DropDown
             Exit Sub
         End If
@@ -700,21 +701,27 @@ Partial Public Class Base
                     ' For hexadecimal style 3, if the parsed input equals the stored decimal
                     ' value, ChangeNumData tells ProcessingDivision that nothing changed. For
                     ' example, "1A" gives 26.
-                    If .ParaData.Equals(CStr(Convert.ToInt32(dispValue, 16))) Then
-                        ChangeNumData = True
-                    End If
+                    Try
+                        If .ParaData.Equals(CStr(Convert.ToInt32(dispValue, 16))) Then
+                            ChangeNumData = True
+                        End If
+                    Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException OrElse TypeOf ex Is ArgumentException
+                        divResult = True
+                    End Try
                 ElseIf DispStyle = 4 Then
                     ' Style 4 input is converted from global to period number notation before
                     ' ProcessingDivision.
                     dispValue = Host.ExGlobalNumberToPeriodNumber(dispValue)
                 End If
 
-                Host.ProcessingDivision(DispStyle, dispValue, writeData, _dllVersion, divResult, ChangeNumData)
+                If Not divResult Then
+                    Host.ProcessingDivision(DispStyle, dispValue, writeData, _dllVersion, divResult, ChangeNumData)
 
 
-                ' Type 7 values skip the decimal point shift, both here and in GetBeforeValue.
-                If Not .ParaType = 7 Then
-                    writeData = ChangeDecimalPoint(.paramNo, writeData)
+                    ' Type 7 values skip the decimal point shift, both here and in GetBeforeValue.
+                    If Not .ParaType = 7 Then
+                        writeData = ChangeDecimalPoint(.paramNo, writeData)
+                    End If
                 End If
 
 
