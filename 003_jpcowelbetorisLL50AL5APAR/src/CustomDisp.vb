@@ -637,6 +637,8 @@ Public Class CustomDisp
         If MouseOnItem = True Then
             'リレー、ランプ、ボタン入力クリックでマウスオーバー時アクティブカラー表示なし
             MouseOverSelection(MouseMoveItems, False)
+        Else
+            MouseLeaveSelection()
         End If
         MOUSEOVER_ITEM = MouseMoveItems
 
@@ -719,6 +721,9 @@ Public Class CustomDisp
         'テキストボックス固有処理
         If e.Control.GetType Is GetType(DataGridViewTextBoxEditingControl) Then
             ' These handlers pass typing checks to the owner for the current parameter.
+            RemoveHandler TextEditCtrl.KeyDown, AddressOf TextEditCtrl_Keydown
+            RemoveHandler TextEditCtrl.KeyPress, AddressOf TextEditCtrl_KeyPress
+            RemoveHandler TextEditCtrl.TextChanged, AddressOf TextEditCtrl_TextChanged
             AddHandler TextEditCtrl.KeyDown, AddressOf TextEditCtrl_Keydown
             AddHandler TextEditCtrl.KeyPress, AddressOf TextEditCtrl_KeyPress
             AddHandler TextEditCtrl.TextChanged, AddressOf TextEditCtrl_TextChanged
@@ -864,7 +869,11 @@ Public Class CustomDisp
         Dim result As Boolean = False
         ' Each redraw starts again from the low image, so any item left undrawn shows its low
         ' appearance.
+        Dim oldImage As Image = PictureBox1.Image
         PictureBox1.Image = My.Resources.custum_disp_low
+        If Not oldImage Is Nothing Then
+            oldImage.Dispose()
+        End If
         g = Graphics.FromImage(PictureBox1.Image)
         For Each item As CUSTOMDISP_INFO In CUSTOMITEMS_ARRAY
             If IsActiveImage = True Then
@@ -967,6 +976,7 @@ Public Class CustomDisp
         fillBrush = New SolidBrush(Color.FromArgb(80, baseColor))
         g.FillRectangle(fillBrush, FillItem.rect)
         fillBrush.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub onSelectionRectAngle(ByRef img As Image, ByVal FillItem As CUSTOMDISP_INFO)
