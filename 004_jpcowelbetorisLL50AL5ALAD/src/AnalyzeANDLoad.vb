@@ -10,7 +10,7 @@ Friend Class AnalyzeANDLoad
     End Sub
     Friend Overrides Function SetDrawingData(ByRef attribute As CircuitData.Attribute, _
                                      ByRef campasData As L5A_MNG.IL5A_LAD.LadderClass) As Boolean
-        MyBase.SetDrawingData(attribute, campasData)
+        Return MyBase.SetDrawingData(attribute, campasData)
     End Function
 
 End Class
