@@ -274,10 +274,10 @@ Partial Public Class Base
         If PrintType = PrintingLadderType.BurnOutData And Not rtn Then
             PrintType += 1
             LadderHeader = GetLadderHeader(PrintType, CloneWorkdata.ProgramName)
-            Dim writeHeaderTop As Single = headerEnd + printedHeight + NextPrintBlank
+            Dim writeHeaderTop As Single = printedHeight + NextPrintBlank
             PrintLadderHeader(e, LadderHeader(0), LadderHeader(1), marginLeft, marginRight, writeHeaderTop)
             '定数の印刷
-            rtn = PrintConstData(CloneWorkdata.ConstRegister, e, printableClient, footerStart, marginLeft, marginRight, L5A_DataSystem.PARA_VER, printedHeight + (LineHeight * 1.5))
+            rtn = PrintConstData(CloneWorkdata.ConstRegister, e, printableClient, footerStart, marginLeft, marginRight, L5A_DataSystem.PARA_VER, printedHeight - headerEnd + (LineHeight * 1.5))
         End If
 
         ' True means the current section still has rows for another page. False means the section
@@ -324,6 +324,7 @@ Partial Public Class Base
                 'ラダー上部領域には「BURN OUTの状態」
 
                 rtnString(0) = info.Text
+                info.Dispose()
 
                 rtnString(1) = Replace(My.Resources.PRINT_LADDERNAME, "@LADDER_NAME@", LadderProgramName)
 
@@ -587,9 +588,9 @@ Partial Public Class Base
         ' columns share the rest. Without one, all columnCount columns share the width equally.
         If Not String.IsNullOrEmpty(colHedder) Then
             Start_Write_Width += 20
-            CellWidth_ColEtc = (WriteEndWidth - writeStartWidth - Start_Write_Width) / (columnCount - 1)
+            CellWidth_ColEtc = (WriteEndWidth - Start_Write_Width) / (columnCount - 1)
         Else
-            CellWidth_ColEtc = (WriteEndWidth - writeStartWidth - Start_Write_Width) / columnCount
+            CellWidth_ColEtc = (WriteEndWidth - Start_Write_Width) / columnCount
         End If
 
         '印刷処理開始
