@@ -45,8 +45,9 @@ Partial Public Class Base
     Me._programNameSetDialog.InvalidityName = Me.INITIAL_NAME
     Me._programNameSetDialog.Modified = Me._LadderData.Modified
 
-    If Me._programNameSetDialog.ShowDialog _
-        = Windows.Forms.DialogResult.OK Then
+    Dim isOK As Boolean = (Me._programNameSetDialog.ShowDialog _
+        = Windows.Forms.DialogResult.OK)
+    If isOK Then
       'プログラム名をセット
       Me._LadderData.Modified = Me._programNameSetDialog.Modified
       Me._LadderData.ProgramName = Me._programNameSetDialog.ProgramName
@@ -54,9 +55,12 @@ Partial Public Class Base
       Me.SetParameterData("PNO_LADDER_NAME", Me._LadderData.ProgramName, Me._l5a_dataSystem.PARA_VER)
     End If
     Me._programNameSetDialog = Nothing
-    ' OK is returned whether the dialog was accepted or cancelled. The name and Modified are
+    ' OK is returned when the dialog was accepted, Cancel otherwise. The name and Modified are
     ' written back only on OK.
-    Return Windows.Forms.DialogResult.OK
+    If isOK Then
+      Return Windows.Forms.DialogResult.OK
+    End If
+    Return Windows.Forms.DialogResult.Cancel
   End Function
 
 
@@ -624,7 +628,9 @@ Partial Public Class Base
             If cnt > MaxLength Then '最後まで作った
               ' Once every character of the long line has been consumed, the remaining partial
               ' chunk is stored as its own row.
-              ReDim Preserve strRowData(ColunmCount, intRow)
+              If intRow > UBound(strRowData, 2) Then '追加が必要だったら
+                ReDim Preserve strRowData(ColunmCount, intRow)
+              End If
               strRowData(intStr, intRow) = strDataColunm
               intRow = intRow + 1
               strDataColunm = ""
