@@ -283,6 +283,7 @@ Partial Public Class Base
             ' Cancelling the selection dialog returns before any save dialog is shown. Cancelling
             ' the save dialog leaves IsExport False.
             If dr = Windows.Forms.DialogResult.Cancel Then
+                frmSelectCL.Dispose()
                 Return False
             End If
             Dim ofd As New SaveFileDialog
@@ -297,6 +298,7 @@ Partial Public Class Base
                 CLFilePath.Add(ofd.FileName)
                 IsExport = True
             End If
+            frmSelectCL.Dispose()
         Else
             Dim fbdCLExport As New FolderBrowserDialog
             With fbdCLExport
@@ -346,9 +348,11 @@ Partial Public Class Base
         Dim CustomLadderFile As String
         Dim CustomLadderCommandList As New List(Of CustomLadderCommand)
         Dim UserFilePath As String = String.Empty
+        Dim frmSelectCL As CustomLadderSelectDialog = Nothing
+        Dim CustomLadderFormulaEditForm As CustomLadderFormulaEditForm = Nothing
 
         Try
-            Dim frmSelectCL As New CustomLadderSelectDialog
+            frmSelectCL = New CustomLadderSelectDialog
             With frmSelectCL
                 .Host = Me._host
                 .MyOwner = Me
@@ -380,7 +384,7 @@ Partial Public Class Base
                 End If
             End If
 
-            Dim CustomLadderFormulaEditForm As New CustomLadderFormulaEditForm
+            CustomLadderFormulaEditForm = New CustomLadderFormulaEditForm
             With CustomLadderFormulaEditForm
                 .Host = Me._host
                 .MyOwner = Me
@@ -423,6 +427,8 @@ Partial Public Class Base
                     Host.ForceSaveData(False)
                 End If
             End If
+            If frmSelectCL IsNot Nothing Then frmSelectCL.Dispose()
+            If CustomLadderFormulaEditForm IsNot Nothing Then CustomLadderFormulaEditForm.Dispose()
         End Try
         Return IsEdit
     End Function
