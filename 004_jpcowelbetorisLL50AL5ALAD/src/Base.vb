@@ -606,6 +606,15 @@ Partial Public Class Base
 
             End If
         Catch ex As Exception
+            If IsNothing(_ladderMonitorForm) OrElse Not _ladderMonitorForm.Visible Then
+                If Not IsNothing(_ladderMonitorForm) Then
+                    RemoveHandler _ladderMonitorForm.FormClosing, AddressOf Me.LadderMoniter_FormClosing
+                    RemoveHandler _ladderMonitorForm.FormClosed, AddressOf Me.LadderMoniter_FormClosed
+                    _ladderMonitorForm.Dispose()
+                    _ladderMonitorForm = Nothing
+                End If
+                _ismonitorexecute = False
+            End If
             NeptuneMsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             If Not (_ismonitorexecute) Then
