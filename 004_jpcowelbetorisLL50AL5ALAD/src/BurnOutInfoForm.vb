@@ -159,6 +159,7 @@ Public Class BurnOutInfoForm
 
         ' This order is the element order of BurnOutData: loop 1 PV, loop 1 RSP, loop 2 PV, loop 2
         ' RSP. The array needs at least four elements.
+        chkAll.Clear()
         chkAll.Add(Checkdata1)
         chkAll.Add(Checkdata2)
         chkAll.Add(Checkdata3)
