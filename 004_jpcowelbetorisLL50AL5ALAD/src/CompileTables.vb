@@ -33,7 +33,7 @@ Public Class CompileTables
         Dim folder_info As New jp.co.welbetor.[is].LL50A.L5A_MNG.IL5A_Host.FolderInfo
 
         'XML
-        Dim fs As IO.FileStream
+        Dim fs As IO.FileStream = Nothing
         ' COMP_VER "R0.00.13" gives "LadderCompile_R00013.xml" in the Ladder folder. A Nothing
         ' COMP_VER throws here, outside the Try.
         Dim FilePath = IO.Path.Combine( _
@@ -66,6 +66,10 @@ Public Class CompileTables
         Catch ex As IO.IOException
             'ファイルが無いならイニシャライズに任せる
         Catch ex As InvalidOperationException
+        Finally
+            If fs IsNot Nothing Then
+                fs.Close()
+            End If
         End Try
 
         Return ret
