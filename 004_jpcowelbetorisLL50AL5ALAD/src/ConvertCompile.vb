@@ -243,7 +243,7 @@ Public Class ConvertCompile
             namespase = InStr(targetCmd.Substring(start), Space(1))
             If namespase > 0 Then
                 FirstCmd = Trim(Left(targetCmd, start + namespase - 1))
-                SecondCmd = Mid(targetCmd, namespase + 2)
+                SecondCmd = Mid(targetCmd, start + namespase + 1)
                 If IsExistCommand(SecondCmd, compTable) Then
                     Return True
                 End If
@@ -1107,9 +1107,13 @@ Public Class ConvertCompile
             If kiridasi(cmpChkRow).CmdData.StartsWith(AddCmdATMark(CMD_SUB)) Then
                 cmdFlg = 1
             End If
-            If kiridasi(cmpChkRow).CmdData.StartsWith(GetAddCmdAtwithSpace(CMD_GO)) Or kiridasi(cmpChkRow).CmdData.StartsWith(GetAddCmdAtwithSpace(CMD_GIF)) Then
+            If kiridasi(cmpChkRow).CmdData.StartsWith(GetAddCmdAtwithSpace(CMD_GO)) Or kiridasi(cmpChkRow).CmdData.StartsWith(GetAddCmdAtwithSpace(CMD_GIF)) Or _
+               kiridasi(cmpChkRow).CmdData.StartsWith(AddCmdATMark(CMD_GO)) Or kiridasi(cmpChkRow).CmdData.StartsWith(AddCmdATMark(CMD_GIF)) Then
                 tmpChkRow = 0
                 temp = Split(kiridasi(cmpChkRow).CmdData, Space(1))
+                If temp(0).IndexOf(AT_MARK) >= 0 Then
+                    temp = New String() {temp(0), temp(0).Substring(temp(0).IndexOf(AT_MARK))}
+                End If
                 For subchkRow = 0 To UBound(kiridasi)
                     If kiridasi(subchkRow).CmdData.StartsWith(AddCmdATMark(CMD_SUB)) Then
                         tmpChkRow = 1
