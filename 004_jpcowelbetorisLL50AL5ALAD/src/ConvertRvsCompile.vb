@@ -1,5 +1,6 @@
 Option Strict On
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
+Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Converts compiled ladder records back into mnemonic lines and names the custom ladder
@@ -393,9 +394,9 @@ Public Class ConvertRvsCompile
         Dim searchStr As String = "SUB" & CustomFuncname
         Dim CustomFuncnameLineNo As Integer = CInt(CustomFuncname.Replace("@", ""))
         ' Label "@17" means line index 16. Lines are collected from that index through the first
-        ' "RTN", inclusive, scanning only from startIndex onward. A non-numeric label makes CInt
+        ' "RTN", inclusive, scanning from the first line. A non-numeric label makes CInt
         ' throw.
-        For i = startIndex To Nimonicc.Length - 1
+        For i = 0 To Nimonicc.Length - 1
             If i = CustomFuncnameLineNo - 1 Then
                 SubCounter += 1
             End If
@@ -495,12 +496,13 @@ Public Class ConvertRvsCompile
             Dim customCommand As CustomLadderCommand = CType(customHash.Item(key), CustomLadderCommand)
             Dim CustomLadderName As String = "@" & customCommand.Name
             For i = 0 To Nimonicc.Length - 1
-                ' Only a key found after the first character is replaced. With key "@17" and name
+                ' Only a key found after the first character, and not followed by a digit ("@1" does
+                ' not match "@17"), is replaced. With key "@17" and name
                 ' "_0001", "GIFSUB2 @17" becomes "GIFSUB2 @_0001". Line index 16 then gets
                 ' "@_0001" appended, unless it already holds an "@".
-                If Nimonicc(i).IndexOf(key) > 0 Then
+                If Regex.IsMatch(Nimonicc(i), "(?<=.)" & Regex.Escape(key) & "(?!\d)") Then
                     Dim row As Integer = CInt(key.Replace("@", ""))
-                    Nimonicc(i) = Replace(Nimonicc(i), key, CustomLadderName)
+                    Nimonicc(i) = Regex.Replace(Nimonicc(i), Regex.Escape(key) & "(?!\d)", Function(m) CustomLadderName)
                     If Nimonicc.Length > row AndAlso Nimonicc(row - 1).IndexOf("@") < 0 Then
                         Nimonicc(row - 1) &= CustomLadderName
                     End If
