@@ -137,9 +137,11 @@ Public Class ConvertRvsNimonicc
         Next
         'useとoutの隣り合わせの命令
         If retData(1) Is Nothing Then
-            retData(1) = CType(retData(2).Clone, ArrayList)
+            If retData(2) IsNot Nothing Then
+                retData(1) = CType(retData(2).Clone, ArrayList)
+            End If
             retData(2) = Nothing
-        Else
+        ElseIf retData(2) IsNot Nothing Then
             ' Each section's last record is its end marker. This swaps the two markers, so the
             ' user section ends with the output marker and the output section with the user
             ' marker.
