@@ -34,9 +34,11 @@
     End Sub
 
     Private Sub CommandItem_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
-        ' Draws at once instead of waiting for the form to repaint; a parent is required here.
-        Dim g As Graphics = Me.Parent.CreateGraphics()
-        RectangleDraw(g)
+        ' Draws at once instead of waiting for the form to repaint; without a parent there is nothing to draw on.
+        If Me.Parent Is Nothing Then Return
+        Using g As Graphics = Me.Parent.CreateGraphics()
+            RectangleDraw(g)
+        End Using
     End Sub
 
     Private Sub RectangleDraw(ByVal Graphic As Graphics)
@@ -53,6 +55,7 @@
 
         End If
         Graphic.DrawRectangle(Huch, Rect)
+        Huch.Dispose()
 
 
     End Sub
