@@ -306,7 +306,7 @@ Public Class CustomLadderFormulaEditForm
         ' count.
         Me._customLadderCommand.ArgumentCount = CType(Me.ArgumentComboBox.Text, Integer)
         Me._customLadderCommand.Expression = Trim(Me.MathText.Text)
-        Me._customLadderCommand.Nimonicc = Me.CustomLadderCommand.CreateSubFuncNimonicc(Me.FormulaName.Text, Me.MathText.Nimonicc)
+        Me._customLadderCommand.Nimonicc = Me.CustomLadderCommand.CreateSubFuncNimonicc(Me._customLadderCommand.Name, Me.MathText.Nimonicc)
         If Me.CheckBoxPassword.Checked = False Then
             Me._customLadderCommand.Password = String.Empty
         Else
