@@ -161,7 +161,7 @@ Public Class CustomLadderFormulaName
     End Function
 
     Private Sub CustomLadderFormulaName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        If checkEnabledKeyChar(e.KeyChar) = False Then
+        If checkEnabledKeyChar(e.KeyChar) = False AndAlso e.KeyChar <> ChrW(3) AndAlso e.KeyChar <> ChrW(22) AndAlso e.KeyChar <> ChrW(24) Then
             ' Pasted text never passes through KeyPress, so TextChanged also colours invalid names
             ' red.
             e.KeyChar = ChrW(0)
