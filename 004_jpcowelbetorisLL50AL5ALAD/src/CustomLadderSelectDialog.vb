@@ -156,6 +156,7 @@ Public Class CustomLadderSelectDialog
                     My.Computer.FileSystem.DeleteFile(FilePath)
                     _deletedCustomladderFile = True
                 Catch ex As Exception
+                    _host.NeptuneMsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
             Else
                 execRefresh = False
