@@ -8,9 +8,9 @@ Module EncryptDecrypt
     Public Sub EncryptFile(ByVal sInputFilename As String, _
         ByVal sOutputFilename As String, _
         ByVal sKey As String)
-        Dim fsInput As FileStream = New FileStream(sInputFilename, _
+        Using fsInput As FileStream = New FileStream(sInputFilename, _
             FileMode.Open, FileAccess.Read)
-        Dim fsEncrypted As FileStream = New FileStream(sOutputFilename, _
+        Using fsEncrypted As FileStream = New FileStream(sOutputFilename, _
             FileMode.Create, FileAccess.Write)
         Dim DES As DESCryptoServiceProvider = New DESCryptoServiceProvider()
         
@@ -25,6 +25,8 @@ Module EncryptDecrypt
         cryptostream.Close()
         fsEncrypted.Close()
         fsInput.Close()
+        End Using
+        End Using
     End Sub
 
 
@@ -41,16 +43,19 @@ Module EncryptDecrypt
         DES.IV = System.Text.ASCIIEncoding.ASCII.GetBytes(sKey)
 
         'Create a file stream to read the encrypted file back.
-        Dim fsread As FileStream = New FileStream(sInputFilename, FileMode.Open, FileAccess.Read)
+        Using fsread As FileStream = New FileStream(sInputFilename, FileMode.Open, FileAccess.Read)
         'Create a DES decryptor from the DES instance.
         Dim desdencrypt As ICryptoTransform = DES.CreateDecryptor()
         'Create crypto stream set to read and do a DES decryption transform On incoming bytes.
-        Dim cryptostreamDecr As CryptoStream = New CryptoStream(fsread, desdencrypt, CryptoStreamMode.Read)
+        Using cryptostreamDecr As CryptoStream = New CryptoStream(fsread, desdencrypt, CryptoStreamMode.Read)
         'Write the decrypted contents to the output file.
-        Dim fsDecrypted As StreamWriter = New StreamWriter(sOutputFilename)
-        fsDecrypted.Write(New StreamReader(cryptostreamDecr).ReadToEnd)
+        Using fsDecrypted As FileStream = New FileStream(sOutputFilename, FileMode.Create, FileAccess.Write)
+        cryptostreamDecr.CopyTo(fsDecrypted)
         fsDecrypted.Flush()
         fsDecrypted.Close()
+        End Using
+        End Using
         fsread.Close()
+        End Using
     End Sub
 End Module
