@@ -24,7 +24,7 @@ Public Class LadderCommands
 
         filePath = Path.Combine(Path.Combine(di.CommonAppDataFolder, "Ladder"), "LadderCommand_@COMPVER@.xml".Replace("@COMPVER@", COMP_VER.Replace(".", "")))
 
-        Dim fs As FileStream
+        Dim fs As FileStream = Nothing
         Dim ldr_cmd As New LadderCommands
         CommandTable = Nothing
         Try
@@ -44,6 +44,8 @@ Public Class LadderCommands
             DataLoad = True
         Catch e As IO.IOException
         Catch e As InvalidOperationException
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
         Return DataLoad
@@ -147,7 +149,7 @@ Public Class LadderCommandHelps
 
         filePath = Path.Combine(Path.Combine(di.CommonAppDataFolder, "Ladder"), "LadderCommandHelp.xml")
 
-        Dim fs As FileStream
+        Dim fs As FileStream = Nothing
         Dim LadderCmdHelp As New LadderCommandHelps
         Try
             Dim serializer As New XmlSerializer(GetType(LadderCommandHelps))
@@ -161,6 +163,8 @@ Public Class LadderCommandHelps
             DataLoad = True
         Catch e As IO.IOException
         Catch e As InvalidOperationException
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
         Return DataLoad
