@@ -594,7 +594,7 @@ Partial Public Class LadderForm
 
         '上書き可能の場合のみ保持した情報を上書きする
 
-        If IsUndoRegister(cmdInfo, bckLS.Value, aryCellInfo, RowIndex, ColIndex) Then
+        If bckLS.HasValue AndAlso IsUndoRegister(cmdInfo, bckLS.Value, aryCellInfo, RowIndex, ColIndex) Then
 
             For m As Integer = 0 To cmdInfo.UseCellNum - 1
                 ' Each cell keeps the command number it currently holds. All other details come
