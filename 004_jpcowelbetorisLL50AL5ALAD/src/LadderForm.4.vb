@@ -601,12 +601,13 @@ Partial Public Class LadderForm
         If String.IsNullOrEmpty(HexValue) Then
             Return 0
         Else
-            ' Only "0x" followed by digits converts, for example "0x10" to 16; empty, null or
-            ' unprefixed input gives 0.
+            ' Only "0x" followed by hex digits converts, for example "0x10" to 16 and "0xFF" to
+            ' 255; empty, null or unprefixed input gives 0.
             If HexValue.StartsWith("0x") And HexValue.Length > "0x".Length Then
                 ansValue = Mid(HexValue, "0x".Length + 1)
-                If IsNumeric(ansValue) Then
-                    Return Convert.ToInt32(ansValue, 16)
+                Dim parsedValue As Integer
+                If Integer.TryParse(ansValue, System.Globalization.NumberStyles.AllowHexSpecifier, Nothing, parsedValue) Then
+                    Return parsedValue
                 Else
                     Return 0
                 End If
