@@ -423,7 +423,7 @@ Partial Public Class LadderForm
 
             ' Custom commands take both the display sign and the command sign from
             ' custom_ladder_name.
-            If Base.IsCustomLadderCommand(SelectCmdNo) Then
+            If Base.IsCustomLadderCommand(SelectCmdNo) AndAlso coreCmd.HasValue Then
                 '入力値上書き
                 Dim buf As TS_LADDER_COMMAND = coreCmd.Value
                 buf.CmdDisplaySign = custom_ladder_name
@@ -554,6 +554,7 @@ Partial Public Class LadderForm
             Dim myPen As Pen = New Pen(CELL_BORDER_COLOR)
             myPen.DashStyle = DashStyle.Dash
             e.Graphics.DrawRectangle(myPen, e.CellBounds)
+            myPen.Dispose()
             ' The first and last columns get a 3-pixel line on their outer edge, the left edge of
             ' column 0 and the right edge of the last column.
             If (e.ColumnIndex = 0 Or e.ColumnIndex = GridLadder.ColumnCount - 1) Then
@@ -565,6 +566,7 @@ Partial Public Class LadderForm
                     x = e.CellBounds.X + e.CellBounds.Width
                 End If
                 e.Graphics.DrawLine(p, x, e.CellBounds.Y, x, (e.CellBounds.Y + e.CellBounds.Height))
+                p.Dispose()
             End If
             e.Paint(e.ClipBounds, (e.PaintParts And DataGridViewPaintParts.Focus))
             Dim myCellRect As Rectangle
@@ -728,6 +730,7 @@ Partial Public Class LadderForm
                     g.DrawLine(dP, startLineTopX, (startLineTopY + endLineBottomY) / 2, (startLineTopX + endLineTopX) / 2, startLineTopY)
                     '右横の線を引く
                     g.DrawLine(dP, endLineTopX, (startLineTopY + endLineBottomY) / 2, (startLineTopX + endLineTopX) / 2, startLineTopY)
+                    dP.Dispose()
                 End If
 
                 If .CmdDataType = IL5A_LAD.LADDERCMD_DATATYPE.iword Then
