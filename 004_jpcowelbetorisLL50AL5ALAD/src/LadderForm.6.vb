@@ -118,6 +118,8 @@ Partial Public Class LadderForm
 
         ' 描画
         g.DrawString(MonitorValue, MonitorFont, MonitorBrush, x, y)
+
+        Return True
     End Function
 
     ''' <summary>
@@ -372,6 +374,7 @@ Partial Public Class LadderForm
         cnMenu = New ContextMenuStrip
         cnMenu.Items.Add(pasteMenu)
         txtInput.ContextMenuStrip = cnMenu
+        AddHandler txtInput.Disposed, Sub(s As Object, ev As EventArgs) cnMenu.Dispose()
         '17:デバイス変会期能追加 <<
 
         ' Validatingイベントの追加
