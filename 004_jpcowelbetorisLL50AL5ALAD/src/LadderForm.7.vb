@@ -630,7 +630,7 @@ Partial Public Class LadderForm
             For row = 0 To _clipData.CellInfo.GetUpperBound(0)
                 result = substanceOwner.GetCoreCommandInfo(_clipData, row, col, 0, "", CType(-1, IL5A_Host.DLLType))
 
-                If result.Value.CmdPutType = IL5A_LAD.InputOrOutPut.OUTPUT Then
+                If result.HasValue AndAlso result.Value.CmdPutType = IL5A_LAD.InputOrOutPut.OUTPUT Then
                     ' 貼付の最右端が出力コマンドの時
                     isReturnVal = True
                     Exit For
@@ -654,7 +654,7 @@ Partial Public Class LadderForm
             For row = 0 To _clipData.CellInfo.GetUpperBound(0)
                 result = substanceOwner.GetCoreCommandInfo(_clipData, row, col, 0, "", CType(-1, IL5A_Host.DLLType))
 
-                If result.Value.CmdPutType = IL5A_LAD.InputOrOutPut.OUTPUT Then
+                If result.HasValue AndAlso result.Value.CmdPutType = IL5A_LAD.InputOrOutPut.OUTPUT Then
                     ' 貼付の最右端が出力コマンドの時
                     isReturnVal = False
                     Exit For
@@ -699,7 +699,7 @@ Partial Public Class LadderForm
                 For i As Integer = lineList(0) To lineList(1)
                     Dim cmdinfo As IL5A_LAD.TS_LADDER_COMMAND? = substanceOwner.GetCoreCommandInfo(Me._LadderCampasData(SelectSheetType), i, col, 0, "", CType(-1, IL5A_Host.DLLType))
 
-                    If cmdinfo.Value.CmdPutType = IL5A_LAD.InputOrOutPut.INPUT Then
+                    If cmdinfo.HasValue AndAlso cmdinfo.Value.CmdPutType = IL5A_LAD.InputOrOutPut.INPUT Then
                         ' セルに入力コマンドがあればその列を記憶する
                         startStartColumn = col
                         Exit For
@@ -815,7 +815,7 @@ Partial Public Class LadderForm
 
 
         Dim cmdinfo As IL5A_LAD.TS_LADDER_COMMAND? = substanceOwner.GetCoreCommandInfo(Me.LadderCampasData(SelectSheetType), rowIndex, columnIndex, 0, "", CType(-1, IL5A_Host.DLLType))
-        If cmdinfo.Value.CmdPutType = IL5A_LAD.InputOrOutPut.OUTPUT Then
+        If cmdinfo.HasValue AndAlso cmdinfo.Value.CmdPutType = IL5A_LAD.InputOrOutPut.OUTPUT Then
             Return isReturnVal
         End If
 
