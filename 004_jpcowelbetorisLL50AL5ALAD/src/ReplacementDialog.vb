@@ -361,9 +361,11 @@ Public Class ReplacementDialog
         '検索文字列
         Dim searchString As String = txtConditionString.Text
         Dim sheet As LadderSheet = GetLadderSheet()
+        Dim freshStart As Boolean = False
         '検索開始位置
         If (((Not _position.HasValue) Or (Not _sheet.Equals(sheet))) _
             Or (Me.clickButtonFlag = ClickButton.Non)) Then
+            freshStart = True
             ' The search restarts from just outside the grid when there is no stored position,
             ' when another sheet is selected, or when clickButtonFlag is Non (after load or
             ' Replace All). Otherwise it continues after the last hit.
@@ -416,6 +418,7 @@ Public Class ReplacementDialog
             Dim msg As String = My.Resources.MSG_E_NOT_SEARCH
             msg = msg.Replace(C_REPLACE_TEXT, searchString)
             _myOwner.NeptuneMsgBox(msg, MsgBoxStyle.Information)
+            If (freshStart) Then Me._position = Nothing
             Me.clickButtonFlag = ClickButton.FindNext
             Exit Sub
         End If
@@ -444,11 +447,12 @@ Public Class ReplacementDialog
 
         Dim existFlag As Boolean = True
 
-        ' Replace searches first only when there is no stored position or another sheet is
-        ' selected, and in that case it selects and replaces the found cell in the same click.
+        ' Replace searches first only when there is no stored position, another sheet is
+        ' selected, or the stored cell does not match the search text, and in that case it
+        ' selects and replaces the found cell in the same click.
         ' Otherwise it acts on the cell at _position, the one last selected by Find Next or a
-        ' previous Replace, without matching it again.
-        If (Not _position.HasValue) Or (Not _sheet.Equals(sheet)) Then
+        ' previous Replace.
+        If ((Not _position.HasValue) Or (Not _sheet.Equals(sheet))) OrElse (Not IsMatchCell(searchString, sheet, _position.Value)) Then
             Me.searchResult = New ArrayList
             Me._position = New StockPosition
             '検索開始位置
@@ -631,6 +635,7 @@ Public Class ReplacementDialog
                 ' replaced.
                 If (setCell Is Nothing) Then
                     Dim msg As String = My.Resources.MSG_E_NOT_REPLACE
+                    If (replaceCount > 0) Then CType(_myOwner, Base).GridLadderRefresh()
                     _myOwner.NeptuneMsgBox(msg, MsgBoxStyle.Exclamation)
                     Exit While
 
@@ -1252,6 +1257,19 @@ Public Class ReplacementDialog
             Next
         End If
 
+    End Function
+
+    Private Function IsMatchCell(ByVal searchString As String, _
+                                 ByVal sheet As LadderSheet, _
+                                 ByVal position As StockPosition) As Boolean
+        ' Same matching rule as FindCell, applied to one cell.
+        Dim searchText As String = searchString
+        If Not (IsWordUnit()) AndAlso Not (searchText.EndsWith(C_ASTERRISK)) Then
+            searchText = searchText & C_ASTERRISK
+        End If
+        If Not IsWideChar() Then searchText = searchText.ToUpper()
+        Dim regCell As String = _ladderCampusData(sheet).CellInfo(position.Row, position.Column).regesterName
+        Return (Not String.IsNullOrEmpty(regCell)) AndAlso (regCell Like searchText)
     End Function
 
 
