@@ -551,7 +551,7 @@ Public Class RetrievalDialog
                     ' A custom command is matched by the cell's CustomName paired with its number,
                     ' not by the table's sign list.
                     setCommand = getCustomLadderCommand(commandNo, customCommand)
-                    If Not IsNothing(setCommand) Then
+                    If setCommand.CmdNo = commandNo Then
                         If (setCommand.CmdSign) Like searchCondition Then
                             hit = True
                         End If
