@@ -129,6 +129,7 @@ Partial Public Class StatusStripMonitor
             Me.CommunicationInterval = dialog.Second
             RaiseEvent CommunicationIntervalChanged()
         End If
+        dialog.Dispose()
         Return result
     End Function
 #End Region
