@@ -501,7 +501,9 @@ Public Class Base
 
         ' The series-to-name mapping is loaded on first use, when DLLNameSeries has not been
         ' filled yet.
-        If IsNothing(Me._dllNameSeriesList) OrElse IsNothing(Me._dllNameSeriesList.DLLNameSeries) Then
+        If IsNothing(Me._dllNameSeriesList) Then
+            Return False
+        ElseIf IsNothing(Me._dllNameSeriesList.DLLNameSeries) Then
             Me._dllNameSeriesList.Initialize()
         End If
         usedDLLType = GetDLLType(usedDLLType)
@@ -575,7 +577,9 @@ Public Class Base
         Dim folderInfo As New IL5A_Host.FolderInfo
         Dim folderName As String = folderInfo.TableFolder
 
-        If IsNothing(Me._dllNameSeriesList) OrElse IsNothing(Me._dllNameSeriesList.DLLNameSeries) Then
+        If IsNothing(Me._dllNameSeriesList) Then
+            Return New String() {}
+        ElseIf IsNothing(Me._dllNameSeriesList.DLLNameSeries) Then
             Me._dllNameSeriesList.Initialize()
         End If
 
@@ -1933,6 +1937,9 @@ Public Class Base
         Dim dllName As String = String.Empty
         ' Earlier imports are dropped from FunctionCall's fallback. Their versions stay in the
         ' Shared SP lists.
+        For Each loadedDll In Me._ImportDLL
+            If loadedDll.DynamicLib IsNot Nothing Then loadedDll.Free()
+        Next
         Me._ImportDLL = New List(Of ImportDLL)
         ErrorPathList = New List(Of IL5A_LLP.ErrorImportDLL)
         SkipPathList = New List(Of IL5A_LLP.ErrorImportDLL)
@@ -1940,7 +1947,9 @@ Public Class Base
         ' The caller's list is sorted in place, so the order is fixed. That order decides which
         ' ten libraries are kept and which duplicate is reported.
         pathList.Sort()
-        If IsNothing(Me._dllNameSeriesList) OrElse IsNothing(Me._dllNameSeriesList.DLLNameSeries) Then
+        If IsNothing(Me._dllNameSeriesList) Then
+            Return
+        ElseIf IsNothing(Me._dllNameSeriesList.DLLNameSeries) Then
             Me._dllNameSeriesList.Initialize()
         End If
         For Each path In pathList
