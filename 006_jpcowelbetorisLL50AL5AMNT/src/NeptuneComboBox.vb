@@ -86,6 +86,7 @@ Public Class NeptuneComboBox
                 widthOfDropDown = CInt(w)
             End If
         Next
+        g.Dispose()
         Call MyBase.OnDropDown(e)
     End Sub
 
