@@ -72,6 +72,7 @@ Partial Public Class RegisterTuning
                 'アドレスリストを検索する
                 For ii = 0 To _CommExecType(3)._CommMode(0).AdrList.Length - 1
                     If (_CommExecType(3)._CommMode(0).AdrList(ii).KeyName.Equals(RegisterData_Kotei(CInt(Grid(Col - 1, Row).Tag)).DRegInfo.KeyName)) Then
+                        ReDim _CommExecType(5)._CommMode(0).AdrList(0)
 
 
                         _CommExecType(5)._CommMode(0).AdrList(0) = _CommExecType(3)._CommMode(0).AdrList(ii)
