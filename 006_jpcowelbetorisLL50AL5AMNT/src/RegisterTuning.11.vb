@@ -474,6 +474,15 @@ Partial Public Class RegisterTuning
 					lblLoopData = LabelLoopOut1Value
 					pic = PictureBoxOUT1BAR
 					hindou = TateYoko.Yoko
+					If IsCTLMD_2LP(TuningData.CtrlMode) Then '2ループ制御なら
+						If TuningData.LoopNum = LoopNum.LoopFirst Then
+							loopflag = True
+						Else
+							loopflag = False
+						End If
+					Else
+						loopflag = True
+					End If
 
 				Case "PNO_OUT_L2"
 					lblLoopData = LabelLoopOut1Value
