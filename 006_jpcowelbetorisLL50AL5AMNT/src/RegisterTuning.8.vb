@@ -264,6 +264,7 @@ Partial Public Class RegisterTuning
         For i As Integer = 1 To 10
             g.DrawLine(p, 0, MarginXStart + HeightGap * i, PictureBoxArea.Width, MarginXStart + HeightGap * i)
         Next
+        g.Dispose()
     End Sub
 #End Region
 
@@ -368,13 +369,14 @@ Partial Public Class RegisterTuning
 
     End Function
     Private Sub FileSave(ByVal FilePath As String)
+        Dim objWrite As IO.StreamWriter = Nothing
         Try
             ToolStripProgressBar.Visible = True
             ' Maximum equals the last row index j. With DataCount 0 the setter throws because
             ' Maximum cannot be negative, the Catch swallows it, and no file is opened.
             ToolStripProgressBar.Maximum = DataCount - 1
             '書き込みファイルを開く
-            Dim objWrite As New IO.StreamWriter(FilePath, False, System.Text.Encoding.Default)
+            objWrite = New IO.StreamWriter(FilePath, False, System.Text.Encoding.Default)
 
             Dim AllString As String
             Dim ContModeString As String
@@ -562,6 +564,9 @@ Partial Public Class RegisterTuning
         Finally
             ' The progress bar is hidden whether or not the write succeeded.
             ToolStripProgressBar.Visible = False
+            If objWrite IsNot Nothing Then
+                objWrite.Close()
+            End If
         End Try
 
     End Sub
