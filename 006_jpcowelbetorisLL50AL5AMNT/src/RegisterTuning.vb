@@ -363,7 +363,7 @@ Partial Public Class RegisterTuning
         End If
     End Sub
 
-    Private Sub ComboboxMove_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboboxMove.Enter
+    Private Sub ComboboxMove_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboboxMove.Enter, ComboboxCAM.Enter, ComboBoxAutoMan.Enter, ComboBoxRemoteLocale.Enter, ComboBoxAutoTuning.Enter, ComboBoxValve.Enter
         ' The index is stored when the combo gets focus, so a refused write can restore it.
         ' Remote/local and autotuning keep one slot for loop 0 and share a second slot for every
         ' other loop.
