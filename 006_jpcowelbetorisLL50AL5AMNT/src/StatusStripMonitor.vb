@@ -126,6 +126,7 @@ Public Class StatusStripMonitor
             CommunicationInterval = dialog.Second
             RaiseEvent CommunicationIntervalChanged()
         End If
+        dialog.Dispose()
         Return ret
     End Function
     Private Sub ToolStripStatusLabelCommInterval_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
