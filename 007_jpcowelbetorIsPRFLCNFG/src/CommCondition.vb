@@ -149,6 +149,11 @@ Public Class CommCondition
                 Else
                     SerialPortName = String.Empty
                 End If
+            Catch ex As UnauthorizedAccessException
+                SerialPortName = String.Empty
+            Catch ex As Exception
+                SerialPortName = String.Empty
+            End Try
                 ' BaudRate
                 If Protocol = Protcols.Programa Then
                     BaudRate = 19200
@@ -169,11 +174,6 @@ Public Class CommCondition
                 DtrEnable = False
                 ' 通信アドレス
                 Address = 1
-            Catch ex As UnauthorizedAccessException
-
-            Catch ex As Exception
-
-            End Try
         End Sub
 
         ''' <summary>
