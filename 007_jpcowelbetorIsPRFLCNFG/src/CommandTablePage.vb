@@ -242,7 +242,7 @@ Public Class CommandTablePage
                 insNewCmd.Type = CommandDefineTypes.Word    'ワードタイプ
                 CommandTable.Insert(add, insNewCmd)
             End If
-            add += 1
+            add += If(insertType = CommandDefineTypes.Bit, 16, 1)
         Next
 
 
@@ -432,6 +432,7 @@ Public Class CommandTablePage
 
             Case SortColumn.parameter_Desc
                 _commandtable = _commandtable.OrderByDescending(Function(cmdData) cmdData.IsFixed).ThenByDescending(Function(cmdData) cmdData.DregNum).ThenBy(Function(cmdData) cmdData.WordPos).ThenBy(Function(cmdData) cmdData.BitPos).ToList
+                sort_MoveBitToEnd()
 
             Case SortColumn.CCLink
                 ' The CCLink order is by type descending and ignores IsFixed.
