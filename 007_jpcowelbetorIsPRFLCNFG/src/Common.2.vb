@@ -415,15 +415,6 @@ Module Common
         Dim sNotSelsText As String = ""
         Dim sDecimalMark As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
 
-        If sControlText <> "" Then
-            ' If the text starts with a minus sign and the caret is at 0 with nothing selected,
-            ' the check treats the whole text as selected. A key typed in front of the minus is
-            ' then judged against an empty remainder.
-            If (sControlText.Trim()(0) = "-"c And lControlSelStart = 0 And lControlSelLength = 0) Then
-                lControlSelLength = sControlText.Length
-            End If
-        End If
-
         ' sNotSelsText is the text with the selected range removed, i.e. what survives the
         ' keystroke. For "12.34" with start 1 and length 2 it is "134".
         Dim lSelEnd As Long = lControlSelStart + lControlSelLength
