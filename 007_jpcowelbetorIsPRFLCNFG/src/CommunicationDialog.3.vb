@@ -708,10 +708,12 @@ Partial Public Class CommunicationDialog
                                 End If
                         End Select
 
-                    ' On timeout this returns True before the end check, so the caller moves on to
-                    ' the next entry.
+                    ' On timeout (check_opennetworkboard_wait has shown its message) this returns
+                    ' False before the end check, so the caller closes the dialog without the OK
+                    ' result.
                     Case opennetworkboard_wait_result.wait_timuout
-                        Return True
+                        SetCommControlEnabled(False)
+                        Return False
                 End Select
 
         End Select
