@@ -188,10 +188,13 @@ Public Class Connection
        ' ------------------------------------------------
        ' アドレス順に比較
        Public Function CompareTo(obj As Object) As Integer Implements IComparable.CompareTo
-           ' When obj has address 64 (ADDRESS_NODATA) this instance always ranks first, so unset
-           ' entries sort to the end. obj must be a Connection, otherwise CType throws.
+           ' When obj has address 64 (ADDRESS_NODATA) this instance ranks first, or equal when it has
+           ' 64 too, so unset entries sort to the end. obj must be a Connection, otherwise CType throws.
            Dim Compare_Address As Byte = Address
            If CType(obj, Connection).Address = 64 Then
+               If Compare_Address = 64 Then
+                   Return 0
+               End If
                Return -1
            End If
            Return Compare_Address.CompareTo(CType(obj, Connection).Address)
@@ -200,6 +203,9 @@ Public Class Connection
 
        Private Sub convertUT7_CTLMD_to_Model(ByRef Model As Integer, ByRef CTLMD As Integer)
            If Model = Connection.Models.UT75A Then
+               If CTLMD < 0 Then
+                   CTLMD = 0
+               End If
                Model = Model + CTLMD
                CTLMD = 0
            End If
