@@ -39,6 +39,7 @@ Public Class FileList
     Private Declare Auto Function GetDlgItem Lib "User32.dll" (ByVal hWndDlg As System.IntPtr, ByVal Id As Int16) As System.IntPtr
     Private Declare Auto Function SendMessage Lib "User32.dll" (ByVal hWnd As System.IntPtr, ByVal msg As UInteger, ByVal wParam As UInteger, ByRef buffer As LVITEM) As UInteger
     Private Declare Auto Function ImageList_Add Lib "COMCTL32.dll" (ByVal himl As IntPtr, ByVal bit1 As IntPtr, ByVal bit2 As IntPtr) As Integer
+    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
 
     Public Sub OnFolderChanged(ByVal hWnd As System.IntPtr, ByRef IconIndex As Integer, ByVal Path As String)
         Dim Count As Integer
@@ -54,12 +55,14 @@ Public Class FileList
         ' A negative IconIndex means the icon is not in the image lists yet. It is added once, and
         ' the small-list index goes back through the ByRef argument for later folder changes.
         If (IconIndex < 0) Then
+            Dim hBitmap As System.IntPtr = FileIcon.GetHbitmap()
             hImage = New System.IntPtr(SendMessage(hWndList, LVM_GETIMAGELIST, LVSIL_SMALL, LviItem))
-            IconIndex = ImageList_Add(hImage, FileIcon.GetHbitmap(), IntPtr.Zero)
+            IconIndex = ImageList_Add(hImage, hBitmap, IntPtr.Zero)
             hImage = New System.IntPtr(SendMessage(hWndList, LVM_GETIMAGELIST, LVSIL_NORMAL, LviItem))
-            ImageList_Add(hImage, FileIcon.GetHbitmap(), IntPtr.Zero)
+            ImageList_Add(hImage, hBitmap, IntPtr.Zero)
             hImage = New System.IntPtr(SendMessage(hWndList, LVM_GETIMAGELIST, LVSIL_STATE, LviItem))
-            ImageList_Add(hImage, FileIcon.GetHbitmap(), IntPtr.Zero)
+            ImageList_Add(hImage, hBitmap, IntPtr.Zero)
+            DeleteObject(hBitmap)
         End If
         Count = SendMessage(hWndList, LVM_GETITEMCOUNT, 0, LviItem)
 
