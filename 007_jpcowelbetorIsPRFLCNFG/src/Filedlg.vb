@@ -144,8 +144,8 @@ Public Class Filedlg
     Private disposedValue As Boolean = False        ' 開放されたリソースを検出するには
 
     ''' <summary>
-    ''' Starts as 257 null chars and is passed as lpstrFile. While the hook runs, FindGsdFile
-    ''' overwrites it with the path the dialog holds.
+    ''' Starts as 257 null chars and is passed as lpstrFile, padded with null chars to MAX_PATH.
+    ''' While the hook runs, FindGsdFile overwrites it with the path the dialog holds.
     ''' </summary>
     Public FileName As String = New String(New Char(256) {})
     Public Title As String = ""
@@ -218,16 +218,16 @@ Public Class Filedlg
     '//nmhdr構造体(wm_notify関連で使われる）
     <StructLayout(LayoutKind.Explicit)> _
        Public Structure NMHDR
-        <System.Runtime.InteropServices.FieldOffset(8)> Public hWndFrom As IntPtr
+        <System.Runtime.InteropServices.FieldOffset(0)> Public hWndFrom As IntPtr
         <System.Runtime.InteropServices.FieldOffset(4)> Public idFrom As UInt16
-        <System.Runtime.InteropServices.FieldOffset(0)> Public code As UInt16
+        <System.Runtime.InteropServices.FieldOffset(8)> Public code As UInt16
     End Structure
 
     <StructLayout(LayoutKind.Explicit)> _
     Public Structure OfNotify
-        <System.Runtime.InteropServices.FieldOffset(16)> Public hdr As NMHDR
+        <System.Runtime.InteropServices.FieldOffset(0)> Public hdr As NMHDR
         <System.Runtime.InteropServices.FieldOffset(12)> Public ipOfn As IntPtr
-        <System.Runtime.InteropServices.FieldOffset(0)> Public ipFile As IntPtr
+        <System.Runtime.InteropServices.FieldOffset(16)> Public ipFile As IntPtr
     End Structure
 
     ''' <summary>
@@ -246,7 +246,7 @@ Public Class Filedlg
         Dim oFileDialog As New OpenFileDialog()
         oFileDialog.InitialDirectory = InitialDirectory
         oFileDialog.Title = FileTitle
-        oFileDialog.Filter = Filter
+        oFileDialog.Filter = Filter.TrimEnd(ControlChars.NullChar).Replace(ControlChars.NullChar, "|"c)
         oFileDialog.DefaultExt = DefaultExtention
         Dim d As DialogResult = oFileDialog.ShowDialog()
         If d = DialogResult.OK Then
@@ -258,7 +258,7 @@ Public Class Filedlg
         Dim oFileDialog As SaveFileDialog = New SaveFileDialog()
         oFileDialog.InitialDirectory = Me.InitialDirectory
         oFileDialog.Title = Me.FileTitle
-        oFileDialog.Filter = Me.Filter
+        oFileDialog.Filter = Me.Filter.TrimEnd(ControlChars.NullChar).Replace(ControlChars.NullChar, "|"c)
         oFileDialog.DefaultExt = Me.DefaultExtention
         ' Saving over an existing file asks for no confirmation.
         oFileDialog.OverwritePrompt = False
@@ -319,9 +319,9 @@ Public Class Filedlg
     Private Sub SetOpenFilename()
 
         ' A PROFIBUS_DP save starts from the folder, e.g. "C:\P\Dev1\YEC45F2.gsd" becomes
-        ' "C:\P\Dev1". An empty FileName is left as it is.
+        ' "C:\P\Dev1". An empty FileName (or one of null chars only) is left as it is.
         If DialogStyle = DialogStyleTypes.SaveDialog Then
-            If FileName = String.Empty Then
+            If String.IsNullOrEmpty(FileName) OrElse FileName.TrimEnd(ControlChars.NullChar) = String.Empty Then
             Else
                 If Protcol = OpennetworkProtcols.PROFIBUS_DP Then
                     'GSD,eds不要だが、このコードによりファイル名が自動的に入らなくなる
@@ -341,7 +341,7 @@ Public Class Filedlg
         ofn.nMaxCustFilter = 0
         ofn.nFilterIndex = 1
 
-        ofn.lpstrFile = Me.FileName
+        ofn.lpstrFile = If(Me.FileName, String.Empty).PadRight(MAX_PATH, ControlChars.NullChar)
         ofn.nMaxFile = 260
         ofn.lpstrTitle = Nothing
         ofn.nMaxFileTitle = 0
