@@ -22,7 +22,7 @@ Public Class GZipUtil
             Dim byteBuffer(BUF_SIZE) As Byte
 
             '圧縮前ファイルを開き、FileStream オブジェクトを取得する
-            Dim readFileStream As New System.IO.FileStream(
+            Using readFileStream As New System.IO.FileStream(
                 Path,
                 System.IO.FileMode.Open,
                 System.IO.FileAccess.Read)
@@ -37,7 +37,6 @@ Public Class GZipUtil
                 writefileStream,
                 System.IO.Compression.CompressionMode.Compress)
 
-            Using readFileStream
                 Using writefileStream
                     ' The GZip stream is innermost so it is disposed first and writes its
                     ' trailer before the output file closes.
@@ -81,13 +80,13 @@ Public Class GZipUtil
             Dim byteBuffer(BUF_SIZE) As Byte
 
             '圧縮前ファイルを開き、FileStream オブジェクトを取得する
-            Dim readFileStream As New System.IO.FileStream(
+            Using readFileStream As New System.IO.FileStream(
                 Path,
                 System.IO.FileMode.Open,
                 System.IO.FileAccess.Read)
 
             ' 圧縮されたファイル ストリームを GZipStream に変換
-            Dim compStream As New System.IO.Compression.GZipStream(
+            Using compStream As New System.IO.Compression.GZipStream(
                   readFileStream,
                   System.IO.Compression.CompressionMode.Decompress)
 
@@ -96,9 +95,7 @@ Public Class GZipUtil
                  writefilePath,
                  System.IO.FileMode.Create)
 
-            Using readFileStream
                 Using writefileStream
-                    Using compStream
                         Do
                             '解凍ファイルから一定量読み込む
                             Dim readSize As Integer =
