@@ -10,7 +10,7 @@ Public Class L5ADeviceSheet
 
 #Region "定数"
     Private Const HEX_HEDDER As String = "0x"
-    Private Const FORMAT_DATETIME As String = "yyyy/MM/dd hh:mm:ss"
+    Private Const FORMAT_DATETIME As String = "yyyy/MM/dd HH:mm:ss"
     Private Const FILE_CHANGE_LINE_CHAR As String = vbNewLine
     Private Const FILE_COMMENT_CHAR As String = ";"
     Private Const FILE_PRFLCNFG_DAT_BEGIN As String = ";Created by PRFLCNFG:"
@@ -1574,6 +1574,9 @@ Public Class L5ADeviceSheet
                 ' in the list are not placed at all.
                 If Me.GetWordPos(R1, Page + PageAdd) = True Then
                     R1.WordPos = CByte(Wordpos(Page + PageAdd))
+                    If R1.Type = CommandDefinitionTable.CommandDefineTypes.Bit Then
+                        R1.BitPos = CByte(Bitpos(Page + PageAdd))
+                    End If
                     CommandTable.Add(R1)
                 Else
                     Exit For
@@ -1822,10 +1825,10 @@ Public Class L5ADeviceSheet
         ''日付置き換え(MM-dd-yyyy):@DATE@
         fileFormat = Replace(fileFormat, EDSFILE_DATE, Format(currentTime, "MM-dd-yyyy"))
 
-        ''時間置き換え(hh:mm:ss):@TIME@
-        fileFormat = Replace(fileFormat, EDSFILE_TIME, Format(currentTime, "hh:mm:ss"))
+        ''時間置き換え(HH:mm:ss):@TIME@
+        fileFormat = Replace(fileFormat, EDSFILE_TIME, Format(currentTime, "HH:mm:ss"))
 
-        ''日付置き換え(yyyy/MM/dd hh:mm:ss)
+        ''日付置き換え(yyyy/MM/dd HH:mm:ss)
         fileFormat = Replace(fileFormat, EDSFILE_DATETIME, Format(currentTime, FORMAT_DATETIME))
 
         'IO-SIZE(byte)置き換え
