@@ -77,6 +77,9 @@ Partial Public Class MDIParent
         ' and footerStart is one small-font line plus 5 above the bottom rule.
         headerEnd = topLineY + topLefttitleFont.Height
         footerStart = bottomLineY - topRightFont.Height - 5
+        pen.Dispose()
+        topLefttitleFont.Dispose()
+        topRightFont.Dispose()
     End Sub
 
     ''' <summary>
@@ -509,6 +512,8 @@ Partial Public Class MDIParent
             page_index = page_index + 1
             prf_index = 0
         End If
+        line_pen.Dispose()
+        profileTopTitleFont.Dispose()
         ' page_index Roop Setting
         If (page_index > 3) Then
             ' page_index runs from 0 to 3, so targetCmdPages needs at least four entries. After
