@@ -404,6 +404,9 @@ Partial Public Class MDIParent
             cclink_fixedIndex = 0
         End If
 
+        drowpen.Dispose()
+        printFont.Dispose()
+
     End Sub
 
 
