@@ -90,7 +90,7 @@ Partial Public Class MDIParent
         MaxV = Linq.Enumerable.Count(Of Connection)(_l5adevicesheet.ConnectionInfo.ModbusSlave.SlaveInfo) - 1
 
         ' Static, so the row map built on the header page is kept for every later page. The bounds
-        ' come from MaxV when the array is first created.
+        ' are set again from MaxV on each header page.
         Static direction_Conv(MaxV) As Integer
 
         ctrlmode_str = CtrlMode_Conversion(_l5adevicesheet.ConnectionInfo.ModbusMaster.MasterInfo.Model, _
@@ -217,6 +217,7 @@ Partial Public Class MDIParent
                 e.Graphics.DrawString(ctrlmode_str, fontsettings, Brushes.Black, offset_flg, string_pos_y)
             Else
                 e.Graphics.DrawString(strModel(j_count), fontsettings, Brushes.Black, Width_CTLMD + 1, string_pos_y)
+            End If
                 e.Graphics.DrawString(WordOrder_Conversion( _
                 _l5adevicesheet.ConnectionInfo.ModbusMaster.MasterInfo.WordOrder), fontsettings, Brushes.Black, Width_WorldOrder + 1, string_pos_y)
 
@@ -227,9 +228,9 @@ Partial Public Class MDIParent
                 e.Graphics.DrawLine(penSize, Width_WorldOrder, x_lineY, Width_WorldOrder, x_lineY + rowMaxHeight)
                 e.Graphics.DrawLine(penSize, Width_End, x_lineY, Width_End, x_lineY + rowMaxHeight)
 
-                ' A wrapped text adds one more row with only the control-mode cell filled. Only
-                ' strModel(1) is drawn here.
-                If InfoNum > 0 Then
+                ' A wrapped text adds one more row per extra line, with only the control-mode cell
+                ' filled.
+                Do While j_count < InfoNum
                     x_lineY = x_lineY + rowMaxHeight
                     string_pos_y = x_lineY + string_offset_y
 
@@ -243,8 +244,7 @@ Partial Public Class MDIParent
                     e.Graphics.DrawLine(penSize, Width_CTLMD, x_lineY, Width_CTLMD, x_lineY + rowMaxHeight)
                     e.Graphics.DrawLine(penSize, Width_WorldOrder, x_lineY, Width_WorldOrder, x_lineY + rowMaxHeight)
                     e.Graphics.DrawLine(penSize, Width_End, x_lineY, Width_End, x_lineY + rowMaxHeight)
-                End If
-            End If
+                Loop
 
             e.Graphics.DrawLine(penSize, Width_Start, x_lineY + rowMaxHeight, Width_End, x_lineY + rowMaxHeight)
 
@@ -253,6 +253,7 @@ Partial Public Class MDIParent
             string_pos_y = x_lineY + string_offset_y
 
             ' ワードオーダ方向変換本数
+            ReDim direction_Conv(MaxV)
             NextV = 0
             For i = 0 To MaxV
                 ' 数あわせアドレスなので無視
@@ -369,6 +370,9 @@ Partial Public Class MDIParent
         If connect_index > MaxV Then
             printend_flg = 3
         End If
+
+        penSize.Dispose()
+        fontsettings.Dispose()
 
     End Sub
 
@@ -592,9 +596,9 @@ Partial Public Class MDIParent
             End If
         ElseIf check_num = 2 Then           ' 2局PR選択
             If (PatternExist) Then
-                ctrlmode_string = My.Resources.CONTROLMODE_UT7_2LP
-            Else
                 ctrlmode_string = My.Resources.CONTROLMODE_UT7_2LP_PRG
+            Else
+                ctrlmode_string = My.Resources.CONTROLMODE_UT7_2LP
             End If
         End If
 
