@@ -169,6 +169,7 @@ Partial Public Class MDIParent
 
         Dim errDialog As New ErrorDialog(errlist)
         errDialog.ShowDialog()
+        errDialog.Dispose()
         errDialog = Nothing
 
 
@@ -187,6 +188,7 @@ Partial Public Class MDIParent
             _property = optionDlg.ProfileProperty
             _property.Save()
         End If
+        optionDlg.Dispose()
         optionDlg = Nothing
 
     End Sub
@@ -250,7 +252,7 @@ Partial Public Class MDIParent
         'ダイアログタイプを設定
         openFileDlg.DialogStyle = DialogStyleTypes.OpenDialog
         openFileDlg.InitialDirectory = profileDataFolder
-        openFileDlg.ProfileFileName = ModbusMaster.GetFileNameByProtcol(l5adevicesheet_opened.ConnectionInfo.ModbusMaster.Protcols)
+        openFileDlg.ProfileFileName = ModbusMaster.GetFileNameByProtcol(Protcol)
         openFileDlg.FileTitle = My.Resources.FILEDIALOG_FILETITLE_PROFILE
         openFileDlg.Filter = getProtcolFilter(Protcol)
         openFileDlg.Protcol = Protcol
@@ -270,6 +272,7 @@ Partial Public Class MDIParent
         dlg.Protcol = Protocol
         Dim r As DialogResult = dlg.ShowDialog()
         Protocol = dlg.Protcol
+        dlg.Dispose()
         Return r
     End Function
 
@@ -325,6 +328,7 @@ Partial Public Class MDIParent
                 'カーソルをビジー状態から元に戻す
                 Me.Cursor = Cursors.Default
             Else
+                openFileDlg.Dispose()
                 Exit While
             End If
             openFileDlg.Dispose()
