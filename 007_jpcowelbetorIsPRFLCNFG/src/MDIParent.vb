@@ -177,7 +177,7 @@ Partial Public Class MDIParent
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub SaveDeviceToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveDeviceToolStripMenuItem.Click
-        Dim sfd As New OpenFileDialog()
+        Dim sfd As New SaveFileDialog()
         sfd.Title = My.Resources.FILEDIALOG_TITLE_IDV_SAVE
         sfd.Filter = My.Resources.FILEDIALOG_FILTER_IDV
         sfd.ShowDialog()
@@ -484,6 +484,7 @@ Partial Public Class MDIParent
         ''// プロファイルの並び替い
         Dim sort As New SortDialog
         sort.ShowDialog()
+        sort.Dispose()
     End Sub
     ''' <summary>
     ''' アバウトボックス表示
@@ -492,11 +493,13 @@ Partial Public Class MDIParent
         ''// About Box を表示する
         Dim about As New AboutBox
         about.ShowDialog()
+        about.Dispose()
     End Sub
 
     Private Sub TableListToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TableListToolStripMenuItem.Click
         Dim dg As New TableListDialog()
         dg.ShowDialog()
+        dg.Dispose()
 
     End Sub
 
@@ -550,6 +553,7 @@ Partial Public Class MDIParent
         connection_flg = psd.CheckBoxPicture.Checked
 
         If psd.PrintDialogRslt = PrintSelectionDialog.PrintSelectResult.Cancel Then
+            psd.Dispose()
             Exit Sub
         End If
 
@@ -609,6 +613,9 @@ Partial Public Class MDIParent
                 PrintInitialize = True
                 ppDialog.Document = pd
                 ppDialog.ShowDialog()
+                ppDialog.Dispose()
+                ppDialog = Nothing
+                pd.Dispose()
 
             ElseIf psd.PrintDialogRslt = PrintSelectionDialog.PrintSelectResult.Print Then
                 ' 印刷する
@@ -626,6 +633,7 @@ Partial Public Class MDIParent
             ' Any printing error is shown here and not rethrown.
             MessageBox.Show(ex.Message, My.Resources.MSGBOX_TITLE_C, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        psd.Dispose()
 
     End Sub
 
@@ -743,6 +751,8 @@ Partial Public Class MDIParent
             LandscapePaperOnMono(e.PageSettings)
 
         Catch ex As Exception
+            e.Cancel = True
+            MessageBox.Show(ex.Message, My.Resources.MSGBOX_TITLE_C, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
