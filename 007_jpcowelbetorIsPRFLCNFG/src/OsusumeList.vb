@@ -157,6 +157,7 @@ Module OsusumeList
         ' Peek returns -1 at end of stream, so an empty file gives an empty list. A blank line
         ' inside the file splits to a single field and throws in New_CommandDefinitionTable. After
         ' such an exception the list keeps the rows read before it.
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
@@ -165,7 +166,9 @@ Module OsusumeList
             Dim LineBunkatu() As String = line.Split(","c)
             WithOUT_CAS.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
 
     Private Sub Osusume_CAS_Reset()
@@ -175,13 +178,16 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
             Dim LineBunkatu() As String = line.Split(","c)
             CAS.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
 
     Private Sub Osusume_UT3_Reset()
@@ -191,13 +197,16 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
             Dim LineBunkatu() As String = line.Split(","c)
             UT3X.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
 
 
@@ -217,13 +226,16 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
             Dim LineBunkatu() As String = line.Split(","c)
             WithOUT_CAS.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
 
     Private Sub Osusume_CAS_Reset_UP(ByVal ExistPattern As Boolean)
@@ -241,13 +253,16 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
             Dim LineBunkatu() As String = line.Split(","c)
             CAS.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
 
     Private Sub Osusume_UP3_Reset(ByVal ExistPattern As Boolean)
@@ -265,13 +280,16 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
             Dim LineBunkatu() As String = line.Split(","c)
             UP3X.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
     '20150917 Add & Change Start.
     Private Sub Osusume_UM3_Reset()
@@ -281,13 +299,16 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
             Dim LineBunkatu() As String = line.Split(","c)
             UM3X.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
     '20150917 Add & Change End.
 
@@ -315,13 +336,16 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
             Dim LineBunkatu() As String = line.Split(","c)
             UT7X.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
     '↑↑2013.10.16 Add For UT7X
 
@@ -333,13 +357,16 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
             Dim line As String = sr.ReadLine()
             Dim LineBunkatu() As String = line.Split(","c)
             UT3D.Add(New_CommandDefinitionTable(LineBunkatu))
         Loop
+        Finally
         sr.Close()
+        End Try
     End Sub
     '20151203 Add End
 
