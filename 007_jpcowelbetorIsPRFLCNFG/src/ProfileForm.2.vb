@@ -230,6 +230,10 @@ Partial Public Class ProfileForm
             If selectedIndexes.Count = 0 Then
                 Exit Sub
             End If
+            If selectedIndexes(0) + pastedCmdData.Count > pasteGrid.Rows.Count Then
+                NeptuneMsgBox(My.Resources.MSG_E_ERR_EDIT_PASTE, MsgBoxStyle.Exclamation)
+                Exit Sub
+            End If
 
             addUndo(cmdAreaTblPg)
 
@@ -381,6 +385,7 @@ Partial Public Class ProfileForm
             'エラーリスト表示！
             Dim errDlg As ErrorDialog = New ErrorDialog(errList)
             errDlg.ShowDialog()
+            errDlg.Dispose()
         End If
     End Sub
 
@@ -404,6 +409,7 @@ Partial Public Class ProfileForm
             SortRows(_areaOUT_DataGridView, getColIndexBySortValue(sortDlg.SortWriteArea))
         End If
 
+        sortDlg.Dispose()
         sortDlg = Nothing
 
     End Sub
@@ -437,6 +443,7 @@ Partial Public Class ProfileForm
             setGridData(selectedPageNo, GridUpdateType.AreaSizeChange)
         End If
 
+        wsDlg.Dispose()
         wsDlg = Nothing
     End Sub
 
