@@ -573,10 +573,10 @@ Partial Public Class ProfileForm
             ' The selected entries are captured as objects before sorting, so setGridData can
             ' select the same entries again after the rows move.
             If IsNothing(Me._areaIN_DataGridView.CurrentCell) = False And IsNothing(Me.cmdAreaTblPg(0)) = False Then
-                selIN = Me.cmdAreaTblPg(0).CommandTable(Me._areaIN_DataGridView.CurrentCell.RowIndex)
+                selIN = Me.cmdAreaTblPg(0).CommandTable(Me._areaIN_DataGridView.CurrentCell.RowIndex + Me._ccLinkBitRowCount)
             End If
             If IsNothing(Me._areaOUT_DataGridView.CurrentCell) = False And IsNothing(Me.cmdAreaTblPg(1)) = False Then
-                selOUT = Me.cmdAreaTblPg(1).CommandTable(Me._areaOUT_DataGridView.CurrentCell.RowIndex)
+                selOUT = Me.cmdAreaTblPg(1).CommandTable(Me._areaOUT_DataGridView.CurrentCell.RowIndex + Me._ccLinkBitRowCount)
             End If
         End If
 
