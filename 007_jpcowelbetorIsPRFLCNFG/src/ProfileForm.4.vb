@@ -553,6 +553,8 @@ Partial Public Class ProfileForm
         undoItem.writeFirstRowIndex = _areaOUT_DataGridView.FirstDisplayedScrollingRowIndex
 
         undoItem.editControl = targetControl
+        undoItem.isChgReadSort = isChgReadSort
+        undoItem.isChgWriteSort = isChgWriteSort
         ' The form-level sort flags are cleared once a snapshot is taken.
         isChgReadSort = False
         isChgWriteSort = False
@@ -748,8 +750,8 @@ Partial Public Class ProfileForm
 
         '値を取得してくる
         'UndoRedoの復元によるグリッドの再描画
-        If targetGrid.FirstDisplayedScrollingRowIndex < rowIndex And _
-           targetGrid.FirstDisplayedScrollingRowIndex + targetGrid.DisplayedRowCount(False) - 1 > rowIndex Then
+        If targetGrid.FirstDisplayedScrollingRowIndex <= rowIndex And _
+           targetGrid.FirstDisplayedScrollingRowIndex + targetGrid.DisplayedRowCount(False) - 1 >= rowIndex Then
 
             '行選択したコマンドがグリッドスクロール内にある場合の処理
             showState = UndoRedoShowState.showItem
