@@ -369,8 +369,7 @@ Public Class ProfileInfo : Implements ICloneable
         ElseIf Protcol = ModbusMaster.OpennetworkProtcols.CCLinkV1 Or _
             Protcol = ModbusMaster.OpennetworkProtcols.CCLinkV2 Then
             ' CC-Link gets three fixed rows. The middle row's WordPos is the type-2 row count /
-            ' 16, which CByte rounds to the nearest even number: 24 rows give 2, and 40 rows also
-            ' give 2.
+            ' 16, rounded up: 24 rows give 2, and 40 rows give 3.
             ReDim fixData(2)
             fixData(0) = New CommandDefinitionTable
             fixData(0).IsFixed = True
@@ -379,7 +378,7 @@ Public Class ProfileInfo : Implements ICloneable
             fixData(1) = New CommandDefinitionTable
             fixData(1).IsFixed = True
             fixData(1).Type = 1
-            fixData(1).WordPos = CByte(cmdPage.CommandTable.Where(Function(cmdData) cmdData.Type = 2).Count / 16)
+            fixData(1).WordPos = CByte((cmdPage.CommandTable.Where(Function(cmdData) cmdData.Type = 2).Count + 15) \ 16)
             fixData(2) = New CommandDefinitionTable
             fixData(2).IsFixed = True
             fixData(2).Type = 2
@@ -411,7 +410,7 @@ Public Class ProfileInfo : Implements ICloneable
             If IsNothing(areaData(i).CommandTable) Then
                 areaData(i).CommandTable = New List(Of CommandDefinitionTable)
             End If
-            wordMax = 0
+            wordMax = -1
             If areaData(i).CommandTable.Count > 0 Then
                 wordMax = areaData(i).CommandTable.Max(Function(cmdData) cmdData.WordPos)
             End If
