@@ -363,9 +363,9 @@ Public Module RegisterManager
             Return -1
         End If
 
-        ' The whole line must equal SearchStr exactly and case-sensitively. The first match at or
-        ' after the start is returned.
-        Return Array.IndexOf(fileData, SearchStr, SearchStartIndex)
+        ' The whole line must equal SearchStr exactly and case-sensitively. The first match from
+        ' the start to the end index is returned.
+        Return Array.IndexOf(fileData, SearchStr, SearchStartIndex, SearchEndIndex - SearchStartIndex + 1)
     End Function
 
     ''' <summary>
@@ -682,7 +682,7 @@ Public Module RegisterManager
             For Gi = 0 To DMapInfo(DCount).nGroupIndex.Count - 1
                 If Not prvClassName(Gi) = DMapInfo(DCount).ClassName(Gi) Then
                     ' A node is added at a level only when the name differs from the previous
-                    ' row's name at that level.
+                    ' row's name at that level, or a level above got a new node.
                     nowGroup = getTargetRegisterNode(RegisterRoot, Gi, prvNodeIndex)
                     If IsNothing(nowGroup) Then
                         Return Nothing
@@ -695,6 +695,9 @@ Public Module RegisterManager
                     ' next deeper level.
                     prvNodeIndex(Gi) = nowGroup.Count - 1
                     prvClassName(Gi) = DMapInfo(DCount).ClassName(Gi)
+                    For Ri = Gi + 1 To UBound(prvClassName)
+                        prvClassName(Ri) = String.Empty
+                    Next
 
                     TotalCount = TotalCount + 1
                 End If
@@ -891,7 +894,7 @@ Re_check2:
         For i = ResorceIndex(2) + 1 To ResorceIndex(3) - 2
             DregMapInfo = getDRegMapInfo(fileData(i), fileInfo, rtnDregMapList)
             'ノード情報が取得できなかった場合、処理を抜ける
-            If IsNothing(DregMapInfo) Then
+            If IsNothing(DregMapInfo.DRegStart) Then
                 Return Nothing
             End If
         Next
@@ -971,8 +974,8 @@ Re_check2:
                 For i = 0 To UBound(MapFileInfo.classInfo)
                     '空の項目がある場合、対象の箇所が存在しないものとする
                     If String.IsNullOrEmpty(workSeldat(MapFileInfo.classInfo(i))) Then
-                        ' A row with an empty name at any level returns before it is added, so its
-                        ' range is dropped.
+                        ' A row with an empty name at any level returns before it is added, and
+                        ' the caller then gives up the whole map.
                         Return Nothing
                     End If
                     DregMapInfo.ClassName.Add(workSeldat(MapFileInfo.classInfo(i)))
