@@ -114,7 +114,7 @@ Public Class StatusStripMonitor
     ''' CommunicationIntervalChanged raised only on OK, even if the value did not change.
     ''' </summary>
     Public Function ShowSamplingDialog() As DialogResult
-        Dim frmsample As New SMPDialog
+        Using frmsample As New SMPDialog
         frmsample.Second = _interval
 
         Dim result As Windows.Forms.DialogResult = frmsample.ShowDialog()
@@ -126,6 +126,7 @@ Public Class StatusStripMonitor
         End If
 
         Return result
+        End Using
     End Function
     Private Sub ToolStripStatusLabelCommInterval_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ShowSamplingDialog()
