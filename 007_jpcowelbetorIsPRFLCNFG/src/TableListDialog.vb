@@ -6,6 +6,7 @@ Public Class TableListDialog
     Private Const SHGFI_ICON As Integer = &H100
     Private Const SHGFI_LARGEICON As Integer = &H0
     Private Const SHGFI_SMALLICON As Integer = &H1
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     <StructLayout(LayoutKind.Sequential)> _
     Private Structure SHFILEINFO
@@ -72,6 +73,11 @@ Public Class TableListDialog
                 ListViewTableInfo.Items(index).ImageIndex = index
                 index += 1
                 bitmapIcon.Dispose()
+                Try
+                    DestroyIcon(df.hIcon)
+                Catch ex As TypeLoadException
+                    ' Mono has no user32 library (nor Windows icon handles to destroy).
+                End Try
                 bmp.Dispose()
             End If
         Next
