@@ -118,6 +118,35 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub ReplaceActsOnACellThatMatches()
+        Using ed As New Editor()
+            ContactAndCoil(ed, 1)
+            ContactAndCoil(ed, 2)
+            Dim done As Boolean = False
+            ed.OnDialog("ReplacementDialog") = Sub(f)
+                                                   Dim condition As TextBox = Editor.Find(Of TextBox)(f, "txtConditionString")
+                                                   Editor.Find(Of RadioButton)(f, "rdoInputSheet").Checked = True
+                                                   Editor.Find(Of TextBox)(f, "txtReplaceString").Text = "A1"
+                                                   ' Find Next finds nothing, then Replace
+                                                   condition.Text = "B9"
+                                                   Editor.Find(Of Button)(f, "btnFindNext").PerformClick()
+                                                   Editor.Find(Of Button)(f, "btnReplace").PerformClick()
+                                                   ' the coil A1 found, then Replace with another search text
+                                                   condition.Text = "A1"
+                                                   Editor.Find(Of Button)(f, "btnFindNext").PerformClick()
+                                                   condition.Text = "AT"
+                                                   Editor.Find(Of Button)(f, "btnReplace").PerformClick()
+                                                   done = True
+                                                   f.Close()
+                                               End Sub
+            ed.Menu("ReplaceToolStripMenuItem")
+            Assert.True(done)
+            Assert.Equal("A1", ed.Sheet.CellInfo(1, 0).regesterName)
+            Assert.Equal("AT", ed.Sheet.CellInfo(2, 0).regesterName)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheLadder()
         Using ed As New Editor()
             ContactAndCoil(ed, 1)
