@@ -37,9 +37,9 @@ Public Class MenuTests
     End Sub
 
     ''' <summary>The main window shown, File - New and the connection settings taken as they come
-    ''' (UT55A on PROFIBUS-DP, or on the protocol given) with OK: the profile window that opens
-    ''' (a message that the recommended data was cut is closed).</summary>
-    Friend Shared Function OpenNewProfile(Optional ByVal protocol As String = Nothing) As ProfileForm
+    ''' (UT55A on PROFIBUS-DP, or on the protocol given, and the CC-Link stations given) with OK: the
+    ''' profile window that opens (a message that the recommended data was cut is closed).</summary>
+    Friend Shared Function OpenNewProfile(Optional ByVal protocol As String = Nothing, Optional ByVal stations As Integer = 0) As ProfileForm
         TestTables.Install()
         Dim main As New MDIParent()
         main.Show()
@@ -52,6 +52,7 @@ Public Class MenuTests
                                     End If
                                     Dim connection As ConnectionForm = CType(f, ConnectionForm)
                                     If Not IsNothing(protocol) Then connection.ComboBoxProtocol.SelectedItem = protocol
+                                    If stations > 0 Then connection.ComboBoxOccupation.SelectedIndex = stations - 1
                                     connection.OK_Button.PerformClick()
                                 End Sub)
         Pump(500)
@@ -113,6 +114,32 @@ Public Class MenuTests
             form.Close()
             Pump(500)
             Assert.Same(main.UndoToolStripMenuItem, main.EditMenu.DropDownItems(0))
+        Finally
+            main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EditMenu_InsertRowsOnTwoCCLinkBitWords_InsertsTwoWholeWords()
+        Dim form As ProfileForm = OpenNewProfile("CC-Link Ver.1", 4)
+        Dim main As MDIParent = CType(form.MdiParent, MDIParent)
+        Try
+            Dim page = Function() form.ProfileData.ProfileInfo.RdPage(0).CommandTable
+            Dim al1Word As Byte = page().First(Function(c) c.KeyName = "PNO_AL1_STS").WordPos
+            ' The 32 rows of AL1's bit word and the next one (row 0 sums up the fixed bits).
+            Dim grid As DataGridView = form.DataGridViewCCLinkINBit
+            grid.Focus()
+            grid.CurrentCell = grid(1, 1)
+            grid.ClearSelection()
+            For i As Integer = 1 To 32
+                grid.Rows(i).Selected = True
+            Next
+            Click(main.EditMenu, "&Insert rows")
+            ' Two empty words take their place, each of its 16 bits in a row, as the grid shows them.
+            Dim bits As List(Of CommandDefinitionTable) = page().Where(Function(c) c.Type = CommandDefinitionTable.CommandDefineTypes.Bit AndAlso Not c.IsFixed).ToList()
+            Assert.Equal(bits.OrderBy(Function(c) c.WordPos).ThenBy(Function(c) c.BitPos), bits)
+            Assert.Equal(CByte(al1Word + 2), page().First(Function(c) c.KeyName = "PNO_AL1_STS").WordPos)
+            form.PRFStatus.Modified = False
         Finally
             main.Dispose()
         End Try
