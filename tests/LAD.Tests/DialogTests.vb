@@ -153,16 +153,24 @@ Public Class DialogTests
             Using page As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(page)
                 g.Clear(Color.White)
                 Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), New PageSettings())
+                Dim data As IL5A_LAD.L5A_DataLadder = DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder)
                 ed.Lad.Print_Init()
-                ed.Lad.GetPrintPage(DirectCast(ed.Lad.LadderData.Clone(), IL5A_LAD.L5A_DataLadder), e, 100, 1000)
+                ed.Lad.GetPrintPage(data, e, 100, 1000)
+                ' dark pixels of the page in x1-x2, y1-y2
+                Dim dark As Func(Of Integer, Integer, Integer, Integer, Integer) = Function(x1, x2, y1, y2) Enumerable.Range(y1, y2 - y1 + 1).Sum(Function(y) Enumerable.Range(x1, x2 - x1 + 1).Count(Function(x) page.GetPixel(x, y).R < 128))
                 ' the coil of row 1: the last of 11 columns, at the right of the ladder's width (90-750)
-                Dim inked As Integer = 0
-                For y As Integer = 186 To 242
-                    For x As Integer = 700 To 744
-                        If page.GetPixel(x, y).R < 128 Then inked += 1
-                    Next
-                Next
+                Dim inked As Integer = dark(700, 744, 186, 242)
                 Assert.True(inked > 20, "printed pixels: " & inked)
+                ' the last page: the burnout table (2 rows from y 130) in two halves of the width,
+                ' and the constants' title right below it (y 210)
+                For i As Integer = 1 To 10
+                    If Not e.HasMorePages Then Exit For
+                    g.Clear(Color.White)
+                    ed.Lad.GetPrintPage(data, e, 100, 1000)
+                Next
+                Assert.True(page.GetPixel(420, 140).R < 128, "no divider at the middle of the burnout table")
+                inked = dark(90, 200, 205, 229)
+                Assert.True(inked > 20, "constants' title pixels: " & inked)
             End Using
         End Using
     End Sub
