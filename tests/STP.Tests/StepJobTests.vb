@@ -183,6 +183,43 @@ Public Class StepJobTests
         Assert.Equal(3, _host.GetPTN_USE_SEG(_ver, 1))
     End Sub
 
+    ''' <summary>When the pattern dialog opens, ticks the 1-based rows of its tool side, then of its
+    ''' other side, and presses its button; a dialog left open is closed.</summary>
+    Private Sub AnswerPatternDialog(ByVal toolRows As Integer(), ByVal otherRows As Integer())
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim dialog As PTNSelectDialog = Application.OpenForms.OfType(Of PTNSelectDialog)().FirstOrDefault()
+                If dialog Is Nothing OrElse Not dialog.Visible Then Return
+                timer.Dispose()
+                For Each side As Tuple(Of DataGridView, Integer()) In {Tuple.Create(dialog.DataGridViewPTN_A, toolRows), Tuple.Create(dialog.DataGridViewPTN_B, otherRows)}
+                    For Each row As Integer In side.Item2
+                        Dim cell As Rectangle = side.Item1.GetCellDisplayRectangle(0, row - 1, False)
+                        Dim click As New MouseEventArgs(MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)
+                        For Each name As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                            GetType(DataGridView).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(side.Item1, {click})
+                        Next
+                    Next
+                Next
+                dialog.ButtonExec.PerformClick()
+                If dialog.Visible Then dialog.Close()
+            End Sub
+        timer.Start()
+    End Sub
+
+    <Fact>
+    Public Sub CopyPatternOntoAddedPattern_ReplacesItsEntry()
+        MakePattern(2, "SOURCE", 100, 200)
+        Dim form As StepForm = ShowSegments()
+        AnswerPatternDialog({1}, {})
+        form.AddPatternToolStripMenuItem.PerformClick()
+        AnswerPatternDialog({2}, {1})
+        form.CopyPatternToolStripMenuItem.PerformClick()
+        Assert.Equal(2, _host.GetPTN_USE_SEG(_ver, 1))
+        Assert.Equal("SOURCE", _stp.L5A_StepData.PatternDatas.Single(Function(p) p.PTN_No = 1).PTN_PNAME)
+        form.Close()
+    End Sub
+
     <Fact>
     Public Sub SaveAndReload_StepData_RestoresThePatterns()
         MakePattern(3, "SAVED", 150, 250)
