@@ -63,6 +63,13 @@ Public Class CheckTests
         Assert.False(Divide(register, "SP", write))
         Assert.Equal((regStart + 1).ToString(), write)
         Assert.Equal(2, _job._messages.Count)
+
+        ' hexadecimal display (style 3): a hexadecimal number is stored as its value, a text that is
+        ' no hexadecimal number is refused
+        Dim hexa As New IL5A_PAR.ParameterInfomation With {.ParaType = IL5A_PAR.ParameterType.RATIO_TYPE, .ParaAttr = 3 << 3, .ParaData = "26"}
+        Assert.False(Divide(hexa, "1B", write))
+        Assert.Equal("27", write)
+        Assert.True(Divide(hexa, "1.5", write))
     End Sub
 
     <Fact>
