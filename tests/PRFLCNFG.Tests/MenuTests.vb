@@ -108,6 +108,29 @@ Public Class MenuTests
             Assert.Equal(2, page().Where(Function(c) c.KeyName = "PNO_CSP").Count())
             Assert.Equal("PNO_CSP", page().First(Function(c) c.WordPos = pvWord AndAlso Not c.IsFixed).KeyName)
 
+            ' The write area's last two rows (SP, A1) copied, the one before the last taken out of the
+            ' selection (Ctrl+click): pasting them from the last row would run past the end, so it is
+            ' refused with a message and the profile stays as it was.
+            Dim writeGrid As DataGridView = form.dgvWriteArea
+            Dim writePage = Function() form.ProfileData.ProfileInfo.WrPage(0).CommandTable.Select(Function(c) c.ExportToString()).ToList()
+            Dim last As Integer = writeGrid.RowCount - 1
+            writeGrid.Focus()
+            writeGrid.CurrentCell = writeGrid(1, last - 1)
+            writeGrid.Rows(last).Selected = True
+            Pump(200)
+            Click(main.EditMenu, "&Copy")
+            writeGrid.Rows(last - 1).Selected = False
+            Pump(200)
+            Dim before As List(Of String) = writePage()
+            Dim refused As Boolean = False
+            ClickAndAnswer(Of Form)(main.EditMenu, "&Paste", Sub(f)
+                                                                 If Not f.Modal Then Return
+                                                                 refused = True
+                                                                 f.Close()
+                                                             End Sub)
+            Assert.True(refused)
+            Assert.Equal(before, writePage())
+
             ' Closed, the profile window takes its items back and the main menu has its own again.
             ' (saved, so closing asks nothing)
             form.PRFStatus.Modified = False
