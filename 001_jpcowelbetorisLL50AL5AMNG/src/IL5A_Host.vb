@@ -5,7 +5,7 @@
 ''' プラグインはHostプロパティでこの参照を受け取り、パラメータ表の参照(PAR_*/PTN_*)、
 ''' 通信要求、サブウィンドウの登録などをホストに依頼する。
 ''' PAR_*/PTN_* はIL5A_LLPと同じ形で、ホストはIL5A_LLPへ転送する。
-''' Partial: ホストの機能ごとの部分は IL5A_Host.N.vb にある。
+''' Partial: ホストの機能ごとの部分は IL5A_Host.<Part>.vb にある。
 ''' IXmlSerializable: ホストは設定(SaveProperty)をXMLで読み書きする。
 ''' </remarks>
 Partial Public Interface IL5A_Host
