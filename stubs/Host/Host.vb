@@ -5,7 +5,7 @@
 ' Start: Host.exe STP|PAR|PARCUSTOM|LAD|LADMONITOR|LADDEBUG|TUNING|REGISTER [ladder file *.xml] [register file]
 ' (without a register file, registers.txt next to the exe gives the controller's first values; a
 ' ladder data file, told by its extension .xml, is the ladder the editor and the monitor open)
-' Other developers add the IL5A_Host members of their parts in Host.N.vb pieces of this class;
+' Other developers add the IL5A_Host members of their parts in Host.<Part>.vb pieces of this class;
 ' this core holds the members of IL5A_Host.vb and the window registry (VisibleWindow ...) and
 ' SaveProperty.
 Imports System.Reflection

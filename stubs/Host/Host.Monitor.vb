@@ -4,7 +4,7 @@ Partial Public Class Host
 
     Private _registerMenuChecked As Boolean
 
-    ''' <summary>The monitors take registers dragged from the host's register list (the bit 006's grid accepts, RegisterTuning.2.vb DragOver).</summary>
+    ''' <summary>The monitors take registers dragged from the host's register list (the bit 006's grid accepts, RegisterTuning.ConstructorAndEvents.vb DragOver).</summary>
     Private Sub Host_LoadMonitorRegisterTree(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         If _target = "TUNING" OrElse _target = "REGISTER" Then ShowRegisterTree(IL5A_Host.RegisterEnabledBit.Monitor Or IL5A_Host.RegisterEnabledBit.LadderLD)
     End Sub

@@ -1,5 +1,5 @@
 ' Stand-in host, not part of the product: the IL5A_Host members the parameter window (part 003)
-' uses (001 IL5A_Host.3.vb): the menus, parameters and registers of the parameter screens read
+' uses (001 IL5A_Host.ParameterWindow.vb): the menus, parameters and registers of the parameter screens read
 ' from the parameter table (part 005), the register list the signs are dragged from, and the
 ' printing of parameter groups (PrintDocument; pages go to PNG files when no printer exists).
 Partial Public Class Host

@@ -1,5 +1,5 @@
 ' Stand-in host, not part of the product: the IL5A_Host members the step editor (part 002) uses
-' (001 IL5A_Host.2.vb). Pattern and segment values live in the parameter table (PTN_* via part 005).
+' (001 IL5A_Host.StepEditor.vb). Pattern and segment values live in the parameter table (PTN_* via part 005).
 Partial Public Class Host
 
     Private Const SEG_TIME_UNUSED As String = "65535"
