@@ -4,16 +4,13 @@ Imports jp.co.welbetor.[is].LL50A.L5A_MNG
 Partial Public Class StepForm
     Inherits System.Windows.Forms.Form
 
-    '<<< 2012.12.13 Add Variable NR-1235 >>>
     Public Enum DataGridViewSTATCol As Integer
         COL_NAME = 0
         COL_VALUE = 1
         COL_UNIT = 2
         OCL_DATA = 3
     End Enum
-    '<<< END 2012.12.13 >>>
 
-    '<<< 2013.05.22 Add NR-1253 >>>
     Public Enum DataGridViewSEGRow As Integer
         ROW_GRAPH = 0
         ROW_PV1 = 1
@@ -24,7 +21,6 @@ Partial Public Class StepForm
         COL_UNIT = 1
         COL_VALUE = 2
     End Enum
-    '<<< END 2013.05.22 >>>
 
     Public Structure strTimeEvent
         Public sinStartTime As Single
