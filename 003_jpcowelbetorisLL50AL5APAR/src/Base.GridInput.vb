@@ -423,7 +423,7 @@ Partial Public Class Base
 
                 cancel = True
 
-                Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation) 'QAC001
+                Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation)
 
             End If
 
@@ -493,7 +493,7 @@ Partial Public Class Base
         With paraInfo
             If Not .ParaType = 8 AndAlso Not IsNumeric(writeData) Then
 
-                Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation) 'QAC001
+                Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation)
                 result = True
 
             End If
@@ -731,7 +731,7 @@ Partial Public Class Base
 
         If divResult Then
 
-            Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation) 'QAC001
+            Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation)
 
         End If
 
@@ -764,13 +764,13 @@ Partial Public Class Base
                     End If
 
                 Else
-                    Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation) 'QAC001
+                    Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation)
 
                     result = True
                 End If
             Else
 
-                Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation) 'QAC001
+                Host.NeptuneMsgBox(My.Resources.MSG_E_INPUT, MsgBoxStyle.Exclamation)
 
                 result = True
             End If

@@ -517,7 +517,6 @@ Partial Public Class Base : Implements IL5A_PAR
             ' Label 2 is where skipped parameters and groups not printed on this page come
             ' back to. System data (intDispLevlSw True) bypasses the sheet search.
             If intDispLevlSw = False Then
-                '★Fix the Bug0018508★ '2013/11/18 BEGIN
                 ' Modify 強制検索 2012/05/15
 
                 getPrintPage_CheckParameterEnd(gParaInfo, DreIdx, PIdx, GIdx, bln_Pbreak, RFlg, strs, SIdx, i)
@@ -964,7 +963,6 @@ Partial Public Class Base : Implements IL5A_PAR
                     End If
                     Dim strArray As String = strShort & strLongStringArray(lIdx).Chars(intStrLongStrIdx)
 
-                    'Bug0018638 '2013/11/19
                     Dim sizeStr As Size = TextRenderer.MeasureText(strArray, Font_DataArea)
                     intStrWidth = sizeStr.Width
 
