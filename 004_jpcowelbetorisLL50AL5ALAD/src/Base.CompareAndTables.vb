@@ -194,7 +194,7 @@ NextRowColumn:
                     If fromTable.Value.IsStandUpCmd Then
                         item(5) = My.Resources.CommandDifferentialDown
                     End If
-                    'Ver1.12 ユーザー名称取り出し
+                    'ユーザー名称取り出し
                     If IsCustomLadderCommand(fromTable.Value.CmdNo) Then
                         item(5) &= My.Resources.DataCUSTOM & ":" & fromTable.Value.CmdDisplaySign
                     Else
@@ -210,7 +210,7 @@ NextRowColumn:
                     If toTable.Value.IsStandUpCmd Then
                         item(7) = My.Resources.CommandDifferentialDown
                     End If
-                    'Ver1.12 ユーザー名称取り出し
+                    'ユーザー名称取り出し
                     If IsCustomLadderCommand(toTable.Value.CmdNo) Then
                         item(7) &= My.Resources.DataCUSTOM & ":" & toTable.Value.CmdDisplaySign
                     Else
@@ -288,7 +288,7 @@ NextRowColumn:
         If fromUpLine.CompareTo(fromDownLine) = 0 AndAlso _
             toUpLine.CompareTo(toDownLine) = 0 AndAlso _
             fromUpLine.CompareTo(toUpLine) <> 0 AndAlso _
-            fromDownLine.CompareTo(toDownLine) <> 0 Then  'Ver 1.11 比較条件の見直し(RevField可否比較更新)
+            fromDownLine.CompareTo(toDownLine) <> 0 Then  '比較条件の見直し(RevField可否比較更新)
             retFlag = True
             item(3) = My.Resources.ErrorTextOfLine
             If fromUpLine Then
@@ -582,7 +582,6 @@ NextRowColumn:
         Dim _ret As IL5A_Host.SelectionItem() = Nothing
 
         '===============================================================
-        'Ver 1.14
         '変数の初期化
         Dim ParameterStructureName As String = String.Empty
         'パラメータ詳細構成体の取得

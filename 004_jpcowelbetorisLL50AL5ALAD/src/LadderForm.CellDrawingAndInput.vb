@@ -159,7 +159,7 @@ Partial Public Class LadderForm
             End If
         End If
 
-        '13ラダー拡張:指摘ブレークポイント表示 >>
+        'ブレークポイント表示 >>
         If FormType = ShowFormType.LadderMonitor Then
             ' In monitor mode with detail display checked, a cell with a down line also gets a 19
             ' px image drawn directly below its rectangle.
@@ -177,7 +177,7 @@ Partial Public Class LadderForm
                 End If
             End If
         End If
-        '13ラダー拡張:指摘ブレークポイント表示 <<
+        'ブレークポイント表示 <<
 
         Return True
     End Function

@@ -461,7 +461,7 @@ Partial Public Class LadderForm
             ' ColIndex - 1).
             AddCommand(LadCampasData, CommKbn_NOR, RowIndex, ColIndex - 1, True, False, False)
 
-            AddORLine(LadCampasData, RowIndex + 1, ColIndex - 1, specialNo)   'bug3170
+            AddORLine(LadCampasData, RowIndex + 1, ColIndex - 1, specialNo)
 
         End If
 

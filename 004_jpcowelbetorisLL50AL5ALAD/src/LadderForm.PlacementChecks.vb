@@ -168,12 +168,12 @@ Partial Public Class LadderForm
     ''' </summary>
     Private Function CanArrangementCommand(ByVal LadCampasData As IL5A_LAD.LadderClass, ByVal CommandNo As Integer, _
                                           ByVal CommandName As String, ByVal RowIndex As Integer, ByVal ColIndex As Integer) As Boolean
-        'Bug #37 関数名を判定内容に即したものに：→CanArrangementConnectLine
+        '関数名を判定内容に即したものに：→CanArrangementConnectLine
         If Not CanArrangementConnectLine(CommandNo, ColIndex) Then
             Return False
         End If
 
-        'Bug #81 入出力コマンドが右はしに配置できる・できないというのは右詰めにされていない・されているという判定
+        '入出力コマンドが右はしに配置できる・できないというのは右詰めにされていない・されているという判定
         '→CanArrangePutCommand
         If Not CanArrangePutCommand(CommandNo, CommandName, ColIndex) Then
             Return False

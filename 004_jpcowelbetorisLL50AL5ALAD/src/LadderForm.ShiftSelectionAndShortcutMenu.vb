@@ -124,15 +124,14 @@ Partial Public Class LadderForm
             Dim delCollist As IList(Of Integer) = GetRightDiscardColumnList(_StartAndEndRow(0), _StartAndEndRow(1), False)
 
             '// セル情報を左シフト
-            For i As Integer = _StartAndEndRow(0) To _StartAndEndRow(1)   'v2.60削除
+            For i As Integer = _StartAndEndRow(0) To _StartAndEndRow(1)
 
                 '// バッファー生成
                 Dim buffa As New ArrayList
 
                 '// ライン上アイテム格納（後方から）
-                For col As Integer = LadderCampasData(SelectSheetType).CellInfo.GetUpperBound(1) To 0 Step -1   'v2.60処理大幅修正 #102
+                For col As Integer = LadderCampasData(SelectSheetType).CellInfo.GetUpperBound(1) To 0 Step -1
                     Dim _flg As Boolean = True
-                    'v2.71,v2.72 
                     For idx As Integer = 0 To moveCount - 1
                         ' Only the first moveCount entries of delCollist are dropped. That list
                         ' runs right to left, so these are the rightmost free columns, and a free
@@ -172,7 +171,7 @@ Partial Public Class LadderForm
                 For j As Integer = 0 To buffa.Count - 1
                     ' buffa is longer than the row when kept free columns lie left of columnIndex,
                     ' and the cells past the last column are dropped.
-                    If j > LadderCampasData(SelectSheetType).CellInfo.GetUpperBound(1) Then Exit For   'v2.60削除
+                    If j > LadderCampasData(SelectSheetType).CellInfo.GetUpperBound(1) Then Exit For
                     LadderCampasData(SelectSheetType).CellInfo(i, j) = buffa.Item(j)
                 Next
 
@@ -203,11 +202,11 @@ Partial Public Class LadderForm
 
             '//1つだけカーソルがある場合
             If _EndCount = 0 Then
-                Dim _ErrorCode As Integer = 0   '#002
+                Dim _ErrorCode As Integer = 0
                 ' The command is looked up in the newest _undoData entry, not in the data being
                 ' edited. An empty _undoData or a result with no value throws, and the catch
                 ' restores the copy.
-                Dim _TempLadClass As IL5A_LAD.TS_LADDER_COMMAND? = substanceOwner.GetCoreCommandInfo(_undoData.Item(_undoData.Count - 1)(SelectSheetType), _StartRow, _StartCol, _ErrorCode)  '#002
+                Dim _TempLadClass As IL5A_LAD.TS_LADDER_COMMAND? = substanceOwner.GetCoreCommandInfo(_undoData.Item(_undoData.Count - 1)(SelectSheetType), _StartRow, _StartCol, _ErrorCode)
                 If _TempLadClass.Value.UseCellNum > 1 Then
                     useCellNum = _TempLadClass.Value.UseCellNum - 1
                     ' Here moveCount holds a column index, not a count: the clicked column minus
@@ -227,7 +226,6 @@ Partial Public Class LadderForm
                 Dim _RowArea As IList(Of Integer) = _LadderCampasData(SelectSheetType).GetOneCircuitRowArea(__CheckRow)
 
                 If Not startEndRowArea Is Nothing Then
-                    '#002 追加開始
                     Dim _TempRowArea1 As Integer = _RowArea(0)
                     If _TempRowArea1.Equals(startEndRowArea(0)) Then
                         Dim _TempRowArea2 As Integer = _RowArea(1)
@@ -238,7 +236,6 @@ Partial Public Class LadderForm
                             Continue For
                         End If
                     End If
-                    '#002 追加終了
                 End If
 
                 ' The link area is taken at _StartCol for every selected row.
@@ -423,7 +420,7 @@ Partial Public Class LadderForm
 
                 '// コマンド判定
                 If Not TargetLadderCampasData.CellInfo(j, i).commandNo.Equals(0) AndAlso _
-                    Not TargetLadderCampasData.CellInfo(j, i).commandNo.Equals(1) Then       'v2.82 #163
+                    Not TargetLadderCampasData.CellInfo(j, i).commandNo.Equals(1) Then
                     result = True : Exit For
                 End If
 
@@ -432,10 +429,10 @@ Partial Public Class LadderForm
                     result = True : Exit For
                 End If
 
-                '// v2.70 2つ目の列を下のLineも削除対象
+                '// 2つ目の列を下のLineも削除対象
                 If i < maxColumn Then
                     If Not Base.IsSecondArgCmd(TargetLadderCampasData.CellInfo(j, i + 1).commandNo) AndAlso _
-                        TargetLadderCampasData.CellInfo(j, i).isDownLine Then 'v2.82 #163
+                        TargetLadderCampasData.CellInfo(j, i).isDownLine Then
                         result = True : Exit For
                     End If
                 End If
@@ -474,13 +471,12 @@ Partial Public Class LadderForm
                     UseCellCount = lad.Value.UseCellNum - 1
                 End If
                 Dim CmdExists As Boolean = False
-                'v2.80 #099
                 For r As Integer = startRowIndex To endRowIndex
                     If i.Equals(r) Then Continue For
                     For k As Integer = j To j + UseCellCount
                         '// コマンド判定
                         If Not TargetLadderCampasData.CellInfo(r, k).commandNo.Equals(0) AndAlso _
-                            Not TargetLadderCampasData.CellInfo(r, k).commandNo.Equals(1) Then       'v2.82 #163
+                            Not TargetLadderCampasData.CellInfo(r, k).commandNo.Equals(1) Then
                             CmdExists = True : Exit For
                         End If
                         ' 通過判定
@@ -681,7 +677,7 @@ Partial Public Class LadderForm
         '// コマンド判定
         If substanceOwner.IsExistCellCommand(LadCampasData.CellInfo(RowIndex, ColIndex)) Then
             '// 各コマンド名称取得
-            TmpCmdInfo = substanceOwner.GetCoreCommandInfo(LadCampasData, RowIndex, ColIndex, 0) 'v2.64
+            TmpCmdInfo = substanceOwner.GetCoreCommandInfo(LadCampasData, RowIndex, ColIndex, 0)
             If Not TmpCmdInfo.HasValue Then Return TargetShortCut
         Else
             Return TargetShortCut
@@ -696,7 +692,7 @@ Partial Public Class LadderForm
         ' Help is offered for every command except pure connect symbols and the "DataCUSTOM"
         ' group.
         If Not TmpCmdInfo.Value.CmdType = IL5A_LAD.CommandType.PureConnectSymbol And _
-                        Not TmpCmdInfo.Value.GroupCmdName = "DataCUSTOM" Then 'v2.50項目追加
+                        Not TmpCmdInfo.Value.GroupCmdName = "DataCUSTOM" Then
             TargetShortCut.Items.Item(ShortCutMenuItemList.Separetor2).Visible = True
             TargetShortCut.Items.Item(ShortCutMenuItemList.Help).Visible = True
             TargetShortCut.Items.Item(ShortCutMenuItemList.Help).Tag = tag
@@ -743,8 +739,8 @@ Partial Public Class LadderForm
 
         Dim senderObj As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
         Dim TmpCmdInfo As IL5A_LAD.TS_LADDER_COMMAND? = Nothing
-        Dim ErrorCode As Integer                        '機能チェック結果   #002
-        ErrorCode = 0                                  '                   #002
+        Dim ErrorCode As Integer                        '機能チェック結果
+        ErrorCode = 0
 
         Dim _newCommandNo As Integer = 0
 
@@ -758,7 +754,7 @@ Partial Public Class LadderForm
             ' tag(0) is the row and tag(1) the column, as set by SetShortCutMenu_Ladder.
             Dim tag As List(Of Integer) = DirectCast(senderObj.Tag, List(Of Integer))
             '// 各コマンド名称取得
-            TmpCmdInfo = substanceOwner.GetCoreCommandInfo(LadderCampasData(SelectSheetType), tag(0), tag(1), ErrorCode)  '#002
+            TmpCmdInfo = substanceOwner.GetCoreCommandInfo(LadderCampasData(SelectSheetType), tag(0), tag(1), ErrorCode)
 
             If Not TmpCmdInfo.HasValue Then Exit Sub
 
@@ -768,7 +764,6 @@ Partial Public Class LadderForm
             ElseIf senderObj.Equals(ShortCutMenu_Ladder.Items.Item(ShortCutMenuItemList.CommandIntChange)) Then
                 '// コマンド浮動／整数切替え   
                 _newCommandNo = TmpCmdInfo.Value.FloatChangeCmdNo
-                'v2.80 #126
             ElseIf senderObj.Equals(ShortCutMenu_Ladder.Items.Item(ShortCutMenuItemList.Help)) Then
                 '// ヘルプが選択された場合
                 Dim _Cell As CellInfomation = LadderCampasData(SelectSheetType).CellInfo(tag(0), tag(1))
@@ -786,7 +781,7 @@ Partial Public Class LadderForm
                 Return
             End If
 
-            AddCommand(LadderCampasData(SelectSheetType), _newCommandNo, tag(0), ErrorCode, False, False, False)   '#002
+            AddCommand(LadderCampasData(SelectSheetType), _newCommandNo, tag(0), ErrorCode, False, False, False)
             ' Repaint to show the new command. The palette call that follows passes 0, which is
             ' PaletteCommand.SelectCommandButton.
             GridLadder.Invalidate()
