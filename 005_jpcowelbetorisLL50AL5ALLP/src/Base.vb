@@ -51,7 +51,6 @@ Public Class Base
     Private _disposedValue As Boolean = False
 
 #Region "プロパティ"
-    '2020/12/18 No.11 頃Patch add start
     Private _defaultDllType As IL5A_Host.DLLType = IL5A_Host.DLLType.None
     ''' <summary>
     ''' TmpDLLType overrides DefaultDLLType whenever it is not None. It must be set back to None for
@@ -75,7 +74,6 @@ Public Class Base
             Return _tmpDllType
         End Get
     End Property
-    '2020/12/18 No.11 頃Patch add end
 #End Region
 
     ''' <summary>
@@ -306,14 +304,12 @@ Public Class Base
 
     ''' <summary>
     ''' ヌルをバイパスする文字列を取得します。<br/>
-    ''' [B5042]旧版に対応して変更
+    ''' 旧版に対応して変更
     ''' </summary>
     ''' <param name="OldStringData">旧版のDLLが戻る情報</param>
     ''' <returns>新しい文字列。</returns>
-    ''' <remarks>2012/04/09 B5042対応 ADD</remarks>
     Private Function GetStringData(OldStringData As String) As String
 
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         Dim endIndex As Integer = OldStringData.IndexOf(ControlChars.NullChar)
         ' Native routines write a NUL-terminated string into the padded buffer, and the text after
         ' the first NUL is discarded. For example, "abc" & NUL & "   " gives "abc". A NUL at index
@@ -325,7 +321,6 @@ Public Class Base
         Else
             Return OldStringData
         End If
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
 
     End Function
 
@@ -346,7 +341,6 @@ Public Class Base
         Dim _msg As String = String.Empty
 
         usedDLLType = Me.GetDLLType(useDLLType)
-        '2020/12/18 No.11 頃Patch mod start
         If usedDLLType = IL5A_Host.DLLType.UT5x Then
             ' The method name on Decrela is the series prefix, then the version with its dots
             ' removed, then the function name. For example, UT3x with version "R1.02.03" becomes
@@ -376,7 +370,6 @@ Public Class Base
         Else
             _msg = JudgeVersion(usedDLLVersion, usedDLLType) & functionName
         End If
-        '2020/12/18 No.11 頃Patch mod end
 
         Try
 
@@ -508,7 +501,6 @@ Public Class Base
         End If
         usedDLLType = GetDLLType(usedDLLType)
 
-        '2020/12/18 No.46 頃Patch add start
         Dim tmpDllName As String = Me._dllNameSeriesList.GetDLLNameBySeries(GetDLLType(usedDLLType))
         ' A series with no registered file name has no table files, so the version cannot exist.
         If String.IsNullOrEmpty(tmpDllName) Then
@@ -698,14 +690,13 @@ Public Class Base
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UM3").ToString()
                 '2017/11/10 UM3x対応 END
             ElseIf dllType = IL5A_Host.DLLType.UT7x Then
-                '2018/08/31 A20-4-4-1: UT7Optional対応 START
+                '2018/08/31 UT7Optional対応 START
                 delegateType = GetType(Decrela.IMP_PAR_IsValidityMSCode_UT7)
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UT7").ToString()
-                '2018/08/31 A20-4-4-1: UT7Optional対応 END
+                '2018/08/31 UT7Optional対応 END
             ElseIf dllType = IL5A_Host.DLLType.UT3x OrElse
                 dllType = IL5A_Host.DLLType.UT3xL OrElse
                 dllType = IL5A_Host.DLLType.UT3xE Then
-                '2020/12/18 No.11 頃Patch mod
                 delegateType = GetType(Decrela.IMP_PAR_IsValidityMSCode_UT3)
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UT3").ToString()
             ElseIf dllType = IL5A_Host.DLLType.UP3x Then
@@ -756,11 +747,9 @@ Public Class Base
         regStart = CInt(param(1))
         regEnd = CInt(param(2))
         isDisplay = CInt(param(3))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         group1 = GetStringData(CStr(param(4)))
         group2 = GetStringData(CStr(param(5)))
         group3 = GetStringData(CStr(param(6)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         isFloat = CInt(param(7))
         isRegRelay = CInt(param(8))
         Return CBool(IIf(funcReturn = 0, True, False))
@@ -770,9 +759,7 @@ Public Class Base
         initValue = Space(128)
         Dim param() As Object = New Object() {pno, initValue, dataType}
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetInitValue", DLLVersion, param)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         initValue = GetStringData(CStr(param(1)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         dataType = CInt(param(2))
         Return CBool(IIf(funcReturn = 0, True, False))
     End Function
@@ -802,9 +789,7 @@ Public Class Base
         Dim param() As Object = New Object() {sheetNo, menuIndex, menuName, paramNum, groupNum, paramNo, dispAtr}
 
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetMenuInfoByIndex", DLLVersion, param)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         menuName = GetStringData(CStr(param(2)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         paramNum = CInt(param(3))
         groupNum = CInt(param(4))
         paramNo = CInt(param(5))
@@ -854,9 +839,7 @@ Public Class Base
                                               cancel_skipcheck}
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetParaInfoByScreen", DLLVersion, param)
         paramIndex = CInt(param(5))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         paramName = GetStringData(CStr(param(6)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         attrbute = CInt(param(7))
 
         Return CBool(IIf(funcReturn = 0, True, False))
@@ -867,9 +850,7 @@ Public Class Base
         pData = Space(128)
         Dim param() As Object = New Object() {pno, pData}
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetParameter", DLLVersion, param, dllType)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         pData = GetStringData(CStr(param(1)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         Return CBool(IIf(funcReturn = 0, True, False))
 
     End Function
@@ -894,14 +875,12 @@ Public Class Base
             Return CBool(IIf(funcReturn = 0, True, False))
         End If
 
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         pSign = GetStringData(CStr(param(1)))
         pName = GetStringData(CStr(param(2)))
         pData = GetStringData(CStr(param(3)))
         pUnit = GetStringData(CStr(param(4)))
         pKeyName = GetStringData(CStr(param(5)))
         pDCUName = GetStringData(CStr(param(6)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
 
         pUpper = CDbl(param(7))
         pLower = CDbl(param(8))
@@ -913,9 +892,7 @@ Public Class Base
         Flg_Mnt = CInt(param(14))
         Flg_Profile = CInt(param(15))
         CanWriteDreg = CInt(param(16))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         pAttrStr = GetStringData(CStr(param(17)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
 
         pAttr = 0
         ' The attribute arrives as hexadecimal text. Every "0x" is removed before parsing, so
@@ -985,10 +962,8 @@ Public Class Base
         dispselection = Space(8196)
         Dim param() As Object = New Object() {pno, sno, sItem, dispselection}
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetSelectionName", DLLVersion, param, dllType)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         sItem = GetStringData(CStr(param(2)))
         dispselection = GetStringData(CStr(param(3)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         Return CBool(IIf(funcReturn = 0, True, False))
     End Function
 
@@ -1015,9 +990,7 @@ Public Class Base
         pUnit = Space(128)
         Dim param() As Object = New Object() {pno, pUnit}
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetUnitReal", DLLVersion, param)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         pUnit = GetStringData(CStr(param(1)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         Return CBool(IIf(funcReturn = 0, True, False))
     End Function
 
@@ -1442,9 +1415,7 @@ Public Class Base
         Dim param() As Object = New Object() {ResorceType, resIndex, ResorceValue}
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetResorceInfo", DLLVersion, param, dllType)
 
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         ResorceValue = GetStringData(CStr(param(2)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         Return CBool(IIf(funcReturn = 0, True, False))
     End Function
 
@@ -1465,10 +1436,8 @@ Public Class Base
 
         Dim param() As Object = New Object() {pno, sno, sItem, dispselection}
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetSelectionName_NoLimit", DLLVersion, param, dllType)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         sItem = GetStringData(CStr(param(2)))
         dispselection = GetStringData(CStr(param(3)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
 
         Return CBool(IIf(funcReturn = 0, True, False))
 
@@ -1480,7 +1449,7 @@ Public Class Base
     ''' </summary>
     Public Function PAR_SetLanguageID(ByVal langID As Integer, Optional ByVal DLLVersion As String = "", Optional ByVal DLLType As IL5A_Host.DLLType = IL5A_Host.DLLType.None) As Boolean Implements IL5A_LLP.PAR_SetLanguageID
 
-        ''[B5126]上仕立てに日本語を設定するとsection.iniから取得できない、可能性に対応
+        ''上仕立てに日本語を設定するとsection.iniから取得できない、可能性に対応
         If My.Computer.Info.InstalledUICulture.LCID <> 1041 _
             AndAlso langID = 17 AndAlso Not Me.CompatibleUnicode(DLLVersion, DLLType) Then
             langID = 9
@@ -1522,9 +1491,7 @@ Public Class Base
         dispselection = Space(8192)
         Dim param() As Object = New Object() {pno, dispselection}
         Dim funcReturn As Integer = Me.FunctionCall("_PAR_GetDispSelection", DLLVersion, param)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         dispselection = GetStringData(CStr(param(1)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         Return CBool(IIf(funcReturn = 0, True, False))
 
     End Function
@@ -1574,9 +1541,7 @@ Public Class Base
         Dim param() As Object = New Object() {sheetNo, menuIndex, menuName, paramNum, groupNum, paramNo, dispAtr}
 
         Dim funcReturn As Integer = Me.FunctionCall("_PTN_GetMenuInfoByIndex", DLLVersion, param)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         menuName = GetStringData(CStr(param(2)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         paramNum = CInt(param(3))
         groupNum = CInt(param(4))
         paramNo = CInt(param(5))
@@ -1622,9 +1587,7 @@ Public Class Base
         Dim funcReturn As Integer = Me.FunctionCall("_PTN_GetParaInfoByScreen", DLLVersion, param)
 
         paramIndex = CInt(param(5))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         paramName = GetStringData(CStr(param(6)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         attrbute = CInt(param(7))
 
         Return CBool(IIf(funcReturn = 0, True, False))
@@ -1654,14 +1617,12 @@ Public Class Base
             Return CBool(IIf(funcReturn = 0, True, False))
         End If
 
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         pSign = GetStringData(CStr(param(1)))
         pName = GetStringData(CStr(param(2)))
         pData = GetStringData(CStr(param(3)))
         pUnit = GetStringData(CStr(param(4)))
         pKeyName = GetStringData(CStr(param(5)))
         pDCUName = GetStringData(CStr(param(6)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
 
         pUpper = CDbl(param(7))
         pLower = CDbl(param(8))
@@ -1673,9 +1634,7 @@ Public Class Base
         Flg_Mnt = CInt(param(14))
         Flg_Profile = CInt(param(15))
         CanWriteDreg = CInt(param(16))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         pAttrStr = GetStringData(CStr(param(17)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
 
         pAttr = 0
         If Not String.IsNullOrEmpty(pAttrStr) Then
@@ -1715,9 +1674,7 @@ Public Class Base
             Return False
         End If
         Dim funcReturn As Integer = Me.FunctionCall("_PTN_GetUnitReal", DLLVersion, param)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         pUnit = GetStringData(CStr(param(1)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         Return CBool(IIf(funcReturn = 0, True, False))
     End Function
 
@@ -1728,9 +1685,7 @@ Public Class Base
             Return False
         End If
         Dim funcReturn As Integer = Me.FunctionCall("_PTN_GetParameter", DLLVersion, param, dllType)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         pData = GetStringData(CStr(param(1)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         Return CBool(IIf(funcReturn = 0, True, False))
     End Function
 
@@ -1744,10 +1699,8 @@ Public Class Base
             Return False
         End If
         Dim funcReturn As Integer = Me.FunctionCall("_PTN_GetSelectionName", DLLVersion, param, dllType)
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   Start
         sItem = GetStringData(CStr(param(2)))
         dispselection = GetStringData(CStr(param(3)))
-        '2016/04/12 機能追加(No.74/No.75)、最新化対応   End
         Return CBool(IIf(funcReturn = 0, True, False))
     End Function
 
@@ -1865,14 +1818,14 @@ Public Class Base
                     isAdded = True
                 End If
 
-            '2019/08/20 A20-4-4-1: UT3JOptional対応 START
+            '2019/08/20 UT3JOptional対応 START
             Case IL5A_Host.DLLType.UT3xJ
                 ' DLL番号追加用
                 If Not Decrela.NPTPAR_LIST_UT3xJSP.Contains(DLLVersion) Then
                     Decrela.NPTPAR_LIST_UT3xJSP.Add(DLLVersion)
                     isAdded = True
                 End If
-            '2019/08/20 A20-4-4-1: UT3JOptional対応 END
+            '2019/08/20 UT3JOptional対応 END
             Case IL5A_Host.DLLType.UT3xD
                 If Not Decrela.NPTPAR_LIST_UT3xDSP.Contains(DLLVersion) Then
                     Decrela.NPTPAR_LIST_UT3xDSP.Add(DLLVersion)
@@ -1911,9 +1864,9 @@ Public Class Base
             Dim _assemblytitle As System.Reflection.AssemblyTitleAttribute = _
              CType(System.Attribute.GetCustomAttribute(System.Reflection.Assembly.GetExecutingAssembly, GetType(System.Reflection.AssemblyTitleAttribute)), System.Reflection.AssemblyTitleAttribute)
             Dim ret As New IL5A_LLP.PluginInformation
-            ' 名前は任意(Phase2A以降)
+            ' 名前は任意
             ret.Name = _assembly.ManifestModule.Name
-            ' バージョン(Phase2A以降)
+            ' バージョン
             ret.Version = _assembly.GetName.Version
             ' 説明
             ret.Description = _assemblytitle.Title
@@ -2015,7 +1968,7 @@ Public Class Base
     ''' <param name="DLLVersion">DLLバージョン</param>
     ''' <param name="dllType">DLLの種類</param>
     ''' <returns></returns>
-    ''' <remarks>[B5126]文字列表示機能の対応</remarks>
+    ''' <remarks>文字列表示機能の対応</remarks>
     Private Function CompatibleUnicode(ByVal DLLVersion As String, Optional ByVal DLLType As IL5A_Host.DLLType = IL5A_Host.DLLType.None) As Boolean
         ' A version counts as Unicode-capable unless it appears in the series' exclusion list.
         ' None and unrecognised types are checked against the UT5x list.
