@@ -138,7 +138,6 @@ Partial Public Class RegisterTuning
         'パラメータリストの読み込み処理要求の発行 
         CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(20), IL5A_Host.CommSourceIDType.SelfForm)
 
-        'CM-1585
         CommRequest.priority = 1
 
         ' If the owner refuses the request, the form is closed and FormOpenCancel is raised
@@ -161,7 +160,6 @@ Partial Public Class RegisterTuning
         '開幕の通信要求の発行 
         CommRequest = _myOwner.Host.GetCommunicationRequestCommand(_CommExecType(Base.COMM_WINDOW_OPEN), IL5A_Host.CommSourceIDType.SelfForm)
 
-        'CM-1585
         CommRequest.priority = 1
 
         ' A refused opening request closes the form and raises FormOpenCancel, the same as in

@@ -421,12 +421,11 @@ Partial Public Class RegisterTuning
     ''' </summary>
     ''' <param name="CheckDllType"></param>
     ''' <returns></returns>
-    ''' <remarks>2012.02.16 Xx中期開発</remarks>
     Private Function IsDLLTypeUP(ByVal CheckDllType As IL5A_Host.DLLType) As Boolean
 
         ' UP and UP_4G controllers are treated alike. Every other DLL type counts as not UP, so
         ' getCSVTrenddataHeader gives it the CS header.
-        If CheckDllType = IL5A_Host.DLLType.mdlNetDLLMainUP Or CheckDllType = IL5A_Host.DLLType.mdlNetDLLMainUP_4G Then '2012.02.16 Xx中期開発(UP_4Gでも同じ条件判定を行う)
+        If CheckDllType = IL5A_Host.DLLType.mdlNetDLLMainUP Or CheckDllType = IL5A_Host.DLLType.mdlNetDLLMainUP_4G Then '2012.02.16 (UP_4Gでも同じ条件判定を行う)
             Return True
         Else
             Return False
@@ -735,7 +734,7 @@ Partial Public Class RegisterTuning
         ' Any error code marks the status OFF, before and apart from the per-source handling
         ' below.
         If CommReceive.Errcd <> IL5A_Host.CommErrCode.NON Then
-            StatusStripMonitor1.Status = StatusStripMonitor.CommunicationStatus.OFF   '2012.02.14 Xx中期開発
+            StatusStripMonitor1.Status = StatusStripMonitor.CommunicationStatus.OFF
         End If
 
         'エラーコードにより分類する

@@ -175,7 +175,7 @@ Partial Public Class RegisterTuning
     Private DPHash As System.Collections.Hashtable      'トレンドの最大数は8,レジスタはDPが決まっている　よって,Kマイナス基盤　分で-Pを作成
 
 
-    Private param() As TS_PARAMETER_TABLE       ' ***** SOL.1431 make
+    Private param() As TS_PARAMETER_TABLE
     Private _CommExecType() As CommExecType
     Private CommRequest As uCommRequest
 
@@ -185,9 +185,9 @@ Partial Public Class RegisterTuning
     '次のページ表示時間(X軸のデータ数)
     Private NextTime As DateTime
 
-    '更新終了フラグ ***** SOL.1432 make
+    '更新終了フラグ
     Private RecComplete As Boolean
-    '最大化復元フラグ ***** SOL.1419 make
+    '最大化復元フラグ
     Private MaxResizeFlg As Boolean
 
     Private _ActivateWindow As Boolean

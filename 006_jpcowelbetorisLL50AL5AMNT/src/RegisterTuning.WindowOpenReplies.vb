@@ -703,7 +703,7 @@ Partial Public Class RegisterTuning
 
 		End If
 
-		'2015/05/25 タスク 772 DPコードによるデータ未更新問題への対応
+		'2015/05/25 DPコードによるデータ未更新問題への対応
 		If _CommExecType(CommType)._CommMode(0).AdrList(i).KeyName.Equals(RegisterData_Kotei(_CommExecType(CommType)._CommMode(0).AdrList(i).RegisterIndex).DRegInfo.KeyName) Then
 			'アドレスリストが該当するならば 次の条件式が成り立つ
 			If AdrList.DataType = 0 Then
