@@ -1251,7 +1251,7 @@ Public Class Communication
       Dim ep As New IPEndPoint(IPAddress.Parse(_commCondition.Ethernet.IPAddress), _commCondition.Ethernet.Port)
       tSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
 
-      '11109対応　接続出来るまでリトライする。
+      '接続出来るまでリトライする。
       While RetryCount <= 3
         Try
 

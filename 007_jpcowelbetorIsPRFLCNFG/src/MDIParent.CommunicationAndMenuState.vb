@@ -93,7 +93,6 @@ Partial Public Class MDIParent
 
     End Function
 
-    '2016/02/02 STEP3 削除予定
     Private Sub CreateCommInstance()
         'Just Create Object
         '2015-11-20 Communicationクラス
@@ -107,7 +106,7 @@ Partial Public Class MDIParent
     Private Sub Communication_End(ByVal CommReturn As IMDIParent.uCommReceive)
 
         '-通信ダイアログより要求があればそのダイアログに返信を送る
-        '2016/01/19 STEP2 SourceId(Source_ID)「0」=通信ダイアログを設定
+        '2016/01/19 SourceId(Source_ID)「0」=通信ダイアログを設定
         If CommReturn.SourceId = Source_ID.Commn_Dia AndAlso Not IsNothing(_communicationDialog) Then
             _communicationDialog.CommnunicationForm_CommReturn(CommReturn)
 
@@ -126,7 +125,7 @@ Partial Public Class MDIParent
         Index += 2
         Return temp
     End Function
-    '2016/04/08 TFS RESTRUCTURE unsigned short対応
+    '2016/04/08 unsigned short対応
     'データの値が0xFFFFが来ないため
     '慣性モーメント、トルク定数、定格回転数の一部の値が変わる不良を修正：UINT16に該当
     Private Function ByteToUInt16(byteData() As Byte, ByRef Index As Integer) As Int32
@@ -426,7 +425,6 @@ Partial Public Class MDIParent
         Dim CommRequest As New IMDIParent.uCommRequest
 
         CommRequest.SourceId = CInt(SourceID)
-        '通信906対応 2017/5/17
         CommRequest.SourceId_Kbn = CInt(CommExecType.Type) '通信識別区分
         CommRequest.Address = String.Empty
         CommRequest.priority = 0
@@ -545,7 +543,7 @@ Partial Public Class MDIParent
         End If
 
 
-        '2018/8/31 TFS 5745 ダイアログなどに対する表示の不正対応
+        '2018/8/31 ダイアログなどに対する表示の不正対応
         If Not IsNothing(CommExecType._CommMode) Then
             AdrListStart = 0
 
@@ -752,9 +750,9 @@ Partial Public Class MDIParent
         NewToolStripMenuItem.Enabled = bEnabled
         OpenToolStripMenuItem.Enabled = bEnabled
 
-        '2017/06/02 TFS733 ファイルを開いたときにユニットデバイスの設定が変わるため削除
+        '2017/06/02 ファイルを開いたときにユニットデバイスの設定が変わるため削除
         OpenDeviceToolStripMenuItem.Dispose()
-        '2017/06/02 TFS733 ファイルを開いたときにユニットデバイスの設定が変わるため削除
+        '2017/06/02 ファイルを開いたときにユニットデバイスの設定が変わるため削除
         SaveDeviceToolStripMenuItem.Dispose()
 
         bEnabled = False
@@ -855,7 +853,7 @@ Partial Public Class MDIParent
         End If
         ConnectTreeToolStripMenuItem.Enabled = bEnabled
         ConnectionSettingToolStripMenuItem.Enabled = bEnabled
-        '2017/06/02 TFS733 ファイルを開いたときにユニットデバイスの設定が変わるため削除
+        '2017/06/02 ファイルを開いたときにユニットデバイスの設定が変わるため削除
         AreaPlaceToolStripMenuItem.Dispose()
 
         bEnabled = False
@@ -977,7 +975,7 @@ Partial Public Class MDIParent
         LanguageJapaneseToolStripMenuItem.Enabled = bEnabled
 
 
-        '2017/07/26 TFS1389 デバッグ・プロファイル修正メニュー”を最初からチェック状態にする
+        '2017/07/26 デバッグ・プロファイル修正メニュー”を最初からチェック状態にする
         DebugEditProfileToolStripMenuItem.Checked = _prfstatus.ProfileSettingEdit
 
         DebugNoCheckToolStripMenuItem.Checked = _prfstatus.UnCheckArea
