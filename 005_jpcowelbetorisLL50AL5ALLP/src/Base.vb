@@ -14,7 +14,7 @@ Public Class Base
     Implements IL5A_LLP
 
     ''' <summary>
-    ''' While this is False, any function or version missing from Decrela fails with 1, and imported
+    ''' While this is False, any function or version missing from ParameterTableDeclarations fails with 1, and imported
     ''' libraries are never called.
     ''' </summary>
     Private _enabledImportParameter As Boolean = False
@@ -127,11 +127,11 @@ Public Class Base
     End Property
 
     ''' <summary>
-    ''' The Decrela instance is created once per Base. All built-in table calls run as instance
+    ''' The ParameterTableDeclarations instance is created once per Base. All built-in table calls run as instance
     ''' methods on it.
     ''' </summary>
     Public Sub New()
-        Me._type = GetType(Decrela)
+        Me._type = GetType(ParameterTableDeclarations)
         Me._instance = Me._type.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing)
 
         Me._IMP_AliasHash = New Hashtable
@@ -143,117 +143,117 @@ Public Class Base
         ' table makes GetIMPDLLDelegate return Nothing. Hashtable.Add throws on a duplicate key,
         ' so each name may be added only once.
         Me._IMP_AliasHash.Add("_PAR_GetLoop", "_PAR_GetLoop@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetLoop", GetType(Decrela.IMP_PAR_GetLoop))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetLoop", GetType(ParameterTableDeclarations.IMP_PAR_GetLoop))
         Me._IMP_AliasHash.Add("_PAR_GetType", "_PAR_GetType@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetType", GetType(Decrela.IMP_PAR_GetType))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetType", GetType(ParameterTableDeclarations.IMP_PAR_GetType))
         Me._IMP_AliasHash.Add("_PAR_GetSize", "_PAR_GetSize@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetSize", GetType(Decrela.IMP_PAR_GetSize))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetSize", GetType(ParameterTableDeclarations.IMP_PAR_GetSize))
         Me._IMP_AliasHash.Add("_PAR_GetArea", "_PAR_GetArea@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetArea", GetType(Decrela.IMP_PAR_GetArea))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetArea", GetType(ParameterTableDeclarations.IMP_PAR_GetArea))
         Me._IMP_AliasHash.Add("_PAR_GetInitValue", "_PAR_GetInitValue@12")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetInitValue", GetType(Decrela.IMP_PAR_GetInitValue))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetInitValue", GetType(ParameterTableDeclarations.IMP_PAR_GetInitValue))
         Me._IMP_AliasHash.Add("_PAR_GetParameterDetails", "_PAR_GetParameterDetails@72")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetParameterDetails", GetType(Decrela.IMP_PAR_GetParameterDetails))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetParameterDetails", GetType(ParameterTableDeclarations.IMP_PAR_GetParameterDetails))
         Me._IMP_AliasHash.Add("_PAR_GetParameter", "_PAR_GetParameter@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetParameter", GetType(Decrela.IMP_PAR_GetParameter))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetParameter", GetType(ParameterTableDeclarations.IMP_PAR_GetParameter))
         Me._IMP_AliasHash.Add("_PAR_SetParameter", "_PAR_SetParameter@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_SetParameter", GetType(Decrela.IMP_PAR_SetParameter))
+        Me._IMP_DelegateTypeHash.Add("_PAR_SetParameter", GetType(ParameterTableDeclarations.IMP_PAR_SetParameter))
         Me._IMP_AliasHash.Add("_PAR_IsNotSkipPara", "_PAR_IsNotSkipPara@12")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsNotSkipPara", GetType(Decrela.IMP_PAR_IsNotSkipPara))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsNotSkipPara", GetType(ParameterTableDeclarations.IMP_PAR_IsNotSkipPara))
         Me._IMP_AliasHash.Add("_PAR_IsNotLimitPara", "_PAR_IsNotLimitPara@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsNotLimitPara", GetType(Decrela.IMP_PAR_IsNotLimitPara))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsNotLimitPara", GetType(ParameterTableDeclarations.IMP_PAR_IsNotLimitPara))
         Me._IMP_AliasHash.Add("_PAR_GetDPReal", "_PAR_GetDPReal@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetDPReal", GetType(Decrela.IMP_PAR_GetDPReal))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetDPReal", GetType(ParameterTableDeclarations.IMP_PAR_GetDPReal))
         Me._IMP_AliasHash.Add("_PAR_GetUnitReal", "_PAR_GetUnitReal@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetUnitReal", GetType(Decrela.IMP_PAR_GetUnitReal))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetUnitReal", GetType(ParameterTableDeclarations.IMP_PAR_GetUnitReal))
         Me._IMP_AliasHash.Add("_PAR_GetSelectionName", "_PAR_GetSelectionName@16")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetSelectionName", GetType(Decrela.IMP_PAR_GetSelectionName))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetSelectionName", GetType(ParameterTableDeclarations.IMP_PAR_GetSelectionName))
         Me._IMP_AliasHash.Add("_PAR_GetParameterNoByName", "_PAR_GetParameterNoByName@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetParameterNoByName", GetType(Decrela.IMP_PAR_GetParameterNoByName))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetParameterNoByName", GetType(ParameterTableDeclarations.IMP_PAR_GetParameterNoByName))
         Me._IMP_AliasHash.Add("_PAR_GetLimitValue", "_PAR_GetLimitValue@12")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetLimitValue", GetType(Decrela.IMP_PAR_GetLimitValue))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetLimitValue", GetType(ParameterTableDeclarations.IMP_PAR_GetLimitValue))
         Me._IMP_AliasHash.Add("_PAR_GetParaNoByDRegNo", "_PAR_GetParaNoByDRegNo@24")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetParaNoByDRegNo", GetType(Decrela.IMP_PAR_GetParaNoByDRegNo))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetParaNoByDRegNo", GetType(ParameterTableDeclarations.IMP_PAR_GetParaNoByDRegNo))
         Me._IMP_AliasHash.Add("_PAR_GetParaNoByIRelayNo", "_PAR_GetParaNoByIRelayNo@20")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetParaNoByIRelayNo", GetType(Decrela.IMP_PAR_GetParaNoByIRelayNo))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetParaNoByIRelayNo", GetType(ParameterTableDeclarations.IMP_PAR_GetParaNoByIRelayNo))
         Me._IMP_AliasHash.Add("_PAR_GetMenuInfoByIndex", "_PAR_GetMenuInfoByIndex@28")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetMenuInfoByIndex", GetType(Decrela.IMP_PAR_GetMenuInfoByIndex))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetMenuInfoByIndex", GetType(ParameterTableDeclarations.IMP_PAR_GetMenuInfoByIndex))
         Me._IMP_AliasHash.Add("_PAR_GetMenuInfoByName", "_PAR_GetMenuInfoByName@28")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetMenuInfoByName", GetType(Decrela.IMP_PAR_GetMenuInfoByName))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetMenuInfoByName", GetType(ParameterTableDeclarations.IMP_PAR_GetMenuInfoByName))
         Me._IMP_AliasHash.Add("_PAR_GetParaInfoByScreen", "_PAR_GetParaInfoByScreen@36")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetParaInfoByScreen", GetType(Decrela.IMP_PAR_GetParaInfoByScreen))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetParaInfoByScreen", GetType(ParameterTableDeclarations.IMP_PAR_GetParaInfoByScreen))
         Me._IMP_AliasHash.Add("_PAR_SetInitializeDLL", "_PAR_SetInitializeDLL@0")
-        Me._IMP_DelegateTypeHash.Add("_PAR_SetInitializeDLL", GetType(Decrela.IMP_PAR_SetInitializeDLL))
+        Me._IMP_DelegateTypeHash.Add("_PAR_SetInitializeDLL", GetType(ParameterTableDeclarations.IMP_PAR_SetInitializeDLL))
         ' The plain _PAR_IsValidityMSCode entry is used only for series that GetIMPDLLDelegate
         ' does not remap: UT5x, UT3xD and unrecognised types.
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode", "_PAR_IsValidityMSCode@88")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode", GetType(Decrela.IMP_PAR_IsValidityMSCode))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode", GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode))
         Me._IMP_AliasHash.Add("_PAR_GetDRegisterMapInfo", "_PAR_GetDRegisterMapInfo@36")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetDRegisterMapInfo", GetType(Decrela.IMP_PAR_GetDRegisterMapInfo))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetDRegisterMapInfo", GetType(ParameterTableDeclarations.IMP_PAR_GetDRegisterMapInfo))
         Me._IMP_AliasHash.Add("_PAR_GetLimitParaNo", "_PAR_GetLimitParaNo@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetLimitParaNo", GetType(Decrela.IMP_PAR_GetLimitParaNo))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetLimitParaNo", GetType(ParameterTableDeclarations.IMP_PAR_GetLimitParaNo))
         Me._IMP_AliasHash.Add("_PAR_GetDRegNo", "_PAR_GetDRegNo@12")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetDRegNo", GetType(Decrela.IMP_PAR_GetDRegNo))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetDRegNo", GetType(ParameterTableDeclarations.IMP_PAR_GetDRegNo))
         Me._IMP_AliasHash.Add("_PAR_GetParameterNoBySign", "_PAR_GetParameterNoBySign@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetParameterNoBySign", GetType(Decrela.IMP_PAR_GetParameterNoBySign))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetParameterNoBySign", GetType(ParameterTableDeclarations.IMP_PAR_GetParameterNoBySign))
         Me._IMP_AliasHash.Add("_PAR_GetDp", "_PAR_GetDp@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetDp", GetType(Decrela.IMP_PAR_GetDp))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetDp", GetType(ParameterTableDeclarations.IMP_PAR_GetDp))
         Me._IMP_AliasHash.Add("_PAR_GetDpSourceInfo", "_PAR_GetDpSourceInfo@56")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetDpSourceInfo", GetType(Decrela.IMP_PAR_GetDpSourceInfo))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetDpSourceInfo", GetType(ParameterTableDeclarations.IMP_PAR_GetDpSourceInfo))
         Me._IMP_AliasHash.Add("_PAR_GetResorceInfo", "_PAR_GetResorceInfo@12")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetResorceInfo", GetType(Decrela.IMP_PAR_GetResorceInfo))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetResorceInfo", GetType(ParameterTableDeclarations.IMP_PAR_GetResorceInfo))
         Me._IMP_AliasHash.Add("_PAR_GetIRelayNo", "_PAR_GetIRelayNo@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetIRelayNo", GetType(Decrela.IMP_PAR_GetIRelayNo))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetIRelayNo", GetType(ParameterTableDeclarations.IMP_PAR_GetIRelayNo))
         Me._IMP_AliasHash.Add("_PAR_GetSelectionName_NoLimit", "_PAR_GetSelectionName_NoLimit@16")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetSelectionName_NoLimit", GetType(Decrela.IMP_PAR_GetSelectionName_NoLimit))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetSelectionName_NoLimit", GetType(ParameterTableDeclarations.IMP_PAR_GetSelectionName_NoLimit))
         Me._IMP_AliasHash.Add("_PAR_SetLanguageID", "_PAR_SetLanguageID@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_SetLanguageID", GetType(Decrela.IMP_PAR_SetLanguageID))
+        Me._IMP_DelegateTypeHash.Add("_PAR_SetLanguageID", GetType(ParameterTableDeclarations.IMP_PAR_SetLanguageID))
         Me._IMP_AliasHash.Add("_PAR_GetDpRealWithSource", "_PAR_GetDpRealWithSource@48")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetDpRealWithSource", GetType(Decrela.IMP_PAR_GetDpRealWithSource))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetDpRealWithSource", GetType(ParameterTableDeclarations.IMP_PAR_GetDpRealWithSource))
         Me._IMP_AliasHash.Add("_PAR_GetDispSelection", "_PAR_GetDispSelection@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetDispSelection", GetType(Decrela.IMP_PAR_GetDispSelection))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetDispSelection", GetType(ParameterTableDeclarations.IMP_PAR_GetDispSelection))
         Me._IMP_AliasHash.Add("_PAR_GetSelectionFiducial", "_PAR_GetSelectionFiducial@8")
-        Me._IMP_DelegateTypeHash.Add("_PAR_GetSelectionFiducial", GetType(Decrela.IMP_PAR_GetSelectionFiducial))
+        Me._IMP_DelegateTypeHash.Add("_PAR_GetSelectionFiducial", GetType(ParameterTableDeclarations.IMP_PAR_GetSelectionFiducial))
         Me._IMP_AliasHash.Add("_PAR_CheckFileName", "_PAR_CheckFileName@0")
-        Me._IMP_DelegateTypeHash.Add("_PAR_CheckFileName", GetType(Decrela.IMP_PAR_CheckFileName))
+        Me._IMP_DelegateTypeHash.Add("_PAR_CheckFileName", GetType(ParameterTableDeclarations.IMP_PAR_CheckFileName))
         Me._IMP_AliasHash.Add("_PTN_GetMenuInfoByIndex", "_PTN_GetMenuInfoByIndex@28")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetMenuInfoByIndex", GetType(Decrela.IMP_PTN_GetMenuInfoByIndex))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetMenuInfoByIndex", GetType(ParameterTableDeclarations.IMP_PTN_GetMenuInfoByIndex))
         Me._IMP_AliasHash.Add("_PTN_GetMenuInfoByName", "_PTN_GetMenuInfoByName@28")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetMenuInfoByName", GetType(Decrela.IMP_PTN_GetMenuInfoByName))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetMenuInfoByName", GetType(ParameterTableDeclarations.IMP_PTN_GetMenuInfoByName))
         Me._IMP_AliasHash.Add("_PTN_GetParaInfoByScreen", "_PTN_GetParaInfoByScreen@36")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetParaInfoByScreen", GetType(Decrela.IMP_PTN_GetParaInfoByScreen))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetParaInfoByScreen", GetType(ParameterTableDeclarations.IMP_PTN_GetParaInfoByScreen))
         Me._IMP_AliasHash.Add("_PTN_GetParameterDetails", "_PTN_GetParameterDetails@80")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetParameterDetails", GetType(Decrela.IMP_PTN_GetParameterDetails))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetParameterDetails", GetType(ParameterTableDeclarations.IMP_PTN_GetParameterDetails))
         Me._IMP_AliasHash.Add("_PTN_GetDPReal", "_PTN_GetDPReal@16")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetDPReal", GetType(Decrela.IMP_PTN_GetDPReal))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetDPReal", GetType(ParameterTableDeclarations.IMP_PTN_GetDPReal))
         Me._IMP_AliasHash.Add("_PTN_GetUnitReal", "_PTN_GetUnitReal@16")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetUnitReal", GetType(Decrela.IMP_PTN_GetUnitReal))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetUnitReal", GetType(ParameterTableDeclarations.IMP_PTN_GetUnitReal))
         Me._IMP_AliasHash.Add("_PTN_SetParameter", "_PTN_SetParameter@20")
-        Me._IMP_DelegateTypeHash.Add("_PTN_SetParameter", GetType(Decrela.IMP_PTN_SetParameter))
+        Me._IMP_DelegateTypeHash.Add("_PTN_SetParameter", GetType(ParameterTableDeclarations.IMP_PTN_SetParameter))
         Me._IMP_AliasHash.Add("_PTN_GetParameter", "_PTN_GetParameter@16")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetParameter", GetType(Decrela.IMP_PTN_GetParameter))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetParameter", GetType(ParameterTableDeclarations.IMP_PTN_GetParameter))
         Me._IMP_AliasHash.Add("_PTN_GetSelectionName", "_PTN_GetSelectionName@24")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetSelectionName", GetType(Decrela.IMP_PTN_GetSelectionName))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetSelectionName", GetType(ParameterTableDeclarations.IMP_PTN_GetSelectionName))
         Me._IMP_AliasHash.Add("_PTN_IsNotLimitPara", "_PTN_IsNotLimitPara@16")
-        Me._IMP_DelegateTypeHash.Add("_PTN_IsNotLimitPara", GetType(Decrela.IMP_PTN_IsNotLimitPara))
+        Me._IMP_DelegateTypeHash.Add("_PTN_IsNotLimitPara", GetType(ParameterTableDeclarations.IMP_PTN_IsNotLimitPara))
         Me._IMP_AliasHash.Add("_PTN_GetLimitValue", "_PTN_GetLimitValue@20")
-        Me._IMP_DelegateTypeHash.Add("_PTN_GetLimitValue", GetType(Decrela.IMP_PTN_GetLimitValue))
+        Me._IMP_DelegateTypeHash.Add("_PTN_GetLimitValue", GetType(ParameterTableDeclarations.IMP_PTN_GetLimitValue))
         ' The entries with a series suffix are never called by that name. They let
         ' GetIMPDLLDelegate pick a series-specific delegate type and export. Several entries point
         ' at the same export with different byte sizes. For example, @84 is 21 four-byte
         ' arguments, @88 is 22, @92 is 23 and @96 is 24.
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UT3J", "_PAR_IsValidityMSCode@96")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UT3J", GetType(Decrela.IMP_PAR_IsValidityMSCode_UT3J))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UT3J", GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UT3J))
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UM3", "_PAR_IsValidityMSCode@84")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UM3", GetType(Decrela.IMP_PAR_IsValidityMSCode_UM3))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UM3", GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UM3))
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UT7", "_PAR_IsValidityMSCode@88")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UT7", GetType(Decrela.IMP_PAR_IsValidityMSCode_UT7))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UT7", GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UT7))
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UT3", "_PAR_IsValidityMSCode@92")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UT3", GetType(Decrela.IMP_PAR_IsValidityMSCode_UT3))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UT3", GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UT3))
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UP3", "_PAR_IsValidityMSCode@84")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UP3", GetType(Decrela.IMP_PAR_IsValidityMSCode_UP3))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UP3", GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UP3))
         Me._IMP_AliasHash.Add("_PAR_IsValidityMSCode_UP5", "_PAR_IsValidityMSCode@84")
-        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UP5", GetType(Decrela.IMP_PAR_IsValidityMSCode_UP5))
+        Me._IMP_DelegateTypeHash.Add("_PAR_IsValidityMSCode_UP5", GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UP5))
     End Sub
 
     ''' <summary>
@@ -342,14 +342,14 @@ Public Class Base
 
         usedDLLType = Me.GetDLLType(useDLLType)
         If usedDLLType = IL5A_Host.DLLType.UT5x Then
-            ' The method name on Decrela is the series prefix, then the version with its dots
+            ' The method name on ParameterTableDeclarations is the series prefix, then the version with its dots
             ' removed, then the function name. For example, UT3x with version "R1.02.03" becomes
             ' "UT3_" & "R10203" & "_PAR_GetLoop". UT5x and any unlisted type get no prefix, so
             ' they share one naming space.
             _msg = JudgeVersion(usedDLLVersion, usedDLLType) & functionName
         ElseIf usedDLLType = IL5A_Host.DLLType.UT3x Then
             ' UT3x, UT3xL and UT3xE all use the same "UT3_" prefix. For equal version strings they
-            ' resolve to the same Decrela method.
+            ' resolve to the same ParameterTableDeclarations method.
             _msg = UT3xDLL & JudgeVersion(usedDLLVersion, usedDLLType) & functionName
         ElseIf usedDLLType = IL5A_Host.DLLType.UM3x Then
             _msg = UM3xDLL & JudgeVersion(usedDLLVersion, usedDLLType) & functionName
@@ -373,7 +373,7 @@ Public Class Base
 
         Try
 
-            ' Built-in tables are tried first. The import fallback below runs only when Decrela
+            ' Built-in tables are tried first. The import fallback below runs only when ParameterTableDeclarations
             ' has no public method with exactly this composed name.
             If Me._type.GetMethod(_msg) IsNot Nothing Then
                 ' インスタンスメソッドとして実行を試みる。
@@ -621,34 +621,34 @@ Public Class Base
             Case IL5A_Host.DLLType.UT5x
                 ' IIf evaluates both branches, so the Concat is always built even when only the
                 ' standard list is returned.
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UT5x.Concat(Decrela.NPTPAR_LIST_UT5xSP).ToArray, Decrela.NPTPAR_LIST_UT5x), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UT5x.Concat(ParameterTableDeclarations.NPTPAR_LIST_UT5xSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UT5x), String())
 
             Case IL5A_Host.DLLType.UT3x
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UT3x.Concat(Decrela.NPTPAR_LIST_UT3xSP).ToArray, Decrela.NPTPAR_LIST_UT3x), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UT3x.Concat(ParameterTableDeclarations.NPTPAR_LIST_UT3xSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UT3x), String())
 
             Case IL5A_Host.DLLType.UM3x
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UM3x.Concat(Decrela.NPTPAR_LIST_UM3xSP).ToArray, Decrela.NPTPAR_LIST_UM3x), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UM3x.Concat(ParameterTableDeclarations.NPTPAR_LIST_UM3xSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UM3x), String())
 
             Case IL5A_Host.DLLType.UP5x
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UP5x.Concat(Decrela.NPTPAR_LIST_UP5xSP).ToArray, Decrela.NPTPAR_LIST_UP5x), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UP5x.Concat(ParameterTableDeclarations.NPTPAR_LIST_UP5xSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UP5x), String())
 
             Case IL5A_Host.DLLType.UP3x
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UP3x.Concat(Decrela.NPTPAR_LIST_UP3xSP).ToArray, Decrela.NPTPAR_LIST_UP3x), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UP3x.Concat(ParameterTableDeclarations.NPTPAR_LIST_UP3xSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UP3x), String())
 
             Case IL5A_Host.DLLType.UT3xL
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UT3xL.Concat(Decrela.NPTPAR_LIST_UT3xLSP).ToArray, Decrela.NPTPAR_LIST_UT3xL), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UT3xL.Concat(ParameterTableDeclarations.NPTPAR_LIST_UT3xLSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UT3xL), String())
 
             Case IL5A_Host.DLLType.UT7x
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UT7x.Concat(Decrela.NPTPAR_LIST_UT7xSP).ToArray, Decrela.NPTPAR_LIST_UT7x), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UT7x.Concat(ParameterTableDeclarations.NPTPAR_LIST_UT7xSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UT7x), String())
             Case IL5A_Host.DLLType.UT3xJ
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UT3xJ.Concat(Decrela.NPTPAR_LIST_UT3xJSP).ToArray, Decrela.NPTPAR_LIST_UT3xJ), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UT3xJ.Concat(ParameterTableDeclarations.NPTPAR_LIST_UT3xJSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UT3xJ), String())
             Case IL5A_Host.DLLType.UT3xD
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UT3xD.Concat(Decrela.NPTPAR_LIST_UT3xDSP).ToArray, Decrela.NPTPAR_LIST_UT3xD), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UT3xD.Concat(ParameterTableDeclarations.NPTPAR_LIST_UT3xDSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UT3xD), String())
             Case IL5A_Host.DLLType.UT3xE
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UT3xE.Concat(Decrela.NPTPAR_LIST_UT3xESP).ToArray, Decrela.NPTPAR_LIST_UT3xE), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UT3xE.Concat(ParameterTableDeclarations.NPTPAR_LIST_UT3xESP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UT3xE), String())
 
             Case Else
-                Return CType(IIf(includeCustomParameter, Decrela.NPTPAR_LIST_UT5x.Concat(Decrela.NPTPAR_LIST_UT5xSP).ToArray, Decrela.NPTPAR_LIST_UT5x), String())
+                Return CType(IIf(includeCustomParameter, ParameterTableDeclarations.NPTPAR_LIST_UT5x.Concat(ParameterTableDeclarations.NPTPAR_LIST_UT5xSP).ToArray, ParameterTableDeclarations.NPTPAR_LIST_UT5x), String())
 
         End Select
 
@@ -678,32 +678,32 @@ Public Class Base
 
         ' MS code validation is the only function whose export and signature differ by series. Any
         ' series not listed below keeps the entry found above.
-        If delegateType Is GetType(Decrela.IMP_PAR_IsValidityMSCode) Then
+        If delegateType Is GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode) Then
             If dllType = IL5A_Host.DLLType.UT3xJ Then
-                delegateType = GetType(Decrela.IMP_PAR_IsValidityMSCode_UT3J)
+                delegateType = GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UT3J)
                 ' The suffixed key must exist in the alias table. If it is missing, Item returns
                 ' Nothing and ToString throws, and FunctionCall turns that into 1.
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UT3J").ToString()
             ElseIf dllType = IL5A_Host.DLLType.UM3x Then
                 '2017/11/10 UM3x対応 START
-                delegateType = GetType(Decrela.IMP_PAR_IsValidityMSCode_UM3)
+                delegateType = GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UM3)
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UM3").ToString()
                 '2017/11/10 UM3x対応 END
             ElseIf dllType = IL5A_Host.DLLType.UT7x Then
                 '2018/08/31 UT7Optional対応 START
-                delegateType = GetType(Decrela.IMP_PAR_IsValidityMSCode_UT7)
+                delegateType = GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UT7)
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UT7").ToString()
                 '2018/08/31 UT7Optional対応 END
             ElseIf dllType = IL5A_Host.DLLType.UT3x OrElse
                 dllType = IL5A_Host.DLLType.UT3xL OrElse
                 dllType = IL5A_Host.DLLType.UT3xE Then
-                delegateType = GetType(Decrela.IMP_PAR_IsValidityMSCode_UT3)
+                delegateType = GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UT3)
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UT3").ToString()
             ElseIf dllType = IL5A_Host.DLLType.UP3x Then
-                delegateType = GetType(Decrela.IMP_PAR_IsValidityMSCode_UP3)
+                delegateType = GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UP3)
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UP3").ToString()
             ElseIf dllType = IL5A_Host.DLLType.UP5x Then
-                delegateType = GetType(Decrela.IMP_PAR_IsValidityMSCode_UP5)
+                delegateType = GetType(ParameterTableDeclarations.IMP_PAR_IsValidityMSCode_UP5)
                 libImportFuncName = Me._IMP_AliasHash.Item(functionname & "_UP5").ToString()
             End If
         End If
@@ -1761,7 +1761,7 @@ Public Class Base
     ''' <returns>成否</returns>        
     ''' <remarks></remarks>
     Public Function AddSpecialNPTPAR_LIST(ByVal DLLType As IL5A_Host.DLLType, ByVal DLLVersion As String) As Boolean Implements IL5A_LLP.AddSpecialNPTPAR_LIST
-        ' The SP lists are Shared members of Decrela. A version added here is visible to every
+        ' The SP lists are Shared members of ParameterTableDeclarations. A version added here is visible to every
         ' Base instance for the rest of the process, and ImportCustomParameterDLL does not remove
         ' it. The method returns False for a duplicate or for an unsupported series, so the caller
         ' cannot tell the two apart.
@@ -1769,72 +1769,72 @@ Public Class Base
         Select Case DLLType
             Case IL5A_Host.DLLType.UT5x
                 ' DLL番号追加用(ON-LINE）
-                If Not Decrela.NPTPAR_LIST_UT5xSP.Contains(DLLVersion) Then
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UT5xSP.Contains(DLLVersion) Then
                     ' This adds the version to the process-wide special list, after the duplicate
                     ' check above.
-                    Decrela.NPTPAR_LIST_UT5xSP.Add(DLLVersion)
+                    ParameterTableDeclarations.NPTPAR_LIST_UT5xSP.Add(DLLVersion)
                     isAdded = True
                 End If
 
             Case IL5A_Host.DLLType.UT3x
                 ' DLL番号追加用(ON-LINE）
-                If Not Decrela.NPTPAR_LIST_UT3xSP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UT3xSP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UT3xSP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UT3xSP.Add(DLLVersion)
                     isAdded = True
                 End If
 
             Case IL5A_Host.DLLType.UM3x
                 ' DLL番号追加用(ON-LINE）
-                If Not Decrela.NPTPAR_LIST_UM3xSP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UM3xSP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UM3xSP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UM3xSP.Add(DLLVersion)
                     isAdded = True
                 End If
 
             Case IL5A_Host.DLLType.UP5x
                 ' DLL番号追加用(ON-LINE）
-                If Not Decrela.NPTPAR_LIST_UP5xSP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UP5xSP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UP5xSP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UP5xSP.Add(DLLVersion)
                     isAdded = True
                 End If
 
             Case IL5A_Host.DLLType.UP3x
                 ' DLL番号追加用(ON-LINE）
-                If Not Decrela.NPTPAR_LIST_UP3xSP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UP3xSP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UP3xSP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UP3xSP.Add(DLLVersion)
                     isAdded = True
                 End If
 
             Case IL5A_Host.DLLType.UT3xL
                 ' DLL番号追加用(ON-LINE）
-                If Not Decrela.NPTPAR_LIST_UT3xLSP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UT3xLSP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UT3xLSP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UT3xLSP.Add(DLLVersion)
                     isAdded = True
                 End If
 
             Case IL5A_Host.DLLType.UT7x
                 ' DLL番号追加用(ON-LINE）
-                If Not Decrela.NPTPAR_LIST_UT7xSP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UT7xSP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UT7xSP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UT7xSP.Add(DLLVersion)
                     isAdded = True
                 End If
 
             '2019/08/20 UT3JOptional対応 START
             Case IL5A_Host.DLLType.UT3xJ
                 ' DLL番号追加用
-                If Not Decrela.NPTPAR_LIST_UT3xJSP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UT3xJSP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UT3xJSP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UT3xJSP.Add(DLLVersion)
                     isAdded = True
                 End If
             '2019/08/20 UT3JOptional対応 END
             Case IL5A_Host.DLLType.UT3xD
-                If Not Decrela.NPTPAR_LIST_UT3xDSP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UT3xDSP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UT3xDSP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UT3xDSP.Add(DLLVersion)
                     isAdded = True
                 End If
 
             Case IL5A_Host.DLLType.UT3xE
-                If Not Decrela.NPTPAR_LIST_UT3xESP.Contains(DLLVersion) Then
-                    Decrela.NPTPAR_LIST_UT3xESP.Add(DLLVersion)
+                If Not ParameterTableDeclarations.NPTPAR_LIST_UT3xESP.Contains(DLLVersion) Then
+                    ParameterTableDeclarations.NPTPAR_LIST_UT3xESP.Add(DLLVersion)
                     isAdded = True
                 End If
 
@@ -1976,34 +1976,34 @@ Public Class Base
         Dim result As Boolean = False
         Select Case usedDLLType
             Case IL5A_Host.DLLType.UT3x
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UT3x.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UT3x.Contains(DLLVersion)
 
             Case IL5A_Host.DLLType.UM3x
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UM3x.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UM3x.Contains(DLLVersion)
 
             Case IL5A_Host.DLLType.UP5x
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UP5x.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UP5x.Contains(DLLVersion)
 
             Case IL5A_Host.DLLType.UP3x
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UP3x.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UP3x.Contains(DLLVersion)
 
             Case IL5A_Host.DLLType.UT3xL
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UT3xL.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UT3xL.Contains(DLLVersion)
 
             Case IL5A_Host.DLLType.UT7x
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UT7x.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UT7x.Contains(DLLVersion)
 
             Case IL5A_Host.DLLType.UT3xJ
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UT3xJ.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UT3xJ.Contains(DLLVersion)
 
             Case IL5A_Host.DLLType.UT3xD
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UT3xD.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UT3xD.Contains(DLLVersion)
 
             Case IL5A_Host.DLLType.UT3xE
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UT3xE.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UT3xE.Contains(DLLVersion)
 
             Case Else
-                result = Not Decrela.UNICODE_NOT_COMPATIBLE_LIST_UT5x.Contains(DLLVersion)
+                result = Not ParameterTableDeclarations.UNICODE_NOT_COMPATIBLE_LIST_UT5x.Contains(DLLVersion)
 
         End Select
         Return result

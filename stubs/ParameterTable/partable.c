@@ -2,10 +2,11 @@
  * Stand-in for a native parameter-table library (stubs/ParameterTable).
  *
  * The real per-series, per-version table libraries cannot be had. This small shared library
- * does their work for one table: it exports the PAR_* / PTN_* functions that part 005's Decrela
- * calls (argument forms as in Decrela's IMP_* delegate types), holds a handful of parameter
- * definitions (key names, marks, types, limits, selections, menus, D-register numbers) and
- * stores what PAR_SetParameter / PTN_SetParameter set (per pattern and segment for the latter).
+ * does their work for one table: it exports the PAR_* / PTN_* functions that part 005's
+ * ParameterTableDeclarations calls (argument forms as in its IMP_* delegate types), holds a
+ * handful of parameter definitions (key names, marks, types, limits, selections, menus,
+ * D-register numbers) and stores what PAR_SetParameter / PTN_SetParameter set (per pattern and
+ * segment for the latter).
  * It is installed as <TableFolder>/UT5xPAR10401.dll (an ELF .so under that name; dlopen does
  * not mind the extension). Built by partable.targets (imported by tests/LLP.Tests) with cc.
  *

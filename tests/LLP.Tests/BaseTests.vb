@@ -97,7 +97,7 @@ Public Class BaseTests
         Assert.Equal({noHash, notLib}, errors.Select(Function(e) e.Path))
         Assert.Equal({CInt(IL5A_LLP.DLLImportErrType.BAD_HASH_VALUE), CInt(IL5A_LLP.DLLImportErrType.LOAD_DLL_FAILED)}, errors.Select(Function(e) CInt(e.ErrorType)))
         Assert.Empty(skips)
-        Assert.Equal(Decrela.NPTPAR_LIST_UT5x, _llp.NPTPAR_LIST(IL5A_Host.DLLType.UT5x, True))
+        Assert.Equal(ParameterTableDeclarations.NPTPAR_LIST_UT5x, _llp.NPTPAR_LIST(IL5A_Host.DLLType.UT5x, True))
     End Sub
 
     <Fact>

@@ -2,7 +2,7 @@ Imports System.Text
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
 
 ''' <summary>
-''' Decrela の版ごとの関数(Base.FunctionCall が "系列接頭辞 + 版(ドットなし) + 関数名" で呼ぶ)。
+''' ParameterTableDeclarations の版ごとの関数(Base.FunctionCall が "系列接頭辞 + 版(ドットなし) + 関数名" で呼ぶ)。
 ''' </summary>
 ''' <remarks>
 ''' 各関数はテーブルフォルダのパラメータ表DLL(系列のDLL名 + 版の数字 + ".dll"、
@@ -10,7 +10,7 @@ Imports jp.co.welbetor.[is].LL50A.L5A_MNG
 ''' ByRef の引数はDLLが書いた値を返す。DLLが無い、関数が無いときは 1 を返す。
 ''' ここにある版: UT5x R1.04.01(接頭辞なし)。
 ''' </remarks>
-Partial Public Class Decrela
+Partial Public Class ParameterTableDeclarations
 
     ''' <summary>読み込んだパラメータ表DLL(ファイルのパスごと)</summary>
     Private Shared ReadOnly _tables As New Dictionary(Of String, DynamicLibraryLoader)(StringComparer.OrdinalIgnoreCase)

@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 Imports jp.co.welbetor.[is].LL50A.L5A_MNG
 
-Partial Public Class Decrela
+Partial Public Class ParameterTableDeclarations
 
     ''' <summary>
     ''' Original: L5A1001.bas/List of SCL revisions by UT type(CLxxY01-P02, D01) /LL50A 2.4.0.0
@@ -45,8 +45,8 @@ Partial Public Class Decrela
 
     ''' <summary>
     ''' The SP lists are Shared, mutable and not ReadOnly. Any caller can add to them or replace
-    ''' them at run time, and every user of Decrela sees the change. ReadOnly on the arrays here
-    ''' fixes only the reference; their elements can still be overwritten.
+    ''' them at run time, and every user of ParameterTableDeclarations sees the change. ReadOnly on
+    ''' the arrays here fixes only the reference; their elements can still be overwritten.
     ''' </summary>
     Public Shared NPTPAR_LIST_UT5xSP As New List(Of String)
 
@@ -622,7 +622,7 @@ Public Class ImportDLL
             ' arguments, four 4-byte values on a 32-bit process, matching the four parameters
             ' of IMP_L5AGetHash. Renaming the export or changing its parameter list means
             ' changing this string too.
-            Dim GetHash As [Delegate] = _dynLib.GetDelegate("_L5AGetHash@16", GetType(Decrela.IMP_L5AGetHash))
+            Dim GetHash As [Delegate] = _dynLib.GetDelegate("_L5AGetHash@16", GetType(ParameterTableDeclarations.IMP_L5AGetHash))
 
             If Not GetHash Is Nothing Then
 
