@@ -108,7 +108,7 @@ Public Class ProgramNameSetDialog
     ''' <param name="sender">イベントを発生させたオブジェクト</param>
     ''' <param name="e">イベントを一意に識別するためのデータ</param>
     ''' <remarks></remarks>
-    Private Sub txtLadderName_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub ProgramNameSetDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '無効な名称または空文字の場合、エラーを表示する
         If Not Regex.IsMatch(Me.txtLadderName.Text, NamePattern) _
          Or String.IsNullOrEmpty(Me.txtLadderName.Text) Or txtLadderName.Text.Equals(_invalidityName) Then
@@ -131,7 +131,7 @@ Public Class ProgramNameSetDialog
     ''' <param name="sender">イベントを発生させたオブジェクト</param>
     ''' <param name="e">イベントを一意に識別するためのデータ</param>
     ''' <remarks></remarks>
-    Private Sub txtLadderName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub ProgramNameSetDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         'OKボタン無効
         btnOK.Enabled = False
         ' 現在のラダー名称を表示
