@@ -163,7 +163,7 @@ Public Class CustomDisp
         AddHandler DataGridView1.CellEndEdit, AddressOf DataGridView1_CellEndEdit
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CustomDisp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         _initialized = False
         UpdateTimer.Stop()
 
@@ -355,7 +355,7 @@ Public Class CustomDisp
     End Sub
 
     ''' <summary>
-    ''' Releases the cut-out bitmaps made in Form1_Load.
+    ''' Releases the cut-out bitmaps made in CustomDisp_Load.
     ''' </summary>
     Private Sub CustomDisp_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         disposeImage(_img_pv_hi)
@@ -1149,7 +1149,7 @@ End Class
 
 Partial Public Class CustomDisp
     ''' <summary>
-    ''' The list is indexed by these values, so Form1_Load must add the items in exactly this order,
+    ''' The list is indexed by these values, so CustomDisp_Load must add the items in exactly this order,
     ''' PV first and STS last. CUSTOMDISPLIST is read in the same order, one entry per item.
     ''' </summary>
     Private Enum CustomDispItem
