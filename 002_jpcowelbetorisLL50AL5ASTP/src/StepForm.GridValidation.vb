@@ -273,12 +273,12 @@ Partial Public Class StepForm
 					If sb.Length = 0 Then
 					Else
 						Try
-							CType(sender, DataGridViewTextBoxEditingControl).Text = StrConv(CStr(sb.ToString), _StrConv)
+							CType(sender, DataGridViewTextBoxEditingControl).Text = StrConv(sb.ToString, _StrConv)
 						Catch ex As Exception
 							' If the conversion fails, _StrConv falls back to None for the rest of
 							' the form's life.
 							_StrConv = VbStrConv.None
-							CType(sender, DataGridViewTextBoxEditingControl).Text = StrConv(CStr(sb.ToString), _StrConv)
+							CType(sender, DataGridViewTextBoxEditingControl).Text = StrConv(sb.ToString, _StrConv)
 						End Try
 					End If
 					Me.blnNumCheckFlg = False
