@@ -486,8 +486,7 @@ Partial Public Class Base
         ' ChangeExtension replaces anything after the last dot. "ABC" becomes "ABC.lcf", but "A.B"
         ' becomes "A.lcf".
         Dim CustomLadderName As String = Path.ChangeExtension(CommandName, "lcf")
-        Dim CustomLadderFilePath As String = Path.Combine(FolderInfo.CustomLadderFolder, CustomLadderName)
-        Return CustomLadderFilePath
+        Return Path.Combine(FolderInfo.CustomLadderFolder, CustomLadderName)
     End Function
 
 

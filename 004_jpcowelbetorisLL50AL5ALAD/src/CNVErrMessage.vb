@@ -42,8 +42,7 @@ Module CNVErrMessage
         Try
             ' GetString returns Nothing for a key with no entry, so callers can get Nothing as
             ' well as String.Empty.
-            Dim ret As String = My.Resources.Resources.ResourceManager.GetString(ErrKey)
-            Return ret
+            Return My.Resources.Resources.ResourceManager.GetString(ErrKey)
         Catch ex As Exception
             ' Only exceptions, such as a missing resource set, end up here. They yield an empty
             ' string.

@@ -231,7 +231,6 @@ Public Class RvsNimoniccTable
     ''' commands GetSplitTextLine keeps numeric operands.
     ''' </summary>
     Public Function IsMULTICMD(ByVal commandNo As Integer) As Boolean
-        Dim ret As Boolean = (commandNo < 0)
-        Return ret
+        Return commandNo < 0
     End Function
 End Class
