@@ -34,9 +34,7 @@ Friend Class LocaleCheck
     Public Function GetLCIDToLanguage() As Integer
         ' Keeps only the low byte, the primary language part. For example, 1041 (&H411) gives &H11
         ' = 17, 1033 (&H409) gives 9, and 4 stays 4.
-        Dim LCIDToLanguage As Integer = GetLCID() And &HFF
-
-        Return LCIDToLanguage
+        Return GetLCID() And &HFF
     End Function
 
     ''' <summary>

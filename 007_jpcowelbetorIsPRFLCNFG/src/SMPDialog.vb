@@ -8,8 +8,7 @@ Partial Public Class SMPDialog
         Get
             ' Integer.Parse throws on non-numeric or overflowing text; read this only after OK has
             ' passed SecondRangeCheck.
-            Dim secondValue As Integer = Integer.Parse(Me.TextBoxSecond.Text)
-            Return secondValue
+            Return Integer.Parse(Me.TextBoxSecond.Text)
         End Get
         Set(ByVal value As Integer)
             Me.TextBoxSecond.Text = value.ToString()
