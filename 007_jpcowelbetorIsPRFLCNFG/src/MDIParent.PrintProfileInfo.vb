@@ -50,7 +50,6 @@ Partial Public Class MDIParent
         e.Graphics.DrawString(My.Resources.PRINT_PROFILE_TITLE, topLefttitleFont, Brushes.Black, topLeftTextX, topLeftTitle1Y)
 
         Dim fileName As String
-        fileName = String.Empty
         ' FileName must be set, since ToString is called on it. An empty name prints
         ' FILENAME_DEFAULT instead.
         fileName = _prfstatus.FileName.ToString
