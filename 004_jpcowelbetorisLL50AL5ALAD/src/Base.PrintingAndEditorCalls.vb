@@ -228,8 +228,8 @@ Partial Public Class Base
 
         'フォントの設定
         Dim tempForm As New LadderForm()
-        Font_Header = New Font(tempForm.Font.Name, 10, FontStyle.Regular)
-        Font_DataArea = New Font(tempForm.Font.Name, 10, FontStyle.Regular)
+        Font_Header = New Font(tempForm.Font.Name, HEADER_FONT_SIZE, FontStyle.Regular)
+        Font_DataArea = New Font(tempForm.Font.Name, DATA_AREA_FONT_SIZE, FontStyle.Regular)
         tempForm.Dispose()
 
     End Sub
