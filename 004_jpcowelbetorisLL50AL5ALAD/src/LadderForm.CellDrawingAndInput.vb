@@ -250,12 +250,12 @@ Partial Public Class LadderForm
             For i As Integer = 0 To .RowCount - 1
                 ' 11 columns by 200 rows of 66 px cells. The edit box widths in
                 ' SetTextToLadderGrid assume this 66 px size.
-                .Rows(i).Height = 66
+                .Rows(i).Height = CELL_HEIGHT_NORMAL
             Next
 
             ' 列幅設定(初期値)
             For intCol As Integer = 0 To .Columns.Count - 1
-                .Columns(intCol).Width = 66
+                .Columns(intCol).Width = CELL_WIDTH
             Next
 
             ' 行ヘッダーの幅
@@ -393,7 +393,7 @@ Partial Public Class LadderForm
             txtInput.ImeMode = imeenable
             ' A comment box spans the whole row: 66 px per column, 11 columns giving 726 px. This
             ' must match the 66 px column width set in SetGridLadderPropaty.
-            txtInput.Width = 66 * GridLadder.ColumnCount
+            txtInput.Width = CELL_WIDTH * GridLadder.ColumnCount
             txtInput.Location = New Point(GridLadder.GetCellDisplayRectangle(0, rowIndex, True).X + txtLocation.X, GridLadder.GetCellDisplayRectangle(0, rowIndex, True).Y + txtLocation.Y)
 
             txtInput.Text = LadCampasData.RowComment(rowIndex)
@@ -411,7 +411,7 @@ Partial Public Class LadderForm
             ' レジスタ名の編集
             txtInput.ImeMode = Windows.Forms.ImeMode.Disable
 
-            txtInput.Width = 66
+            txtInput.Width = CELL_WIDTH
             txtInput.AutoCompleteMode = AutoCompleteMode.Suggest
             txtInput.AutoCompleteSource = AutoCompleteSource.CustomSource
             ' Suggestions come from the list for the cell's register type. The NONE type gives no

@@ -534,8 +534,8 @@ Partial Public Class LadderForm
 
 
     ''' <summary>
-    ''' Row heights switch between CELL_HEIGHT_MONITOR (85) and 66, and the choice is kept in
-    ''' _ladderState when one is set.
+    ''' Row heights switch between CELL_HEIGHT_MONITOR (85) and CELL_HEIGHT_NORMAL (66), and the
+    ''' choice is kept in _ladderState when one is set.
     ''' </summary>
     Private Sub DetailDisplayToolStripMenuItem_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailDisplayToolStripMenuItem.CheckedChanged
         Dim rowindex As Integer
@@ -546,7 +546,7 @@ Partial Public Class LadderForm
             Next
         Else
             For rowindex = 0 To GridLadder.RowCount - 1
-                GridLadder.Rows(rowindex).Height = 66
+                GridLadder.Rows(rowindex).Height = CELL_HEIGHT_NORMAL
             Next
         End If
         'ラダーの状態を保持

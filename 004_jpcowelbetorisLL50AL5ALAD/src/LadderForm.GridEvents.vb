@@ -573,7 +573,7 @@ Partial Public Class LadderForm
             Dim tmpCmdInfo As TS_LADDER_COMMAND?
 
             'コマンドを描画
-            myCellRect = New Rectangle(e.CellBounds.Location.X, e.CellBounds.Location.Y, e.CellBounds.Width, 66)
+            myCellRect = New Rectangle(e.CellBounds.Location.X, e.CellBounds.Location.Y, e.CellBounds.Width, CELL_HEIGHT_NORMAL)
             DrawCommand(LadderCampasData(CType(SelectSheetType, Int32)).CellInfo(e.RowIndex, e.ColumnIndex), myCellRect, e.Graphics)
             With substanceOwner
                 tmpCmdInfo = .GetCoreCommandInfo(LadderCampasData(CType(SelectSheetType, Int32)), e.RowIndex, e.ColumnIndex, 0, "", L5A_MNG.IL5A_Host.DLLType.NONE)
