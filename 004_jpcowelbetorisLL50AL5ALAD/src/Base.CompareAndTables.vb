@@ -181,13 +181,13 @@ NextRowColumn:
             If .CmdNo.CompareTo(toTable.Value.CmdNo) <> 0 Then
                 retFlag = True
                 '命令の型番が異なるため命令記号を表記
-                If (fromTable.Value.CmdNo = 8) Then
+                If (fromTable.Value.CmdNo = LadderCommand.COMMENT) Then
                     item(3) = My.Resources.ErrorTextOfComment
                 Else
                     item(3) = My.Resources.ErrorTextOfCommand
                 End If
 
-                If fromTable.Value.CmdNo = 8 Then
+                If fromTable.Value.CmdNo = LadderCommand.COMMENT Then
                     item(5) = fromComment
                 Else
                     item(5) = String.Empty
@@ -203,7 +203,7 @@ NextRowColumn:
 
                 End If
 
-                If toTable.Value.CmdNo = 8 Then
+                If toTable.Value.CmdNo = LadderCommand.COMMENT Then
                     item(7) = toComment
                 Else
                     item(7) = String.Empty
@@ -226,7 +226,7 @@ NextRowColumn:
             Else
                 ' Both cells are comment rows here. The comment is compared only at column 0, so a
                 ' row comment is reported once rather than once per column.
-                If fromTable.Value.CmdNo = 8 AndAlso (Not fromComment.Equals(toComment) And colNo = 0) Then
+                If fromTable.Value.CmdNo = LadderCommand.COMMENT AndAlso (Not fromComment.Equals(toComment) And colNo = 0) Then
                     retFlag = True
                     ErrorText = My.Resources.ErrorTextRowPostion
                     ErrorText = ErrorText.Replace("@ROW", (rowNo + 1).ToString())

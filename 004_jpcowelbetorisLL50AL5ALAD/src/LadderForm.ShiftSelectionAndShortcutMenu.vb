@@ -419,8 +419,8 @@ Partial Public Class LadderForm
             For j As Integer = startRowIndex To endRowIndex
 
                 '// コマンド判定
-                If Not TargetLadderCampasData.CellInfo(j, i).commandNo.Equals(0) AndAlso _
-                    Not TargetLadderCampasData.CellInfo(j, i).commandNo.Equals(1) Then
+                If Not TargetLadderCampasData.CellInfo(j, i).commandNo.Equals(LadderCommand.NONE) AndAlso _
+                    Not TargetLadderCampasData.CellInfo(j, i).commandNo.Equals(LadderCommand.CONNECT) Then
                     result = True : Exit For
                 End If
 
@@ -475,8 +475,8 @@ Partial Public Class LadderForm
                     If i.Equals(r) Then Continue For
                     For k As Integer = j To j + UseCellCount
                         '// コマンド判定
-                        If Not TargetLadderCampasData.CellInfo(r, k).commandNo.Equals(0) AndAlso _
-                            Not TargetLadderCampasData.CellInfo(r, k).commandNo.Equals(1) Then
+                        If Not TargetLadderCampasData.CellInfo(r, k).commandNo.Equals(LadderCommand.NONE) AndAlso _
+                            Not TargetLadderCampasData.CellInfo(r, k).commandNo.Equals(LadderCommand.CONNECT) Then
                             CmdExists = True : Exit For
                         End If
                         ' 通過判定
