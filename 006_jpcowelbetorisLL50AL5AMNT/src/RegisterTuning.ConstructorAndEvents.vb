@@ -251,9 +251,7 @@ Partial Public Class RegisterTuning
         InitializeComponent()
 
         '初期化 
-        For I As Integer = 0 To 64999
-            ' The bound is fixed at 65000 entries, so TrendDataMax must be at least 65000 or this
-            ' loop fails.
+        For I As Integer = 0 To TrendDataMax - 1
             TrendData(I) = New IL5A_MNT.DataTrend
         Next
 
