@@ -264,7 +264,7 @@ Partial Public Class RegisterTuning
         SetTrendDataClass(CommReceive, CommType)
         ' Only ring-buffer samples (SourceId_Kbn 6) taken while tuning count toward the save
         ' threshold. The trend data is still stored first for every reply.
-        If CommReceive.SourceId_Kbn = 6 And isTuning Then DataCount += 1 ''リングバッファを送信する場合、送信した分だけカウントする
+        If CommReceive.SourceId_Kbn = SourceKbn.Specified_Tr And isTuning Then DataCount += 1 ''リングバッファを送信する場合、送信した分だけカウントする
         UpdateMonitorData(CommReceive, CommType)
 
         ' Once 65000 counted samples accumulate, the trend is saved to the tuning folder and both

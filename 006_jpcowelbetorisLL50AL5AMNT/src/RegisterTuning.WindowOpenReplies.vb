@@ -574,7 +574,7 @@ Partial Public Class RegisterTuning
 
 			'2014/03/18 レビュー結果反映
 			'データ区分がレジスタ（絶対番地）の場合
-			If SourceId_Kbn = 6 Then
+			If SourceId_Kbn = SourceKbn.Specified_Tr Then
 				' Register-source values are stored unscaled as the plain integer text. The label
 				' and bar are not updated for them.
 				TrendData(DataCount).GetData(TrendIndex) = DataValue.ToString
