@@ -204,7 +204,7 @@ Partial Public Class MDIParent
                     ReDim Preserve byteData(idx - 1)
                     ' Code page 932 is Shift_JIS. Decoding happens when a run of matching entries
                     ' is followed by another key.
-                    CommPacket = Encoding.GetEncoding(932).GetString(byteData)
+                    CommPacket = Encoding.GetEncoding(SHIFT_JIS).GetString(byteData)
                     If Not String.IsNullOrEmpty(CommPacket) Then
                         Exit For
                     End If
@@ -648,7 +648,7 @@ Partial Public Class MDIParent
                             ' encoded as Shift_JIS (code page 932). Only the first two bytes per
                             ' register are used, so a longer encoded string is cut off.
                             Dim val_w As String = CommExecType._CommMode(Index2).AdrList(bfore).Data.PadRight((MasterRegSize + 1) * 2, vbNullChar)
-                            Dim strBuffer() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(val_w)
+                            Dim strBuffer() As Byte = System.Text.Encoding.GetEncoding(SHIFT_JIS).GetBytes(val_w)
 
                             Dim wdatacnt As Integer = 0
                             For rr As Integer = bfore To bfore + MasterRegSize

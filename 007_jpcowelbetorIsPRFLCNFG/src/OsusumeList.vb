@@ -153,7 +153,7 @@ Module OsusumeList
         Dim sr As IO.StreamReader '読み込む
 
         ' Code page 932 is Shift_JIS, so the CSV files must be saved in that encoding.
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         ' Peek returns -1 at end of stream, so an empty file gives an empty list. A blank line
         ' inside the file splits to a single field and throws in New_CommandDefinitionTable. After
         ' such an exception the list keeps the rows read before it.
@@ -177,7 +177,7 @@ Module OsusumeList
         CAS.Clear()
         Dim sr As IO.StreamReader '読み込む
 
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
@@ -196,7 +196,7 @@ Module OsusumeList
         UT3X.Clear()
         Dim sr As IO.StreamReader '読み込む
 
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
@@ -225,7 +225,7 @@ Module OsusumeList
         WithOUT_CAS.Clear()
         Dim sr As IO.StreamReader '読み込む
 
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
@@ -252,7 +252,7 @@ Module OsusumeList
         CAS.Clear()
         Dim sr As IO.StreamReader '読み込む
 
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
@@ -279,7 +279,7 @@ Module OsusumeList
         UP3X.Clear()
         Dim sr As IO.StreamReader '読み込む
 
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
@@ -298,7 +298,7 @@ Module OsusumeList
         UM3X.Clear()
         Dim sr As IO.StreamReader '読み込む
 
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
@@ -335,7 +335,7 @@ Module OsusumeList
         UT7X.Clear()
         Dim sr As IO.StreamReader '読み込む
 
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
@@ -356,7 +356,7 @@ Module OsusumeList
         UT3D.Clear()
         Dim sr As IO.StreamReader '読み込む
 
-        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(932))
+        sr = New IO.StreamReader(Exfilepath, System.Text.Encoding.GetEncoding(SHIFT_JIS))
         Try
         Do While sr.Peek() > -1
             'Exの行を読み込む
