@@ -1688,7 +1688,7 @@ Public Class L5ADeviceSheet
             Else
                 ' A bit position of 255 means the entry has no bit, and it is shown as blank
                 ' (Integer.MaxValue).
-                If CheckData.BitPos = 255 Then
+                If CheckData.BitPos = CommandDefinitionTable.BITPOS_NONE Then
                     bitPosIn = Integer.MaxValue
                 End If
             End If
@@ -1702,7 +1702,7 @@ Public Class L5ADeviceSheet
             If Me._connectioninfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV1 Or _connectioninfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV2 Then
                 calc_CClinkPos(CheckData, wordPosIn, bitPosIn)
             Else
-                If CheckData.BitPos = 255 Then
+                If CheckData.BitPos = CommandDefinitionTable.BITPOS_NONE Then
                     bitPosIn = Integer.MaxValue
                 End If
             End If
@@ -1772,7 +1772,7 @@ Public Class L5ADeviceSheet
             If Me._connectioninfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV1 Or _connectioninfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV2 Then
                 calc_CClinkPos(CheckData, wordPosIn, bitPosIn)
             Else
-                If CheckData.BitPos = 255 Then
+                If CheckData.BitPos = CommandDefinitionTable.BITPOS_NONE Then
                     bitPosIn = Integer.MaxValue
                 End If
             End If

@@ -227,7 +227,7 @@ Partial Public Class MDIParent
                     ' standing for its whole group. The other fixed entries are skipped without
                     ' advancing bit_index.
                     If detail_flg = True Or (targetCmdPages(page_index).CommandTable(idx).BitPos = 0 Or _
-                                             targetCmdPages(page_index).CommandTable(idx).BitPos = 255 Or _
+                                             targetCmdPages(page_index).CommandTable(idx).BitPos = CommandDefinitionTable.BITPOS_NONE Or _
                                              targetCmdPages(page_index).CommandTable(idx).IsFixed = False) Then
 
 
@@ -296,7 +296,7 @@ Partial Public Class MDIParent
                     End If
                 ElseIf targetCmdPages(page_index).CommandTable(idx).Type = 1 And word_flg = True Then
                     If detail_flg = True Or (targetCmdPages(page_index).CommandTable(idx).BitPos = 0 Or _
-                                             targetCmdPages(page_index).CommandTable(idx).BitPos = 255 Or _
+                                             targetCmdPages(page_index).CommandTable(idx).BitPos = CommandDefinitionTable.BITPOS_NONE Or _
                                              targetCmdPages(page_index).CommandTable(idx).IsFixed = False) Then
 
                         ' 変更（灰色描画）

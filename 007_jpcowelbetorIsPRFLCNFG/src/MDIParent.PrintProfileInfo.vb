@@ -301,7 +301,7 @@ Partial Public Class MDIParent
                 bitposAstr = My.Resources.Bar
             End If
             ' Judge bitposStr
-            If (targetCmdPages(page_index).CommandTable(i).BitPos = 255) Then
+            If (targetCmdPages(page_index).CommandTable(i).BitPos = CommandDefinitionTable.BITPOS_NONE) Then
                 ' A BitPos of 255 prints as a bar. It and 0 are the only BitPos values that let a
                 ' fixed row print outside detail mode.
                 bitposStr = My.Resources.Bar
@@ -401,7 +401,7 @@ Partial Public Class MDIParent
             If footerStart - rowheight > str_top Or prf_index > loop_endIndex Then
                 ' Roop Write Start
                 If detail_flg Or _
-                    (targetCmdPages(page_index).CommandTable(i).BitPos = 0 Or targetCmdPages(page_index).CommandTable(i).BitPos = 255 Or targetCmdPages(page_index).CommandTable(i).IsFixed = False) Then
+                    (targetCmdPages(page_index).CommandTable(i).BitPos = 0 Or targetCmdPages(page_index).CommandTable(i).BitPos = CommandDefinitionTable.BITPOS_NONE Or targetCmdPages(page_index).CommandTable(i).IsFixed = False) Then
 
 
                     ' Paint CSV Head Column(defoult:RADAR Display)

@@ -148,7 +148,7 @@ Partial Public Class ProfileForm
                         targetGrid(0, rowIndex).Value = (setPrflData.CommandTable(index).Type = CommandDefinitionTable.CommandDefineTypes.Bit)
                         targetGrid(1, rowIndex).Value = setPrflData.CommandTable(index).WordPos
                         targetGrid(3, rowIndex).Value = setPrflData.CommandTable(index).Address
-                        targetGrid(2, rowIndex).Value = IIf(setPrflData.CommandTable(index).BitPos = &HFF, "-", setPrflData.CommandTable(index).BitPos)
+                        targetGrid(2, rowIndex).Value = IIf(setPrflData.CommandTable(index).BitPos = CommandDefinitionTable.BITPOS_NONE, "-", setPrflData.CommandTable(index).BitPos)
 
                         'モデル情報が取得できた場合は、P-Regキー名を取得し、表示
                         Dim modelInfo As RegisterManager.DRegisterInfo = Nothing
@@ -176,7 +176,7 @@ Partial Public Class ProfileForm
                             End If
 
                             targetGrid(7, rowIndex).Value = IIf(dregNum = &HFFFF, String.Empty, dregNum)
-                            targetGrid(8, rowIndex).Value = IIf(setPrflData.CommandTable(index).BitPos = &HFF, "-", setPrflData.CommandTable(index).BitPos)
+                            targetGrid(8, rowIndex).Value = IIf(setPrflData.CommandTable(index).BitPos = CommandDefinitionTable.BITPOS_NONE, "-", setPrflData.CommandTable(index).BitPos)
                         End If
 
                         'パラメータサインがすべて未定義の場合は、設定されているP-Reg名称を登録
@@ -203,7 +203,7 @@ Partial Public Class ProfileForm
                     targetGrid(0, rowIndex).Value = (setPrflData.CommandTable(index).Type = CommandDefinitionTable.CommandDefineTypes.Bit)
                     targetGrid(1, rowIndex).Value = setPrflData.CommandTable(index).WordPos
                     targetGrid(3, rowIndex).Value = setPrflData.CommandTable(index).Address
-                    targetGrid(2, rowIndex).Value = IIf(setPrflData.CommandTable(index).BitPos = &HFF, "-", setPrflData.CommandTable(index).BitPos)
+                    targetGrid(2, rowIndex).Value = IIf(setPrflData.CommandTable(index).BitPos = CommandDefinitionTable.BITPOS_NONE, "-", setPrflData.CommandTable(index).BitPos)
                     ' A DregPos of &HFF shows as empty when the row has no key, and as "-" when it
                     ' has a key but no bit.
                     If setPrflData.CommandTable(index).DregPos = &HFF Then
