@@ -497,7 +497,7 @@ Public Class CommandTablePage
             address = _commandtable(i).Address
             dregnum = _commandtable(i).DregNum
             'addressが&H40か接続装置番号が無い場合書き込まれない
-            If address.Equals(CByte(&H40)) Or dregnum.Equals(CType(&HFFFF, UInt16)) Then
+            If address.Equals(CommandDefinitionTable.ADDRESS_NONE) Or dregnum.Equals(CommandDefinitionTable.DREGNUM_NONE) Then
                 ' Skipped rows take no space, so the rows after them move forward.
                 Continue For
             End If
@@ -524,7 +524,7 @@ Public Class CommandTablePage
             Return New List(Of Byte)
         End If
         ' Addresses are distinct, in order of first appearance, with 0x40 left out.
-        Dim adrList As List(Of Byte) = _commandtable.Where(Function(tmpData) tmpData.Address <> &H40).Select(Function(tmpData) tmpData.Address).Distinct.ToList
+        Dim adrList As List(Of Byte) = _commandtable.Where(Function(tmpData) tmpData.Address <> CommandDefinitionTable.ADDRESS_NONE).Select(Function(tmpData) tmpData.Address).Distinct.ToList
 
         Return adrList
     End Function
