@@ -801,7 +801,7 @@ Public Class L5ADeviceSheet
 
                 Dim ToolItem As String = String.Empty
                 If ToolPos < Integer.MaxValue Then
-                    If Tool.Address <> &H40 Then
+                    If Tool.Address <> CommandDefinitionTable.ADDRESS_NONE Then
                         If Tool.KeyName.StartsWith("PNO_") Then
                             'ToolDREG取得。
                             Dim modelInfo As Module_ProfileForm.ModelDRegInfo = CType(toolHash(Tool.Address), Module_ProfileForm.ModelDRegInfo)
@@ -823,7 +823,7 @@ Public Class L5ADeviceSheet
 
                 Dim CompItem As String = String.Empty
                 If CompPos < Integer.MaxValue Then
-                    If Comp.Address <> &H40 Then
+                    If Comp.Address <> CommandDefinitionTable.ADDRESS_NONE Then
                         If Comp.KeyName.StartsWith("PNO_") Then
                             'CompDREG取得。
                             Dim modelInfo As Module_ProfileForm.ModelDRegInfo = CType(compHash(Comp.Address), Module_ProfileForm.ModelDRegInfo)
@@ -1557,7 +1557,7 @@ Public Class L5ADeviceSheet
                     End If
                 End If
                 If String.IsNullOrEmpty(Keyname) = True Then
-                    R1.Address = &H40
+                    R1.Address = CommandDefinitionTable.ADDRESS_NONE
                 Else
                     R1.Address = Address
                 End If
@@ -1680,7 +1680,7 @@ Public Class L5ADeviceSheet
 
         ' A key with no device (address 0x40) and a device with no key are both errors. Fixed
         ' entries are never reported.
-        If CheckData.Address = &H40 And Not CheckData.KeyName = String.Empty Then
+        If CheckData.Address = CommandDefinitionTable.ADDRESS_NONE And Not CheckData.KeyName = String.Empty Then
             Dim bitPosIn As Integer = CheckData.BitPos
             Dim wordPosIn As Integer = CheckData.WordPos
             If Me._connectioninfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV1 Or _connectioninfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV2 Then
@@ -1696,7 +1696,7 @@ Public Class L5ADeviceSheet
 
             Result = False
 
-        ElseIf Not CheckData.Address = &H40 And CheckData.KeyName = String.Empty Then
+        ElseIf Not CheckData.Address = CommandDefinitionTable.ADDRESS_NONE And CheckData.KeyName = String.Empty Then
             Dim bitPosIn As Integer = CheckData.BitPos
             Dim wordPosIn As Integer = CheckData.WordPos
             If Me._connectioninfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV1 Or _connectioninfo.ModbusMaster.Protcols = ModbusMaster.OpennetworkProtcols.CCLinkV2 Then

@@ -175,7 +175,7 @@ Partial Public Class ProfileForm
                                 dregNum = 通常Dは0
                             End If
 
-                            targetGrid(7, rowIndex).Value = IIf(dregNum = &HFFFF, String.Empty, dregNum)
+                            targetGrid(7, rowIndex).Value = IIf(dregNum = CommandDefinitionTable.DREGNUM_NONE, String.Empty, dregNum)
                             targetGrid(8, rowIndex).Value = IIf(setPrflData.CommandTable(index).BitPos = CommandDefinitionTable.BITPOS_NONE, "-", setPrflData.CommandTable(index).BitPos)
                         End If
 
@@ -216,7 +216,7 @@ Partial Public Class ProfileForm
                         targetGrid(8, rowIndex).Value = setPrflData.CommandTable(index).DregPos
                     End If
 
-                    targetGrid(7, rowIndex).Value = IIf(setPrflData.CommandTable(index).DregNum = &HFFFF, String.Empty, setPrflData.CommandTable(index).DregNum)
+                    targetGrid(7, rowIndex).Value = IIf(setPrflData.CommandTable(index).DregNum = CommandDefinitionTable.DREGNUM_NONE, String.Empty, setPrflData.CommandTable(index).DregNum)
 
                     'モデル情報が取得できた場合は、D-Regキー名を取得し、表示
                     Dim modelInfo As RegisterManager.DRegisterInfo = Nothing
@@ -320,7 +320,7 @@ Partial Public Class ProfileForm
                 Dim flg As Boolean = False
                 ' Rows with Address &H40 are checked with the flag off. For column 8, the
                 ' source-parameter check is skipped for them.
-                If cmdAreaTblPg(areaIndex).CommandTable(rowIndex).Address = &H40 Then
+                If cmdAreaTblPg(areaIndex).CommandTable(rowIndex).Address = CommandDefinitionTable.ADDRESS_NONE Then
                     flg = False
                 Else
                     flg = True
@@ -336,7 +336,7 @@ Partial Public Class ProfileForm
                 Dim flg8_2 As Boolean = False
                 Dim flg8_3 As Boolean = False
 
-                If cmdAreaTblPg(areaIndex).CommandTable(rowIndex).Address = &H40 Then
+                If cmdAreaTblPg(areaIndex).CommandTable(rowIndex).Address = CommandDefinitionTable.ADDRESS_NONE Then
                     flg8_1 = False
                 Else
                     flg8_1 = True
@@ -393,7 +393,7 @@ Partial Public Class ProfileForm
             If String.IsNullOrEmpty(inputValue) Then
                 '未入力の場合、初期化する
                 cmdAreaTblPg(areaIndex).CommandTable(rowIndex).KeyName = String.Empty
-                cmdAreaTblPg(areaIndex).CommandTable(rowIndex).DregNum = &HFFFF
+                cmdAreaTblPg(areaIndex).CommandTable(rowIndex).DregNum = CommandDefinitionTable.DREGNUM_NONE
                 cmdAreaTblPg(areaIndex).CommandTable(rowIndex).DregPos = &HFF
                 targetGrid(7, rowIndex - Me._ccLinkBitRowCount).Value = String.Empty
                 targetGrid(8, rowIndex - Me._ccLinkBitRowCount).Value = String.Empty
