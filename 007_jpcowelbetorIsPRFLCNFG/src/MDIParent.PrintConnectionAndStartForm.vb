@@ -257,7 +257,7 @@ Partial Public Class MDIParent
             NextV = 0
             For i = 0 To MaxV
                 ' 数あわせアドレスなので無視
-                If _l5adevicesheet.ConnectionInfo.ModbusSlave.SlaveInfo(i).Address = &H40 Then
+                If _l5adevicesheet.ConnectionInfo.ModbusSlave.SlaveInfo(i).Address = Connection.ADDRESS_NODATA Then
                     Continue For
                 End If
                 direction_Conv(NextV) = i

@@ -383,7 +383,7 @@ Partial Public Class MDIParent
                     Dim i As Integer
                     For i = 0 To l5a_datasheet.ConnectionInfo.ModbusSlave.SlaveInfo.Length - 1
                         '未使用工程番号のデータ初期化
-                        If l5a_datasheet.ConnectionInfo.ModbusSlave.SlaveInfo(i).Address = &H40 Then
+                        If l5a_datasheet.ConnectionInfo.ModbusSlave.SlaveInfo(i).Address = Connection.ADDRESS_NODATA Then
                             ' Slave index i maps to process number i + 2. For example,
                             ' SlaveInfo(0) maps to 2 and SlaveInfo(3) maps to 5.
                             l5a_datasheet.ProfileInfo.DeleteAddressData(CType((i + &H2I), Byte), l5a_datasheet.ConnectionInfo.ModbusMaster.Protcols)
