@@ -287,7 +287,6 @@ Public Class Filedlg
                     End If
                 Catch ex As DllNotFoundException
                     ' No Windows file dialog library (Mono): the standard dialog chooses the file.
-                    Filter = Filter.Replace(ControlChars.NullChar, "|").TrimEnd("|"c)
                     d = ShowStandardOpenFileDialog(FileName)
                 End Try
             Else
@@ -304,7 +303,6 @@ Public Class Filedlg
                 Catch ex As DllNotFoundException
                     ' No Windows file dialog library (Mono): the standard dialog chooses the file in
                     ' the folder to save to.
-                    Filter = Filter.Replace(ControlChars.NullChar, "|").TrimEnd("|"c)
                     FileName = IO.Path.Combine(If(FileName, String.Empty).TrimEnd(ControlChars.NullChar), ProfileFileName)
                     d = ShowStandardSaveFileDialog(FileName)
                 End Try
