@@ -76,7 +76,7 @@ Public Class TableListDialog
                 Try
                     DestroyIcon(df.hIcon)
                 Catch ex As TypeLoadException
-                    ' Mono has no user32 library (nor Windows icon handles to destroy).
+                    ' Mono offers no DestroyIcon (nor Windows icon handles to destroy).
                 End Try
                 bmp.Dispose()
             End If
