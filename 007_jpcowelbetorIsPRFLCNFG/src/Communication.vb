@@ -228,6 +228,8 @@ Public Class Communication
   ''' Shared, so every Communication instance works on this one ring.
   ''' </summary>
   Private Shared RSCommand As uRSCommand
+  ''' <summary>Guards RSCommand between setRSCommand on the UI thread and SendEnd_Init on the worker.</summary>
+  Private Shared ReadOnly syncLockObject As New System.Object
 
   Private Structure uRSData
 
@@ -369,7 +371,6 @@ Public Class Communication
 
     ' 通信要求をセット中に通信スレッドが働くと問題となる。
     ' そこでSyncLockを用いて排他処理を行う.
-    Dim syncLockObject As New System.Object
     Dim bResult As Boolean = True
 
     BuffSetPoint = -1
@@ -552,8 +553,6 @@ Public Class Communication
         End If
 
 
-        CommSeq.nRetryCount = 0
-
         ' The loop is left only when a reply arrived and passed its CRC. A timeout or receive
         ' error falls through and the chunk is sent again until mfnc_bCheckRetryCount refuses.
         Do
@@ -592,10 +591,11 @@ Public Class Communication
         Loop
 
         ' When the reply fails the count checks, lSendTotalDataCnt does not advance, so the next
-        ' pass rebuilds and resends the same chunk.
+        ' pass rebuilds and resends the same chunk, and that resend counts against RetryMax.
         If SetCommReceive() Then
           CommReceive_Pool(CommReceive_Pool_index) = CommReceive
           isRreadyToReport = True
+          CommSeq.nRetryCount = 0
         End If
 
       Loop While CommSeq.lSendTotalDataCnt < CommSeq.lReqTotalDataCnt
@@ -648,7 +648,8 @@ Public Class Communication
     ' Forms timer, so Com_End handlers run there.
     RaiseEvent Com_End(CommReceive_Pool(CommReceive_Pool_index))
 
-    RSCommand.StopRequest(RSCommand.nSendIndex) = False
+    ' SendEnd_Init has already moved nSendIndex on, so the finished request is the slot before it.
+    RSCommand.StopRequest((RSCommand.nSendIndex + RSSEQ_TIMEOUT) Mod (RSSEQ_TIMEOUT + 1)) = False
 
     CommReceive_Pool_index = CommReceive_Pool_index + 1
     If CommReceive_Pool_index >= COMMRECEIVE_POOL_MAX Then
@@ -1046,6 +1047,7 @@ Public Class Communication
   Private Sub SendEnd_Init()
 
     Dim SendIndex As Integer
+    SyncLock syncLockObject
     SendIndex = RSCommand.nSendIndex
     ' Wraps after 99, the same as nSetIndex.
     If RSCommand.nSendIndex + 1 <= RSSEQ_TIMEOUT Then
@@ -1066,6 +1068,7 @@ Public Class Communication
 
     ' The count drops only here, and setRSCommand is the only place that raises it.
     RSCommand.nCount = RSCommand.nCount - 1
+    End SyncLock
 
 
     CommSeq.nSeqNum = RSSEQ_IDOLE

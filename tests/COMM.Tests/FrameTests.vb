@@ -100,13 +100,14 @@ Public Class FrameTests
         End Try
     End Sub
 
-    ''' <summary>A reply that comes in two pieces is gathered, and one that stays short is not taken.</summary>
+    ''' <summary>A reply that comes in two pieces is gathered; one that stays short, or keeps giving the wrong count, is not taken.</summary>
     <Fact>
     Public Sub Reply_InPieces_IsGathered_ShortReply_TimesOut()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         Dim shortReply As Boolean = False
+        Dim wrongCount As Boolean = False
         Dim server As New Thread(
             Sub()
                 Try
@@ -117,6 +118,11 @@ Public Class FrameTests
                             s.Read(request, 0, request.Length)
                             ' read reply for two registers: 00 00 00 00 00 07 01 66 04 12 34 56 78
                             Dim reply() As Byte = {0, 0, 0, 0, 0, 7, 1, &H66, 4, &H12, &H34, &H56, &H78}
+                            ' a whole reply of one register, to each request on the connection
+                            Do While wrongCount
+                                s.Write({0, 0, 0, 0, 0, 5, 1, &H66, 2, &H12, &H34}, 0, 11)
+                                If s.Read(request, 0, request.Length) = 0 Then Exit Do
+                            Loop
                             If shortReply Then
                                 s.Write(reply, 0, 10)
                             Else
@@ -140,7 +146,64 @@ Public Class FrameTests
             shortReply = True
             reply = Exchange(port, ReadRequest({10, 11}, 200))
             Assert.NotEqual(IMDIParent.RSSEQ_ERR.ERR_NOTHING, reply.Errcd)
+
+            shortReply = False
+            wrongCount = True
+            reply = Exchange(port, ReadRequest({10, 11}, 200))
+            Assert.NotEqual(IMDIParent.RSSEQ_ERR.ERR_NOTHING, reply.Errcd)
         Finally
+            listener.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>A stop asked for a request that waits behind another stops that request when its turn comes.</summary>
+    <Fact>
+    Public Sub StopRequest_ForAQueuedRequest_StopsItWhenItRuns()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim server As New Thread(
+            Sub()
+                Try
+                    While True
+                        Using client As TcpClient = listener.AcceptTcpClient()
+                            Dim s As NetworkStream = client.GetStream()
+                            Dim request(255) As Byte
+                            While s.Read(request, 0, request.Length) > 0
+                                Thread.Sleep(300)
+                                s.Write({0, 0, 0, 0, 0, 7, 1, &H66, 4, &H12, &H34, &H56, &H78}, 0, 13)
+                            End While
+                        End Using
+                    End While
+                Catch ex As Exception
+                End Try
+            End Sub) With {.IsBackground = True}
+        server.Start()
+        Dim comm As New Communication()
+        Dim condition As New CommCondition()
+        condition.Protcol = CommCondition.Protcols.Ethernet
+        condition.Ethernet.IPAddress = "127.0.0.1"
+        condition.Ethernet.Port = CType(listener.LocalEndpoint, IPEndPoint).Port
+        comm.CommCondition = condition
+        Dim results As New Dictionary(Of Integer, IMDIParent.RSSEQ_ERR)
+        AddHandler comm.Com_End, Sub(r) results(r.SourceId) = r.Errcd
+        Dim setCommand As MethodInfo = GetType(Communication).GetMethod("setRSCommand", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Try
+            For Each id As Integer In {1, 2}
+                Dim request As IMDIParent.uCommRequest = ReadRequest({10, 11}, 2000)
+                request.SourceId = id
+                Assert.True(CBool(setCommand.Invoke(comm, New Object() {request, 0})))
+            Next
+            Dim [stop] As New IMDIParent.uCommRequest With {.SourceId = 2, .FuncCode = IMDIParent.CommFuncCode.COMSTOP}
+            setCommand.Invoke(comm, New Object() {[stop], 0})
+            Dim deadline As DateTime = Now.AddSeconds(10)
+            While results.Count < 2 AndAlso Now < deadline
+                Application.DoEvents()
+                Thread.Sleep(5)
+            End While
+            Assert.Equal(IMDIParent.RSSEQ_ERR.ERR_NOTHING, results(1))
+            Assert.Equal(IMDIParent.RSSEQ_ERR.STOP_REQUEST, results(2))
+        Finally
+            CType(GetType(Communication).GetField("_BufTimer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(comm), System.Windows.Forms.Timer).Stop()
             listener.Stop()
         End Try
     End Sub
