@@ -579,6 +579,9 @@ Partial Public Class MDIParent
 
                             If regdr.Count <= 0 Then
                                 CommExecType._CommMode(Index2).AdrList(AdrListStart).PNo = -1
+                                ' A key with no register keeps its own number, as an entry without a key does.
+                                Start = CommExecType._CommMode(Index2).AdrList(AdrListStart).DRegNum
+                                ShamenAddress = Start
                             End If
 
                             For Each lst As RegisterManager.DRegisterInfo In regdr

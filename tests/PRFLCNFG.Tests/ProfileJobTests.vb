@@ -73,6 +73,23 @@ Public Class ProfileJobTests
         Assert.Equal(CByte(&H40), back.ProfileInfo.WrPage(0).CommandTable.First(Function(c) c.WordPos = Row(sheet.ProfileInfo.WrPage(0), "PNO_SP").WordPos + 1).Address)
     End Sub
 
+    ''' <summary>As a request to the device is addressed: each key becomes its registers from the
+    ''' register list; a key that the list lacks keeps its own number.</summary>
+    <Fact>
+    Public Sub CommunicationAddress_KeysBecomeRegisters_AnUnknownKeyKeepsItsOwnNumber()
+        Dim exec As New IMDIParent.CommExecType
+        ReDim exec._CommMode(0)
+        exec._CommMode(0).CommFuncCode = IMDIParent.CommFuncCode.SGET_RANDOM
+        ReDim exec._CommMode(0).AdrList(1)
+        exec._CommMode(0).AdrList(0).KeyName = "PNO_A"
+        exec._CommMode(0).AdrList(1).KeyName = "PNO_B"
+        Dim registers As New List(Of RegisterManager.DRegisterInfo) From {New RegisterManager.DRegisterInfo With {.DregKeyName = "PNO_A", .DRegStartNo = 101, .DRegNum = 2}}
+        Using main As New MDIParent()
+            CType(main, IMDIParent).SetCommunicationAddress(exec, False, registers)
+        End Using
+        Assert.Equal(New Integer() {100, 101, 0}, exec._CommMode(0).AdrList.Select(Function(a) a.DRegNum))
+    End Sub
+
     <Fact>
     Public Sub ChangedFile_FailsTheHashCheck()
         Dim sheet As L5ADeviceSheet = NewProfile(ModbusMaster.OpennetworkProtcols.DeviceNet)
