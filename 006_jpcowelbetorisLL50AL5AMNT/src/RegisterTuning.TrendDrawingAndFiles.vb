@@ -343,8 +343,7 @@ Partial Public Class RegisterTuning
     End Sub
 
     ''' <summary>
-    ''' Returns False only when the dialog is cancelled. FileSave catches its own exceptions, so
-    ''' True does not prove the file was written.
+    ''' Returns False when the dialog is cancelled or the file could not be written.
     ''' </summary>
     Private Function TrendDataSave() As Boolean
 
@@ -361,20 +360,20 @@ Partial Public Class RegisterTuning
 
         If DR = System.Windows.Forms.DialogResult.OK Then
             Dim fileName As String = SaveFileDialog1.FileName
-            FileSave(fileName)
+            Return FileSave(fileName)
         Else
             Return False
         End If
         Return True
 
     End Function
-    Private Sub FileSave(ByVal FilePath As String)
+    Private Function FileSave(ByVal FilePath As String) As Boolean
         Dim objWrite As IO.StreamWriter = Nothing
         Try
             ToolStripProgressBar.Visible = True
-            ' Maximum equals the last row index j. With DataCount 0 the setter throws because
-            ' Maximum cannot be negative, the Catch swallows it, and no file is opened.
-            ToolStripProgressBar.Maximum = DataCount - 1
+            ' Maximum equals the last row index j. With DataCount 0 it stays 0, as Maximum cannot
+            ' be negative, and only the headers are written.
+            ToolStripProgressBar.Maximum = Math.Max(DataCount - 1, 0)
             '書き込みファイルを開く
             objWrite = New IO.StreamWriter(FilePath, False, System.Text.Encoding.Default)
 
@@ -559,8 +558,12 @@ Partial Public Class RegisterTuning
             Next
             '開いたファイルを閉じる
             objWrite.Close()
+            Return True
 
         Catch ex As Exception
+            ' The user is told, and the caller gets False, so a failed write is not taken as saved.
+            MyOwner.NeptuneMsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Return False
         Finally
             ' The progress bar is hidden whether or not the write succeeded.
             ToolStripProgressBar.Visible = False
@@ -569,7 +572,7 @@ Partial Public Class RegisterTuning
             End If
         End Try
 
-    End Sub
+    End Function
 
 #End Region
 

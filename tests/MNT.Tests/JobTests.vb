@@ -296,6 +296,11 @@ Public Class JobTests
         Assert.Equal("""123.4""", data(3))
         ' fixed registers: SPNO 1, SP1 150.0, PIDNO 1, P 5.0 (%, one decimal place)
         Assert.True(lines.Last().Contains("""1"",""150.0"","""",""1"",""5.0"""), lines.Last())
+        ' a file that cannot be written is reported, and not taken as saved
+        Using boxes As Timer = AnswerMessageBoxes("OK")
+            Assert.Equal(False, Run(monitor, "FileSave", Path.Combine(_data, "missing", "trend.csv")))
+        End Using
+        Assert.Single(_messages)
     End Sub
 
     <Fact>
