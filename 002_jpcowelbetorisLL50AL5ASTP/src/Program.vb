@@ -348,8 +348,9 @@ Partial Public Class StepForm
 
             Me.DataGridViewSTAT(1, rowIndex) = cb
             selectIndex = paraInfo.GetSelectionIndex(paraInfo.ParaData)
-            ' An empty choice list leaves the cell without a value.
-            If cb.Items.Count <> 0 Then
+            ' An empty choice list, or a value that matches no choice (index -1), leaves the cell
+            ' without a value, as in the segment grid.
+            If cb.Items.Count <> 0 And selectIndex >= 0 Then
                 Me.DataGridViewSTAT(1, rowIndex).Value = cb.Items(selectIndex)
             End If
 

@@ -69,6 +69,10 @@ Public Class StepJobTests
     <Fact>
     Public Sub OpenEditor_ShowsThePatternsInTabs()
         MakePattern(2, "RAMP", 1000, 5000)
+        ' a stored setting that matches none of its choices is shown empty
+        Dim tmrt As Integer
+        _host.PAR_GetParameterNoByName("PNO_SEG_TMRT", tmrt, _ver)
+        _host.PTN_SetParameter(tmrt, "5", _ver, 0, 2, 1)
         _host.Show()
         _stp.PatternSetting = New IL5A_STP.PatternSettings
         _stp.Show()
@@ -79,6 +83,8 @@ Public Class StepJobTests
         Assert.Equal(New Integer() {2}, _stp.L5A_StepData.PatternNum.ToArray())
         Assert.Equal("RAMP", _stp.L5A_StepData.PatternDatas(0).PTN_PNAME)
         Assert.Equal("Segments used: 2 / 99", DirectCast(form.Controls.Find("StatusStrip1", True).Single(), StatusStrip).Items(0).Text)
+        Dim stat As DataGridView = DirectCast(form.Controls.Find("DataGridViewSTAT", True).Single(), DataGridView)
+        Assert.Null(stat.Rows.Cast(Of DataGridViewRow)().Single(Function(r) "TM.RT".Equals(r.HeaderCell.Value)).Cells(1).Value)
         form.Close()
     End Sub
 
