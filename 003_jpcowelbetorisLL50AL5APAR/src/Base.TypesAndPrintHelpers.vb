@@ -200,20 +200,23 @@ Partial Public Class Base
                     Case ParameterType.SelectionType, ParameterType.UnitSelection
                         ReDim strDivPara_PrintData(0)
                         Dim selectedIndex As Integer = .GetSelectionIndex(.ParaData)
+                        ' A value that matches no choice (index -1) prints empty, as the grid shows it.
+                        If selectedIndex >= 0 Then
 
-                        '単位付きで表示する場合
-                        Dim paraUnitRef As List(Of String) = L5A_DataParameter.GetParaUnitRefer()
-                        Dim strDispUnit As String = String.Empty
-                        ' Parameters that refer to a unit look up that unit parameter to choose
-                        ' the Fahrenheit or the plain display item.
-                        If paraUnitRef.Contains(.paraKeyName) Then
-                            Dim strUnitParaName As String = L5A_DataParameter.GetUnitParaName(.paraKeyName)
-                            Dim isF As Boolean = L5A_DataParameter.IsFahrenheitUnit(L5A_DataParameter.GetUnitParameter(strUnitParaName, Host, _dllVersion))
-                            strDispUnit = L5A_DataParameter.GetDispSelectionItem(.ParaSelectItems(selectedIndex).DispItem, isF)
-                        Else
-                            strDispUnit = .ParaSelectItems(selectedIndex).DispItem
+                            '単位付きで表示する場合
+                            Dim paraUnitRef As List(Of String) = L5A_DataParameter.GetParaUnitRefer()
+                            Dim strDispUnit As String = String.Empty
+                            ' Parameters that refer to a unit look up that unit parameter to choose
+                            ' the Fahrenheit or the plain display item.
+                            If paraUnitRef.Contains(.paraKeyName) Then
+                                Dim strUnitParaName As String = L5A_DataParameter.GetUnitParaName(.paraKeyName)
+                                Dim isF As Boolean = L5A_DataParameter.IsFahrenheitUnit(L5A_DataParameter.GetUnitParameter(strUnitParaName, Host, _dllVersion))
+                                strDispUnit = L5A_DataParameter.GetDispSelectionItem(.ParaSelectItems(selectedIndex).DispItem, isF)
+                            Else
+                                strDispUnit = .ParaSelectItems(selectedIndex).DispItem
+                            End If
+                            strDivPara_PrintData(0) = LL50ACommon.GetSeletionDispString(.ParaSelectItems(selectedIndex).Item, strDispUnit)
                         End If
-                        strDivPara_PrintData(0) = LL50ACommon.GetSeletionDispString(.ParaSelectItems(selectedIndex).Item, strDispUnit)
 
                         ' The selection text built in element 0 is wrapped again to the value
                         ' column width.

@@ -177,6 +177,10 @@ Public Class JobTests
         owner.PRINT_TITLE = "System data"
         owner.PRINT_SYSTEMDATA = Enumerable.Range(1, 30).Select(Function(i) New IL5A_PAR.SystemDataInformation With {.Name = "Item " & i, .Value = i.ToString()}).ToArray()
         Dim group As New List(Of IL5A_PAR.ParameterInfomation) From {New IL5A_PAR.ParameterInfomation With {.paraKeyName = "PNO_MENU_OPE", .ParaData = "1"}}
+        ' a choice value that matches none of its choices prints empty
+        Dim am As Integer
+        HostPar("PNO_A_M_L1", am)
+        _host.PAR_SetParameter(am, "5", _host.PARA_VER)
         owner.Print_Init()
         Dim pages As Integer = 0
         Using page As New Drawing.Bitmap(850, 1100), g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
