@@ -14,14 +14,44 @@ Imports Xunit
 ''' </summary>
 Public Class FrameTests
 
-    ''' <summary>Sends one request to 127.0.0.1:port and pumps messages until Com_End.</summary>
-    Private Shared Function Exchange(ByVal port As Integer, ByVal request As IMDIParent.uCommRequest) As IMDIParent.uCommReceive
+    ''' <summary>A Communication on 127.0.0.1:port (Ethernet).</summary>
+    Private Shared Function Connect(ByVal port As Integer) As Communication
         Dim comm As New Communication()
         Dim condition As New CommCondition()
         condition.Protcol = CommCondition.Protcols.Ethernet
         condition.Ethernet.IPAddress = "127.0.0.1"
         condition.Ethernet.Port = port
         comm.CommCondition = condition
+        Return comm
+    End Function
+
+    ''' <summary>The request ring is shared by all instances: this one stops polling it.</summary>
+    Private Shared Sub StopPolling(ByVal comm As Communication)
+        CType(GetType(Communication).GetField("_BufTimer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(comm), System.Windows.Forms.Timer).Stop()
+    End Sub
+
+    ''' <summary>Listens on a free local port; a thread of its own hands each connection's stream to answer.</summary>
+    Private Shared Function Serve(ByVal answer As Action(Of NetworkStream)) As TcpListener
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim server As New Thread(
+            Sub()
+                Try
+                    While True
+                        Using client As TcpClient = listener.AcceptTcpClient()
+                            answer(client.GetStream())
+                        End Using
+                    End While
+                Catch ex As Exception
+                End Try
+            End Sub) With {.IsBackground = True}
+        server.Start()
+        Return listener
+    End Function
+
+    ''' <summary>Sends one request to 127.0.0.1:port and pumps messages until Com_End.</summary>
+    Private Shared Function Exchange(ByVal port As Integer, ByVal request As IMDIParent.uCommRequest) As IMDIParent.uCommReceive
+        Dim comm As Communication = Connect(port)
         Dim result As IMDIParent.uCommReceive = Nothing
         Dim done As Boolean = False
         AddHandler comm.Com_End, Sub(r)
@@ -35,8 +65,7 @@ Public Class FrameTests
             Application.DoEvents()
             Thread.Sleep(5)
         End While
-        ' The request ring is shared by all instances: this one stops polling it.
-        CType(GetType(Communication).GetField("_BufTimer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(comm), System.Windows.Forms.Timer).Stop()
+        StopPolling(comm)
         Assert.True(done, "no Com_End")
         Return result
     End Function
@@ -103,41 +132,30 @@ Public Class FrameTests
     ''' <summary>A reply that comes in two pieces is gathered; one that stays short, or keeps giving the wrong count, is not taken.</summary>
     <Fact>
     Public Sub Reply_InPieces_IsGathered_ShortReply_TimesOut()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         Dim shortReply As Boolean = False
         Dim wrongCount As Boolean = False
-        Dim server As New Thread(
-            Sub()
-                Try
-                    While True
-                        Using client As TcpClient = listener.AcceptTcpClient()
-                            Dim s As NetworkStream = client.GetStream()
-                            Dim request(255) As Byte
-                            s.Read(request, 0, request.Length)
-                            ' read reply for two registers: 00 00 00 00 00 07 01 66 04 12 34 56 78
-                            Dim reply() As Byte = {0, 0, 0, 0, 0, 7, 1, &H66, 4, &H12, &H34, &H56, &H78}
-                            ' a whole reply of one register, to each request on the connection
-                            Do While wrongCount
-                                s.Write({0, 0, 0, 0, 0, 5, 1, &H66, 2, &H12, &H34}, 0, 11)
-                                If s.Read(request, 0, request.Length) = 0 Then Exit Do
-                            Loop
-                            If shortReply Then
-                                s.Write(reply, 0, 10)
-                            Else
-                                s.Write(reply, 0, 8)
-                                s.Flush()
-                                Thread.Sleep(100)
-                                s.Write(reply, 8, reply.Length - 8)
-                            End If
-                            Thread.Sleep(300)
-                        End Using
-                    End While
-                Catch ex As Exception
-                End Try
-            End Sub) With {.IsBackground = True}
-        server.Start()
+        Dim listener As TcpListener = Serve(
+            Sub(s)
+                Dim request(255) As Byte
+                s.Read(request, 0, request.Length)
+                ' read reply for two registers: 00 00 00 00 00 07 01 66 04 12 34 56 78
+                Dim reply() As Byte = {0, 0, 0, 0, 0, 7, 1, &H66, 4, &H12, &H34, &H56, &H78}
+                ' a whole reply of one register, to each request on the connection
+                Do While wrongCount
+                    s.Write({0, 0, 0, 0, 0, 5, 1, &H66, 2, &H12, &H34}, 0, 11)
+                    If s.Read(request, 0, request.Length) = 0 Then Exit Do
+                Loop
+                If shortReply Then
+                    s.Write(reply, 0, 10)
+                Else
+                    s.Write(reply, 0, 8)
+                    s.Flush()
+                    Thread.Sleep(100)
+                    s.Write(reply, 8, reply.Length - 8)
+                End If
+                Thread.Sleep(300)
+            End Sub)
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         Try
             Dim reply As IMDIParent.uCommReceive = Exchange(port, ReadRequest({10, 11}, 1000))
             Assert.Equal(IMDIParent.RSSEQ_ERR.ERR_NOTHING, reply.Errcd)
@@ -159,31 +177,15 @@ Public Class FrameTests
     ''' <summary>A stop asked for a request that waits behind another stops that request when its turn comes.</summary>
     <Fact>
     Public Sub StopRequest_ForAQueuedRequest_StopsItWhenItRuns()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim server As New Thread(
-            Sub()
-                Try
-                    While True
-                        Using client As TcpClient = listener.AcceptTcpClient()
-                            Dim s As NetworkStream = client.GetStream()
-                            Dim request(255) As Byte
-                            While s.Read(request, 0, request.Length) > 0
-                                Thread.Sleep(300)
-                                s.Write({0, 0, 0, 0, 0, 7, 1, &H66, 4, &H12, &H34, &H56, &H78}, 0, 13)
-                            End While
-                        End Using
-                    End While
-                Catch ex As Exception
-                End Try
-            End Sub) With {.IsBackground = True}
-        server.Start()
-        Dim comm As New Communication()
-        Dim condition As New CommCondition()
-        condition.Protcol = CommCondition.Protcols.Ethernet
-        condition.Ethernet.IPAddress = "127.0.0.1"
-        condition.Ethernet.Port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        comm.CommCondition = condition
+        Dim listener As TcpListener = Serve(
+            Sub(s)
+                Dim request(255) As Byte
+                While s.Read(request, 0, request.Length) > 0
+                    Thread.Sleep(300)
+                    s.Write({0, 0, 0, 0, 0, 7, 1, &H66, 4, &H12, &H34, &H56, &H78}, 0, 13)
+                End While
+            End Sub)
+        Dim comm As Communication = Connect(CType(listener.LocalEndpoint, IPEndPoint).Port)
         Dim results As New Dictionary(Of Integer, IMDIParent.RSSEQ_ERR)
         AddHandler comm.Com_End, Sub(r) results(r.SourceId) = r.Errcd
         Dim setCommand As MethodInfo = GetType(Communication).GetMethod("setRSCommand", BindingFlags.Instance Or BindingFlags.NonPublic)
@@ -203,7 +205,7 @@ Public Class FrameTests
             Assert.Equal(IMDIParent.RSSEQ_ERR.ERR_NOTHING, results(1))
             Assert.Equal(IMDIParent.RSSEQ_ERR.STOP_REQUEST, results(2))
         Finally
-            CType(GetType(Communication).GetField("_BufTimer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(comm), System.Windows.Forms.Timer).Stop()
+            StopPolling(comm)
             listener.Stop()
         End Try
     End Sub
