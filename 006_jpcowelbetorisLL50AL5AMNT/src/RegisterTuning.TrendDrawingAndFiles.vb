@@ -360,7 +360,7 @@ Partial Public Class RegisterTuning
 
         If DR = System.Windows.Forms.DialogResult.OK Then
             Dim fileName As String = SaveFileDialog1.FileName
-            Return FileSave(fileName)
+            If Not FileSave(fileName) Then Return False
         Else
             Return False
         End If
